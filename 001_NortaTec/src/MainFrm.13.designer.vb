@@ -1,0 +1,55 @@
+Partial Class MainFrm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents lbFluidVel As System.Windows.Forms.Label
+    Public WithEvents lbFluidVelUnits As System.Windows.Forms.Label
+    Public WithEvents lbFluidPD As System.Windows.Forms.Label
+    Friend WithEvents btnRunCoil As System.Windows.Forms.Button
+    Friend WithEvents dgvCircuitGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents ViewDatabaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents LWTGPMfrm As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelCircuitInfo As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripIcons As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents NewToolStripMenuItem As ToolStripMenuItem
+    Public WithEvents txModel As TextBox
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CheckForUpdateToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AboutToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DownloadPageToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorAbout As ToolStripSeparator
+    Friend WithEvents DebugInfoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PanelCircuitGridBackground As Panel
+    Friend WithEvents TestToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBoxPRINOVIODataFiles As ToolStripComboBox
+    Friend WithEvents mnuDisableConnLimits As ToolStripMenuItem
+    Friend WithEvents DisableRefpropToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ContactUsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorContactUs As ToolStripSeparator
+    Friend WithEvents ToolStripSeparatorPsychometric As ToolStripSeparator
+    Friend WithEvents ManageDatabaseToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AdminToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DisableAHRIToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DisableProgramLimitsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents IncreaseFinHeightToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BatchPrintingToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents DeleteJobsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents IncreaseFinLengthToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CreateDebugLogToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripButton1 As ToolStripButton
+    Friend WithEvents GroupBoxToolStrip As GroupBox
+    Friend WithEvents ToolStripLabel1 As Label
+    Friend WithEvents txJobName As TextBox
+    Friend WithEvents ToolStripLabelTag As Label
+    Friend WithEvents cboCoilType As ComboBox
+    Friend WithEvents ToolStripLabelCoilType As Label
+End Class

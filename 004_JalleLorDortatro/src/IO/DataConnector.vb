@@ -1,0 +1,4 @@
+Namespace IO
+
+
+End Namespace
