@@ -1,0 +1,39 @@
+#!/usr/bin/env bash
+# Builds every part and test project into bin/ and runs all tests under Mono.
+# Usage: ./build.sh            build and test
+#        ./build.sh build      build only
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_ENV_OPTIONS="${MONO_ENV_OPTIONS:-}"
+
+# Parts in build order (a part joins as soon as it compiles).
+PARTS=(
+  003_MelneNia/src/MelneNia.csproj
+)
+TESTS=(
+  tests/MelneNia.Tests/MelneNia.Tests.csproj
+)
+
+for p in "${PARTS[@]}" "${TESTS[@]}"; do
+  dotnet build "$p" -c Release -nologo -v q -clp:ErrorsOnly
+done
+[ "${1:-}" = build ] && exit 0
+
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
+if [ -z "${DISPLAY:-}" ]; then
+  export DISPLAY=:99
+  pgrep -f "Xvfb :99" >/dev/null || (Xvfb :99 -screen 0 1280x1024x24 -nolisten tcp >/dev/null 2>&1 &)
+  sleep 1
+fi
+passed=0; failed=0; rc=0
+mkdir -p bin/TestResults
+for t in "${TESTS[@]}"; do
+  name=$(basename "$t"); name=${name%.*}
+  mono "$runner" "bin/$name.dll" -noshadow -parallel none -xml "bin/TestResults/$name.xml" || rc=1
+  p=$(grep -o 'passed="[0-9]*"' "bin/TestResults/$name.xml" | head -1 | tr -dc 0-9)
+  f=$(grep -o 'failed="[0-9]*"' "bin/TestResults/$name.xml" | head -1 | tr -dc 0-9)
+  e=$(grep -o 'errors="[0-9]*"' "bin/TestResults/$name.xml" | head -1 | tr -dc 0-9)
+  passed=$((passed + ${p:-0})); failed=$((failed + ${f:-0} + ${e:-0}))
+done
+echo "$passed passed, $failed failed"
+[ $rc -eq 0 ] && [ $failed -eq 0 ]
