@@ -9,6 +9,9 @@ export MONO_ENV_OPTIONS="${MONO_ENV_OPTIONS:-}"
 # Parts in build order (a part joins as soon as it compiles).
 PARTS=(
   003_MelneNia/src/MelneNia.csproj
+  stubs/Outlook/Outlook.vbproj
+  stubs/IWshRuntimeLibrary/IWshRuntimeLibrary.vbproj
+  004_JalleLorDortatro/src/JalleLorDortatro.vbproj
 )
 TESTS=(
   tests/MelneNia.Tests/MelneNia.Tests.csproj

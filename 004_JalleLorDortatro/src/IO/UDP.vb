@@ -9,7 +9,7 @@ Namespace IO
         Private Shared mPort As Integer
         Public Shared Event MessageRecived(ByVal Message As String)
         Public Shared Sub Send(ByVal Message As String, ByVal ToIP As String, ByVal ToPort As Integer)
-            Dim UDPSock As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+            Dim UDPSock As New System.Net.Sockets.Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
             Dim IP As IPAddress = IPAddress.Parse(ToIP)
             ' ASCII encoding turns any non-ASCII character into "?" before sending.
             Dim SendBuf() As Byte = Encoding.ASCII.GetBytes(Message)

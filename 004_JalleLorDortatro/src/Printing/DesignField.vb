@@ -903,7 +903,7 @@ Namespace Printing
                     e.Graphics.DrawImage(mBitmap, New Rectangle(0, 0, mBitmap.Width, mBitmap.Height), 0, 0, mField.Width, mField.Height, GraphicsUnit.Pixel, i)
 
                 Case [Enum].FieldType.HLine
-                    e.Graphics.DrawLine(New Pen(mField.ForeColor), 0, mField.Height / 2, mField.Width, mField.Height / 2)
+                    e.Graphics.DrawLine(New Pen(mField.ForeColor), 0, CInt(mField.Height / 2), mField.Width, CInt(mField.Height / 2))
                 Case [Enum].FieldType.Rectangle
                     e.Graphics.FillRectangle(New SolidBrush(mField.ForeColor), New Rectangle(0, 0, mField.Width, mField.Height))
                 Case Else
@@ -966,7 +966,7 @@ Namespace Printing
             ' "?".
             If mField.Type = [Enum].FieldType.DynamicImage Then
                 Dim p As New Pen(Brushes.Red, 2)
-                e.Graphics.DrawRectangle(p, mField.Width / 2 - 10, mField.Height / 2 - 10, 20, 20)
+                e.Graphics.DrawRectangle(p, CInt(mField.Width / 2 - 10), CInt(mField.Height / 2 - 10), 20, 20)
                 Dim format As New StringFormat
                 format.LineAlignment = StringAlignment.Center
                 format.Alignment = StringAlignment.Center

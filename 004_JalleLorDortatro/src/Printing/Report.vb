@@ -103,7 +103,7 @@ Public Class Report
     Private Sub LoadReport1_0Script(ByVal Script As String)
         Dim flag As Boolean
         Dim settings As ConnectionSettings
-        Dim grp As Group
+        Dim grp As SubClass.Group
         Dim field2 As Field
         Dim fontName As String = ""
         Dim fontSize As Single
@@ -204,7 +204,7 @@ Public Class Report
                         End If
                     Case "GROUP"
                         If (grp Is Nothing) Then
-                            grp = New Group
+                            grp = New SubClass.Group
                             Me.PageBody.Groups.Add(grp)
                         End If
                         Select Case str3
@@ -246,7 +246,7 @@ Public Class Report
                             Case "FONTSTYLE"
                                 style = CType(CInt(str2), FontStyle)
                             Case "COLOR"
-                                field2.ForeColor = Color.FromArgb(CInt(str2))
+                                field2.ForeColor = System.Drawing.Color.FromArgb(CInt(str2))
                             Case "JUSTIFY"
                                 field2.Justification = CType(CInt(str2), Justification)
                             Case "BORDER"
@@ -291,7 +291,7 @@ Public Class Report
                             Case "OPACITY"
                                 field2.Opacity = str2
                             Case "IMAGELAYOUT"
-                                field2.ImageLayout = CType(CInt(str2), ImageLayout)
+                                field2.ImageLayout = CType(CInt(str2), [Enum].ImageLayout)
                             Case "DATA"
                                 field2.Image = Me.ConvertStringToImage(str2)
                         End Select
@@ -320,7 +320,7 @@ Public Class Report
                             Case "OPACITY"
                                 field2.Opacity = str2
                             Case "IMAGELAYOUT"
-                                field2.ImageLayout = CType(CInt(str2), ImageLayout)
+                                field2.ImageLayout = CType(CInt(str2), [Enum].ImageLayout)
                             Case "TEXT"
                                 field2.Text = str2
                         End Select
@@ -331,7 +331,7 @@ Public Class Report
                         End If
                         Select Case str3
                             Case "COLOR"
-                                field2.ForeColor = Color.FromArgb(CInt(str2))
+                                field2.ForeColor = System.Drawing.Color.FromArgb(CInt(str2))
                             Case "LEFT"
                                 field2.X = CInt(str2)
                             Case "TOP"
@@ -348,7 +348,7 @@ Public Class Report
                         End If
                         Select Case str3
                             Case "COLOR"
-                                field2.ForeColor = Color.FromArgb(CInt(str2))
+                                field2.ForeColor = System.Drawing.Color.FromArgb(CInt(str2))
                             Case "LEFT"
                                 field2.X = CInt(str2)
                             Case "TOP"
@@ -364,7 +364,7 @@ Public Class Report
             ' The font is built only after all entries are read, because name, size and style
             ' arrive as separate entries in any order.
             If (field2 IsNot Nothing) Then
-                field2.Font = New Font(fontName, fontSize, style)
+                field2.Font = New System.Drawing.Font(fontName, fontSize, style)
                 If (field2.Text IsNot Nothing) Then
                     Me.UpgradeFieldData(field2)
                 End If
@@ -406,7 +406,7 @@ Public Class Report
             Field.Y = CInt(Field.Y - (Me.TopMargin + Me.ReportHeader.Size + Me.PageHeader.Size + Me.PageBody.Size))
         ElseIf (Field.Y >= Me.TopMargin + Me.ReportHeader.Size + Me.PageHeader.Size) Then
             Dim flag As Boolean
-            For Each grp As Group In Me.PageBody.Groups
+            For Each grp As SubClass.Group In Me.PageBody.Groups
                 ' grp.Top is in the same absolute coordinates as Field.Y, which is why header
                 ' fields are rebased by grp.Top alone.
                 If ((Field.Y >= grp.Top) And (Field.Y < (grp.Top + grp.Size))) Then
@@ -573,12 +573,12 @@ Public Class Report
         Me.PrintPages.Clear()
         Me.PrinterProperties.PageNumber = 0
         Me.PageBody.GroupIndex = 0
-        For Each grp As Group In Me.PageBody.Groups
+        For Each grp As SubClass.Group In Me.PageBody.Groups
             grp.DetailIndex = 0
         Next
         For Each subReport As Report In Me.mSubReports
             subReport.PageBody.GroupIndex = 0
-            For Each subGroup As Group In subReport.PageBody.Groups
+            For Each subGroup As SubClass.Group In subReport.PageBody.Groups
                 subGroup.DetailIndex = 0
             Next
         Next
@@ -718,7 +718,7 @@ Public Class Report
     Private Sub PrintDebugInformation(ByVal Page As PrintPage, ByVal e As PrintPageEventArgs)
         Dim dashPen As New Pen(Brushes.LightGray)
         dashPen.DashPattern = New Single() {10.0!, 8.0!}
-        Dim labelFont As New Font("Courier New", 6.0!)
+        Dim labelFont As New System.Drawing.Font("Courier New", 6.0!)
         e.Graphics.DrawString((e.PageSettings.PaperSize.PaperName & ", " & CStr(e.PageSettings.PaperSize.Height) & " x " & CStr(e.PageSettings.PaperSize.Width)), labelFont, Brushes.Black, 0.0!, 0.0!)
         e.Graphics.DrawLine(dashPen, (e.MarginBounds.X + Me.PrinterProperties.AdjustX), 0, (e.MarginBounds.X + Me.PrinterProperties.AdjustX), Me.PrinterProperties.PageHeight)
         e.Graphics.DrawLine(dashPen, (e.MarginBounds.Right + Me.PrinterProperties.AdjustX), 0, (e.MarginBounds.Right + Me.PrinterProperties.AdjustX), Me.PrinterProperties.PageHeight)

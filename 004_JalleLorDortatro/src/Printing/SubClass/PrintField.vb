@@ -29,9 +29,9 @@ Public Class PrintField
     Public Property X As Integer
     Public Property Y As Integer
     Public Property Text As String
-    Public Property ForeColor As Color
-    Public Property BackColor As Color
-    Public Property Font As Font
+    Public Property ForeColor As System.Drawing.Color
+    Public Property BackColor As System.Drawing.Color
+    Public Property Font As System.Drawing.Font
     Public Property StringFormat As New StringFormat
     Public Property Image As Image
     Public Property ImageLayout As ImageLayout
@@ -94,7 +94,7 @@ Public Class PrintField
         CalcFieldFormat()
     End Sub
 
-    Public ReadOnly Property DrawArea(ByVal AdjustX As Integer, ByVal AdjustY As Integer) As Rectangle
+    Default Public ReadOnly Property DrawArea(ByVal AdjustX As Integer, ByVal AdjustY As Integer) As Rectangle
         Get
             ' At 90 or 270 degrees the drawn box is the stored one turned sideways, so width and
             ' height swap.
@@ -262,13 +262,13 @@ Public Class PrintField
     ''' </summary>
     Public Sub SetDrawArea(ByVal Graphics As Graphics)
         Select Case Type
-            Case FieldType.String, FieldType.Line, FieldType.Rectangle
+            Case FieldType.String, FieldType.HLine, FieldType.Rectangle
                 mDrawArea = New Rectangle(X, Y, Width, Height)
 
                 If CanGrow Then
                     ' Measures one point larger than the real font to leave headroom. Only the
                     ' height can grow; the width stays fixed.
-                    Dim LargeSize As SizeF = Graphics.MeasureString(Text, New Font(Font.FontFamily, Font.Size + 1, Font.Style), Width, StringFormat)
+                    Dim LargeSize As SizeF = Graphics.MeasureString(Text, New System.Drawing.Font(Font.FontFamily, Font.Size + 1, Font.Style), Width, StringFormat)
 
                     If LargeSize.Height > Height Then
                         mDrawArea = New Rectangle(X, Y, Width, LargeSize.Height)

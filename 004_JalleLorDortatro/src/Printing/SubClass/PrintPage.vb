@@ -163,7 +163,12 @@ Public Class PrintPage
             PrintField.SetDrawArea(MeasureGraphics)
         Next
 
-        ''  Report Footer
+        ''  Report Footer: like the Report Header, only created on the first page; it sits below the body.
+        If Report.PrintPages.Count = 0 Then
+            Me.ReportFooter = New PrintReportFooter()
+            Me.ReportFooter.Page = Me
+            Me.ReportFooter.Size = ReportFooterReport.ReportFooter.Size
+        End If
         If Not Me.ReportFooter Is Nothing Then
             For Each Field As Field In ReportFooterReport.ReportFooter.Fields
                 Dim PrintField As New PrintField(Field, ReportFooterReport)
@@ -198,6 +203,7 @@ Public Class PrintPage
         ' This replaces any earlier change to PageBody.Size made while fields above were measured.
         Me.PageBody.Size = PageHeight
         Me.PageBody.CursorLocation = Me.PageHeader.CursorLocation + Me.PageHeader.Size
+        If Not Me.ReportFooter Is Nothing Then Me.ReportFooter.CursorLocation = Me.PageBody.CursorLocation + Me.PageBody.Size
         ' Body fields always come from this report, never the parent.
         For Each Field As Field In Report.PageBody.Fields
             Dim PrintField As New PrintField(Field, Report)
@@ -637,7 +643,7 @@ Public Class PrintPage
             If Field.Report.Debug Then
                 Dim PenGrey As New Pen(Brushes.LightGray)
                 PenGrey.DashPattern = New Single() {10, 8}
-                Dim FontBorder As New Font("Courier New", 6)
+                Dim FontBorder As New System.Drawing.Font("Courier New", 6)
                 e.Graphics.DrawRectangle(PenGrey, DisplayArea)
             End If
 

@@ -70,7 +70,7 @@ Namespace Printing.SubClass
             ' Math.Abs makes Delta non-negative, so a section only ever grows here, even when the
             ' field's height is above its first cell's height. For example, a cell height of 30
             ' and a field height of 18 give a Delta of 12, and so does the reverse.
-            Dim Delta As Integer = Math.Abs(Field.Cell(0, 0).Height - Field.Height)
+            Dim Delta As Integer = Math.Abs(Field.DrawArea(0, 0).Height - Field.Height)
 
             ' Page and Page.PageBody must be set before this is called. If either is Nothing, the
             ' call throws before Me.Size changes, so the section is left as it was. The body gives
@@ -407,7 +407,7 @@ Namespace Printing.SubClass
         Public Sub FieldGrew(ByVal Field As PrintField)
             ' Unlike the page header and footers, this does not take the growth from PageBody.
             ' Only this header's Size changes, and no Page is needed.
-            Dim Delta As Integer = Math.Abs(Field.Cell(0, 0).Height - Field.Height)
+            Dim Delta As Integer = Math.Abs(Field.DrawArea(0, 0).Height - Field.Height)
             Me.Size += Delta
         End Sub
 #End Region
@@ -495,7 +495,7 @@ Namespace Printing.SubClass
 
 #Region "Public Sub(s)"
         Public Sub FieldGrew(ByVal Field As PrintField)
-            Dim Delta As Integer = Math.Abs(Field.Cell(0, 0).Height - Field.Height)
+            Dim Delta As Integer = Math.Abs(Field.DrawArea(0, 0).Height - Field.Height)
             ' Only this detail row's Size changes. The owning PrintGroup sees the growth through
             ' DetailSize, because the group's sizes are computed rather than stored.
             Me.Size += Delta
@@ -580,7 +580,7 @@ Namespace Printing.SubClass
 
 #Region "Public Sub(s)"
         Public Sub FieldGrew(ByVal Field As PrintField)
-            Dim Delta As Integer = Math.Abs(Field.Cell(0, 0).Height - Field.Height)
+            Dim Delta As Integer = Math.Abs(Field.DrawArea(0, 0).Height - Field.Height)
             Me.Size += Delta
         End Sub
 #End Region
@@ -665,7 +665,7 @@ Namespace Printing.SubClass
         Public Sub FieldGrew(ByVal Field As PrintField)
             ' This uses the same Delta rule as PrintPageHeader.FieldGrew and needs Page and
             ' Page.PageBody set.
-            Dim Delta As Integer = Math.Abs(Field.Cell(0, 0).Height - Field.Height)
+            Dim Delta As Integer = Math.Abs(Field.DrawArea(0, 0).Height - Field.Height)
 
             ' The report footer also takes its growth from the body, which keeps the page total
             ' constant.
@@ -756,7 +756,7 @@ Namespace Printing.SubClass
         Public Sub FieldGrew(ByVal Field As PrintField)
             ' This uses the same Delta rule as PrintPageHeader.FieldGrew and needs Page and
             ' Page.PageBody set.
-            Dim Delta As Integer = Math.Abs(Field.Cell(0, 0).Height - Field.Height)
+            Dim Delta As Integer = Math.Abs(Field.DrawArea(0, 0).Height - Field.Height)
 
             ' The body shrinks by the footer's growth. Repeated growth can drive the body's Size
             ' to zero or below, because nothing here stops it.

@@ -592,7 +592,7 @@ Namespace Printing.SubClass
                 ' original bytes.
                 If value IsNot Nothing Then
                     Me.ImageObject = value
-                    Using stream As New IO.MemoryStream()
+                    Using stream As New System.IO.MemoryStream()
                         value.Save(stream, System.Drawing.Imaging.ImageFormat.Png)
                         Dim bytes As Byte() = stream.ToArray()
                         Me.EncodedImage = Convert.ToBase64String(bytes)
@@ -771,7 +771,7 @@ Namespace Printing.SubClass
                 Return Me.Header.Size + Me.DetailSize + Me.Footer.Size
             End Get
         End Property
-        Public ReadOnly Property PreviousDetailSize(ByVal Index As Integer) As Integer
+        Default Public ReadOnly Property PreviousDetailSize(ByVal Index As Integer) As Integer
             Get
                 ' Returns the total size of the details before Index. An Index past the end is
                 ' clamped to the last detail. An Index of 0 or below, or an empty list, gives 0.
