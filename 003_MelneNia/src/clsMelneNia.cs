@@ -924,6 +924,8 @@ namespace MelneNia
             if (DryBulb <= 200.0 | DryBulb > 214.0)
             {
                 HumidityRatio = HDHumidityRatio_DB_RH(DryBulb, 100.0, Altitude);
+                if (SI == 1)
+                    HumidityRatio = HDGramsPerKilogram((float)(HumidityRatio));
             }
             else
             {
@@ -2107,7 +2109,7 @@ namespace MelneNia
             if (LAT_HR <= EAT_HR)
             {
                 eSE = HDEnthalpy(EAT_DryBulb, LAT_HR, Altitude);
-                SensibleHeat = checked((long)Math.Round(lDaMassFlow * (eSE - EAT_TotalEnth)));
+                SensibleHeat = checked((long)Math.Round(lDaMassFlow * (ST_Enth - eSE)));
             }
 
             else
@@ -2708,7 +2710,7 @@ namespace MelneNia
             double localThermalConductitivity = HDThermalConductivity(DryBulb_F, RelativeHumidity, Altitude_FT);
             // All three properties use the same RH fraction, so the normalisation above only
             // matters for percent inputs.
-            double myPrandtlNumber = localSpecificHeat * localViscosity / localThermalConductitivity;
+            double myPrandtlNumber = localSpecificHeat * localViscosity * 3600.0 / localThermalConductitivity;
             localPrandtlNumber = myPrandtlNumber;
             return localPrandtlNumber;
         }
