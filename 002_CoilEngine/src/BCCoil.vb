@@ -1642,6 +1642,10 @@ NewBank:
         End Set
     End Property
 
+    ' Casing and model number as NortaTec shows them; they do not enter the rating.
+    Public Property Casing As String
+    Public Property ModelNumber As String
+
     Public WriteOnly Property Manufacturer() As String
         Set(ByVal Value As String)
             strManufacturer = UCase(Value)

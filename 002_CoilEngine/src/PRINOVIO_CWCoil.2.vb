@@ -5,13 +5,6 @@ Partial Public Class PRINOVIO_CWCoil
 	' Declare variables to hold the various class instances
 
 
-	''' <summary>
-	''' 32 F switches between the two saturation correlations and the two dew point fits.
-	''' </summary>
-	Private Const AriMinFinSurfaceTemp As Single = 32
-
-	Private Const SaturationPressure_C4 As Double = 0.000000192023769
-	Private Const SaturationPressure_C5 As Double = 0.000000000355758316
 
 	''' <summary>
 	''' This is piecewise in Reynolds number: a power law below 2100, a quartic up to 30000, and a

@@ -13,11 +13,6 @@ Partial Public Class PRINOVIO_CWCoil
 
     'Used just in the selection
 
-    ''' <summary>
-    ''' Both limits are in °F.
-    ''' </summary>
-    Private Const AriMinFinSurfaceTemp As Single = 32
-    Private Const AriFrostFinSurfaceTemp As Single = 35
 
     ''' <summary>
     ''' Checks duty inputs, asks the external library for rows and FPI, then rates the coil.

@@ -6,10 +6,6 @@ Partial Public Class PRINOVIO_DXCoilBuzz
 
     'Coil Output
 
-    ''' <summary>
-    ''' Degrees Fahrenheit, matching the "°F" in the error text.
-    ''' </summary>
-    Private Const AriMinFinSurfaceTemp As Single = 32
 
 
     '    CheckFinSurfaceTemp()

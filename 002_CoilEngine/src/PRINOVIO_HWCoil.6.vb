@@ -9,10 +9,6 @@ Imports System.Math
 Partial Public Class PRINOVIO_HWCoil
 #Region "Variables..."
 
-    ''' <summary>
-    ''' Lower limit for tube wall surface temperature in °F, used by Test #1.
-    ''' </summary>
-    Private Const AriMinTubeWallSurfaceTemp As Single = 32.0F
 #End Region
 
 #Region "ARI Error Checking..."
