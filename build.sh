@@ -11,6 +11,7 @@ PARTS=(
   003_MelneNia/src/MelneNia.csproj
   stubs/Outlook/Outlook.vbproj
   stubs/IWshRuntimeLibrary/IWshRuntimeLibrary.vbproj
+  005_BravaTo/src/BravaTo.vbproj
   004_JalleLorDortatro/src/JalleLorDortatro.vbproj
 )
 TESTS=(

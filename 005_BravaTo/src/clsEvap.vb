@@ -280,12 +280,12 @@ Partial Public Class clsEvap
         mblnUseNIST = True
 
         mdblEDB = 0#
-        mstrFIN_TYPE = FinTubeCalcs.eFINTUBE_FINType.ePrimarySurface
+        mstrFIN_TYPE = "S"
         mdblFinHeight = 0#
         mdblFinLength = 0#
 
         mdblHdrLOverride = 0#
-        mstrFinMatl = FinTubeCalcs.eFINTUBE_FINMaterial.eAluminum
+        mstrFinMatl = "AL"
         mdblFinThickness = 0#
 
         mlngFPI = 0
@@ -327,7 +327,7 @@ Partial Public Class clsEvap
         mlngTubes = 0
         mlngDropT = 0
 
-        mstrTubeMatl = FinTubeCalcs.eFINTUBE_TubeMaterial.eCopper
+        mstrTubeMatl = "CU"
         mdblTubeThickness = 0#
         mstrTubeSurface = "S"
 
@@ -459,9 +459,9 @@ Partial Public Class clsEvap
             ' Recomputed from Trss on every read, so a coil type restored through Parameters is
             ' replaced here.
             If mdblTrss > 28.0 Then
-                mlngCoilType = FinTubeCalcs.eFinTube_CoilType.eCTT_Selection
+                mlngCoilType = Globals_Calcs.COIL_DX_AC
             Else
-                mlngCoilType = FinTubeCalcs.eFinTube_CoilType.eCTT_Evaporator
+                mlngCoilType = Globals_Calcs.COIL_DX_REF
             End If
             Return mlngCoilType
         End Get
@@ -1051,9 +1051,9 @@ Partial Public Class clsEvap
             ' Exactly 28 °F still counts as an evaporator. Conductivities already set keep the
             ' coil type in force when they were computed; changing Trss does not recompute them.
             If mdblTrss > 28# Then    'Suction temp at or color than 28F can result in coil frosting )
-                mlngCoilType = FinTubeCalcs.eFinTube_CoilType.eCTT_Selection    '32
+                mlngCoilType = Globals_Calcs.COIL_DX_AC    '32
             Else
-                mlngCoilType = FinTubeCalcs.eFinTube_CoilType.eCTT_Evaporator    '16
+                mlngCoilType = Globals_Calcs.COIL_DX_REF    '16
             End If
         End Set
     End Property
@@ -2698,7 +2698,7 @@ ErrHandler:
                 Case "S"
                     ' Selection runs only for suction temperatures above 28 °F. mlngCoilType was
                     ' already refreshed by the CoilType read above.
-                    If mlngCoilType = FinTubeCalcs.eFinTube_CoilType.eCTT_Selection Then
+                    If mlngCoilType = Globals_Calcs.COIL_DX_AC Then
                         intErr = DoSelection()
                     Else
                         i1 = 26    'Not averagecoil or Selection
@@ -2794,7 +2794,7 @@ RateError:
         strAHRIStdType = "A/C"
         ' At 28 °F suction and below the coil type is the evaporator, and messages name
         ' Refrigeration applications; above that they name A/C.
-        If CoilType = FinTubeCalcs.eFinTube_CoilType.eCTT_Evaporator Then
+        If CoilType = Globals_Calcs.COIL_DX_REF Then
             strAHRIStdType = "Refrigeration"
         End If
         '=========================================================================

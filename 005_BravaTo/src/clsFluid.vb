@@ -1,6 +1,5 @@
 Imports System.Runtime.InteropServices
 
-<ClassInterface(ClassInterfaceType.None)> _
 <ComClass()> _
 Partial Public Class clsFluid
 
