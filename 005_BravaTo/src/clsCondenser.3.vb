@@ -101,11 +101,11 @@ Partial Public Class clsCondenser
          Dim i As Integer
          Dim max As Integer
 
-         max = mcolValidScCircuits.Count - 1
+         max = mcolValidScCircuits.Count
 
          alist.Clear()
 
-         For i = 0 To max
+         For i = 1 To max
             AddToList(mcolValidScCircuits(i), alist, True)
          Next
 
