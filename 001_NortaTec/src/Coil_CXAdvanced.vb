@@ -44,8 +44,8 @@ Module Coil_CXAdvanced
         ' Copy down the company specific database files
         For Each sFileName As String In {"FinTube.dat", "HtApd.dat", "Limits.dat", "QuickRef.dat"}
             ' For base folder B and company C, B\C\FinTube.dat is copied over B\FinTube.dat.
-            sCompFile = String.Format("{0}\{1}\{2}", sBasePath, sCompanyName, sFileName)
-            sCurFile = String.Format("{0}\{1}", sBasePath, sFileName)
+            sCompFile = IO.Path.Combine(sBasePath, sCompanyName, sFileName)
+            sCurFile = IO.Path.Combine(sBasePath, sFileName)
 
             ' A file missing from the company folder is skipped, and the base folder keeps its
             ' existing copy. Files that are present overwrite the base copy.

@@ -378,7 +378,7 @@ Partial Friend Class MainFrm
 			xmlSettings = New XMLSetting
 			' Settings live under the user's AppData folder, in company plus the default settings
 			' directory.
-			xmlSettings.settingPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & company & xmlSettings.defaultSettingsDirectory
+			xmlSettings.settingPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & Path.DirectorySeparatorChar & company & xmlSettings.defaultSettingsDirectory
 			' Load returning False is treated the same as an exception.
 			If Not xmlSettings.Load("") Then Throw New Exception
 		Catch ex As Exception

@@ -15,7 +15,7 @@ Public Class XMLSetting
     End Property
 
     'In case one wants to just instantiate the setting object without setting a specifi path and just use the default
-    Public ReadOnly defaultSettingsDirectory As String = "\CoilSelection\Data\"
+    Public ReadOnly defaultSettingsDirectory As String = "\CoilSelection\Data\".Replace("\"c, Path.DirectorySeparatorChar)
     Private Const SettingsFileName As String = "Settings.xml"
 
     Private _item As Dictionary(Of String, String)
