@@ -12,10 +12,12 @@ PARTS=(
   stubs/Outlook/Outlook.vbproj
   stubs/IWshRuntimeLibrary/IWshRuntimeLibrary.vbproj
   005_BravaTo/src/BravaTo.vbproj
+  002_CoilEngine/src/CoilEngine.vbproj
   004_JalleLorDortatro/src/JalleLorDortatro.vbproj
 )
 TESTS=(
   tests/MelneNia.Tests/MelneNia.Tests.csproj
+  tests/CoilEngine.Tests/CoilEngine.Tests.vbproj
 )
 
 for p in "${PARTS[@]}" "${TESTS[@]}"; do
