@@ -213,17 +213,20 @@ Partial Public Class clsCondenser
 
 
 		'check fluid velocities and temperatures if HG or LL given
+		If mcolOutConnLLFPM(outputIndex).Contains("0") Then
 		If mcolOutConnLLFPM(outputIndex)("0") > 400.0 Then
 			AddError(iErrNum, "Liquid Line Connection Warning - Tube Velocity ({0} fpm [{1} mps]) exceeds recommended limit of {2} fpm [{3} mps].", RFormat(Val(mcolOutConnLLFPM(outputIndex)("0")), 1, 0), Str(FPMtoMPS(mcolOutConnLLFPM(outputIndex)("0"), 2)), Str(400.0), Str(FPMtoMPS(400.0, 2)), "", "")
 		End If
 		' The connection velocity and temperature-loss checks only add messages and never clear
 		' bWarnStatus. Each reads key "0" from the collection at outputIndex, so outputIndex must
-		' be between 1 and 10 and that key must exist, or the Collection lookup throws.
+		' be between 1 and 10. Mode D sizes only the hot gas line, and its empty liquid and drain
+		' line lists skip these three checks.
 		If mcolOutConnLLDelT(outputIndex)("0") > 2.0 Then
 			AddError(iErrNum, "Liquid Line Connection Warning - Temperature loss ({0} °F [ {1} °C]) exceeds recommended limit of {2} °F [ {3} °C]).", RFormat(Val(mcolOutConnLLDelT(outputIndex)("0")), 1, 2), Str(dFtodC(mcolOutConnLLDelT(outputIndex)("0"), 4)), RFormat(2.0, 1, 2), Str(dFtodC(2.0, 4)), "", "")
 		End If
 		If mcolOutConnDLFPM(outputIndex)("0") > 150.0 Then
 			AddError(iErrNum, "Drain Line Connection Warning - Tube Velocity ({0} fpm [{1} mps]) exceeds recommended limit of {2} fpm [{3} mps].", RFormat(Val(mcolOutConnDLFPM(outputIndex)("0")), 1, 0), Str(FPMtoMPS(mcolOutConnDLFPM(outputIndex)("0"), 2)), Str(150.0), Str(FPMtoMPS(150.0, 2)), "", "")
+		End If
 		End If
 
 
