@@ -18,6 +18,7 @@ PARTS=(
 TESTS=(
   tests/MelneNia.Tests/MelneNia.Tests.csproj
   tests/CoilEngine.Tests/CoilEngine.Tests.vbproj
+  tests/JalleLorDortatro.Tests/JalleLorDortatro.Tests.vbproj
 )
 
 for p in "${PARTS[@]}" "${TESTS[@]}"; do

@@ -7,5 +7,7 @@ if command -v cupsd >/dev/null 2>&1; then
   lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null \
     || lpadmin -p PDF -E -v cups-pdf:/ -m everywhere 2>/dev/null || true
   lpadmin -d PDF 2>/dev/null || true
+  # cups-pdf writes each job as ${HOME}/PDF/<title>-job_<n>.pdf of the submitting user (the report tests read it there).
+  [ -f /etc/cups/cups-pdf.conf ] && sed -i 's|^#\?Out .*|Out ${HOME}/PDF|' /etc/cups/cups-pdf.conf
 fi
 exit 0

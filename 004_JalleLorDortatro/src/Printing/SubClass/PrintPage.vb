@@ -586,7 +586,17 @@ Public Class PrintPage
                 End If
                 ' The background is filled inside the same transform, so it turns with the text.
                 e.Graphics.FillRectangle(New SolidBrush(Field.BackColor), DisplayArea)
-                e.Graphics.DrawString(Field.GetFinalText, Field.Font, New SolidBrush(Field.ForeColor), DisplayArea, Field.StringFormat)
+                ' With a TextScale the text area is scaled to where libgdiplus puts text, and the
+                ' clip is set in the page unit instead of by DrawString.
+                Dim S As Single = PrinterProperties.TextScale
+                Dim Format As StringFormat = Field.StringFormat
+                If S <> 1 Then
+                    Format = CType(Field.StringFormat.Clone(), StringFormat)
+                    Format.FormatFlags = Format.FormatFlags Or StringFormatFlags.NoClip
+                    e.Graphics.SetClip(DisplayArea)
+                End If
+                e.Graphics.DrawString(Field.GetFinalText, Field.Font, New SolidBrush(Field.ForeColor), New RectangleF(DisplayArea.X * S, DisplayArea.Y * S, DisplayArea.Width * S, DisplayArea.Height * S), Format)
+                If S <> 1 Then e.Graphics.ResetClip()
 
                 ' The undo appends the inverse steps in reverse order, which restores the
                 ' transform in place before this field; it must mirror the setup exactly or every

@@ -1,0 +1,120 @@
+Imports System.Diagnostics
+Imports System.Threading
+Imports JalleLor.Dortatro.Printing
+
+''' <summary>The report jobs: load, save, print to the CUPS "PDF" queue, preview.</summary>
+Public Class ReportTests
+
+    <Fact>
+    Public Sub LoadsScriptSavesXmlAndLoadsItBack()
+        Dim rpt = ReportSample.Load(ReportSample.MainScript)
+        Assert.Equal("1.0", rpt.Version)
+        Dim grp = rpt.PageBody.Groups.Single()
+        Assert.Equal({20, 20}, grp.Details.Select(Function(d) CInt(d.Size)).ToArray())
+        Assert.Equal("Data!Qty<10", grp.Details(1).Condition)
+        ' Absolute script Y is rebased to the band or group part holding the field; old tokens are upgraded.
+        Assert.Equal("Kind {Data!Kind.#}", grp.Header.Fields.Single().Text)
+        Assert.Equal(0, grp.Details(1).Fields(0).Y)
+        Assert.Equal(5, rpt.PageFooter.Fields.Single().Y)
+        Assert.Equal("Page {#PAGE!} of {#PAGECOUNT!}", rpt.PageFooter.Fields.Single().Text)
+        Assert.Equal("Closing remark", rpt.ReportFooter.Fields.Single().Text)
+
+        Dim p = Path.Combine(Path.GetTempPath(), "jalle_saved.rpt")
+        rpt.Save(p)
+        Dim xml = File.ReadAllText(p)
+        Assert.Contains(" Version=""2.0""", xml)
+        Dim back As New Report(p)
+        File.Delete(p)
+        Assert.Equal("2.0", back.Version)
+        Assert.Equal(700.0F, back.PageBody.Size)
+        Assert.Equal("Data!Qty<10", back.PageBody.Groups(0).Details(1).Condition)
+        Assert.Equal("{Data!Name.#} x {Data!Qty.#}", back.PageBody.Groups(0).Details(0).Fields(0).Text)
+        Assert.Equal(Drawing.FontStyle.Bold, back.ReportHeader.Fields(0).Font.Style)
+        Assert.Equal([Enum].FieldType.HLine, back.PageBody.Groups(0).Footer.Fields(0).Type)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsGroupsDetailsFootersAndSubReportToPdf()
+        Dim ds = ReportSample.Data()
+        Dim rpt = ReportSample.Load(ReportSample.MainScript)
+        rpt.DataSet = ds
+        rpt.Printer = "PDF"
+        Assert.Equal("PDF", rpt.Printer)
+        Dim subReport = ReportSample.Load(ReportSample.Script(
+            {"REPORT", "VERSION~1.0"},
+            {"PAGE", "TOPMARGIN~50", "BOTTOMMARGIN~50", "HEADER~30", "BODY~800", "FOOTER~30"},
+            {"GROUP", "TOP~80", "DETAIL~25", "TABLE~Header", "FIELD~Title"},
+            {"STRING", "TEXT~Notes on {Header!Title.#}", "LEFT~50", "TOP~80", "WIDTH~500", "HEIGHT~25"}))
+        subReport.DataSet = ds
+        rpt.AddSubReport(subReport, True, False, False)
+
+        Dim text = PrintToPdf(rpt)
+
+        Assert.Contains("Stock of Depot North", text)
+        Assert.Contains("Inventory list", text)
+        Assert.Contains("Kind Bolt", text)
+        Assert.Contains("Kind Nut", text)
+        Assert.Contains("Hex bolt x 4", text)
+        Assert.Contains("Carriage bolt x 12", text)
+        Assert.Contains("Wing nut x 30", text)
+        Assert.Contains("large lot Carriage bolt", text)
+        Assert.DoesNotContain("large lot Hex bolt", text)
+        Assert.Contains("Page 1 of 2", text)
+        Assert.Contains("Closing remark", text)
+        Assert.Contains("Notes on Stock of Depot North", text)
+        Assert.Equal(2, text.Split(ChrW(12)).Count(Function(s) s.Trim() <> ""))
+    End Sub
+
+    <Fact>
+    Public Sub PrintPreviewBuildsItsPages()
+        Dim rpt = ReportSample.Load(ReportSample.MainScript)
+        rpt.DataSet = ReportSample.Data()
+        rpt.Printer = "PDF"
+        Dim dialog = rpt.PrintPreview()
+        Assert.NotNull(dialog)
+        dialog.WindowState = Windows.Forms.FormWindowState.Normal
+        dialog.Show()
+        Try
+            Dim until = Date.Now.AddSeconds(20)
+            While rpt.PrinterProperties.PageNumber = 0 AndAlso Date.Now < until
+                Windows.Forms.Application.DoEvents()
+                Thread.Sleep(50)
+            End While
+            Assert.Equal(1, rpt.PrintPages.Count)
+            Assert.Equal(1, rpt.PrinterProperties.PageNumber)
+            Assert.Equal(2, rpt.PrintPages(0).PageBody.Groups.Count)
+        Finally
+            dialog.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Prints and returns the text of the PDF that cups-pdf writes (Out ${HOME}/PDF, set by
+    ''' tests/setup.sh); pages are separated by form feeds.
+    ''' </summary>
+    Private Function PrintToPdf(rpt As Report) As String
+        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim before As New HashSet(Of String)(If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf"), {}))
+        rpt.Print()
+        Dim until = Date.Now.AddSeconds(60)
+        Dim pdf As String = Nothing
+        While pdf Is Nothing AndAlso Date.Now < until
+            Thread.Sleep(500)
+            If Directory.Exists(dir) Then pdf = Directory.GetFiles(dir, "*.pdf").FirstOrDefault(Function(f) Not before.Contains(f))
+        End While
+        Assert.True(pdf IsNot Nothing, "no PDF appeared in " & dir)
+        Dim text As String = ""
+        For i = 1 To 20
+            Thread.Sleep(500)
+            Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+            Using p = Process.Start(psi)
+                text = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If p.ExitCode = 0 AndAlso text.Trim() <> "" Then Exit For
+            End Using
+        Next
+        If Environment.GetEnvironmentVariable("KEEP_PDF") Is Nothing Then File.Delete(pdf)
+        Return text
+    End Function
+
+End Class
