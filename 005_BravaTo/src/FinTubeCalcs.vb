@@ -434,10 +434,10 @@ Module FinTubeCalcs
 			ReadFinSurfaces = 0
 			datafile = FreeFile
 			If thePath = "" Then
-				theDatafile = GetThePath & "\"
+				theDatafile = GetThePath & IO.Path.DirectorySeparatorChar
 			Else
 				theDatafile = Trim(thePath)
-				If Right(theDatafile, 1) <> "\" Then theDatafile = theDatafile & "\"
+				If Right(theDatafile, 1) <> IO.Path.DirectorySeparatorChar Then theDatafile = theDatafile & IO.Path.DirectorySeparatorChar
 			End If
 			' The cached count is returned only when data are loaded and the folder matches.
 			' ReadLimits also overwrites gDataPathName.
@@ -520,10 +520,10 @@ Module FinTubeCalcs
 			'*******************************************************************************************
 			datafile = FreeFile
 			If thePath = "" Then
-				theDatafile = GetThePath & "\"
+				theDatafile = GetThePath & IO.Path.DirectorySeparatorChar
 			Else
 				theDatafile = Trim(thePath)
-				If Right(theDatafile, 1) <> "\" Then theDatafile = theDatafile & "\"
+				If Right(theDatafile, 1) <> IO.Path.DirectorySeparatorChar Then theDatafile = theDatafile & IO.Path.DirectorySeparatorChar
 			End If
 			
 			ReadFinTubeHeaders = 0
@@ -587,10 +587,10 @@ Module FinTubeCalcs
 
             datafile = FreeFile
             If thePath = "" Then
-                theDatafile = GetThePath & "\"
+                theDatafile = GetThePath & IO.Path.DirectorySeparatorChar
             Else
                 theDatafile = Trim(thePath)
-                If Right(theDatafile, 1) <> "\" Then theDatafile = theDatafile & "\"
+                If Right(theDatafile, 1) <> IO.Path.DirectorySeparatorChar Then theDatafile = theDatafile & IO.Path.DirectorySeparatorChar
             End If
             gDataPathName = theDatafile
             If Dir(theDatafile & LIMITS_FILENAME) <> "" Then '* Read in the data file
