@@ -287,12 +287,13 @@ Module Condenser
                     Trq10 = Tout
                 End If
 
-                '--- tube-side pressure drops
-                DelPrDS = GlobalSubs.CalcTubesideFluidFrictionFactor(ReDs) * FinTubeCalcs.dblTubeMultiplier(bRifledTube, PD_FACTOR, REGION_DS, Dit) /
-                          (Dit / 12.0) * RhoDs * (0.05092962480782024 / (RhoDs * Dit ^ 2) * WrCirc) ^ 2 / 9264.960000000001 * fDs / FracCirc * LenCirc
+                '--- tube-side pressure drops, each taken halfway from its last value so that a large
+                ' drop, which lowers the condensing temperature and so the flow, settles
+                DelPrDS = DelPrDS / 2.0 + GlobalSubs.CalcTubesideFluidFrictionFactor(ReDs) * FinTubeCalcs.dblTubeMultiplier(bRifledTube, PD_FACTOR, REGION_DS, Dit) /
+                          (Dit / 12.0) * RhoDs * (0.05092962480782024 / (RhoDs * Dit ^ 2) * WrCirc) ^ 2 / 9264.960000000001 * fDs / FracCirc * LenCirc / 2.0
                 ' Two-phase: the all-liquid drop times the Martinelli-Nelson multiplier, averaged
                 ' over eleven qualities from 1 down to QualEnd as in Evaporator.RateEvap.
-                DelPrTP = 0.0
+                DelPrTP = DelPrTP / 2.0
                 If fCd > 0 Then
                     fTP = GlobalSubs.CalcTubesideFluidFrictionFactor(ReLo) * FinTubeCalcs.dblTubeMultiplier(bRifledTube, PD_FACTOR, REGION_COND, Dit)
                     VelLiq = WrCirc / (3600.0 * RhoL * 0.7853975 * Dit ^ 2 / 144.0)
@@ -313,11 +314,11 @@ Module Condenser
                         PhiWt = 0.1
                         If nStep = 9 Then PhiWt = 0.05
                     Next
-                    DelPrTP = PhiSum * dPLiq * fCd / FracCirc * LenCirc
+                    DelPrTP = DelPrTP + PhiSum * dPLiq * fCd / FracCirc * LenCirc / 2.0
                 End If
-                DelPrFl = LiquidDelP(G, Dit, MuL, RhoL, bRifledTube) * fFlood / FracCirc * LenCirc
-                DelPrsc = 0.0
-                If ScCirc > 0 Then DelPrsc = LiquidDelP(Gsc, Dit, MuL, RhoL, bRifledTube) * LenSc
+                DelPrFl = DelPrFl / 2.0 + LiquidDelP(G, Dit, MuL, RhoL, bRifledTube) * fFlood / FracCirc * LenCirc / 2.0
+                DelPrsc = DelPrsc / 2.0
+                If ScCirc > 0 Then DelPrsc = DelPrsc + LiquidDelP(Gsc, Dit, MuL, RhoL, bRifledTube) * LenSc / 2.0
 
                 If nIter > 1 And Math.Abs(Wr - WPrev) <= 0.0001 * Wr And
                    Math.Abs(DelPrDS + DelPrTP + DelPrFl + DelPrsc - DelPrPrev) <= 0.001 Then
