@@ -602,6 +602,131 @@ Partial Public Class PRINOVIO_HWCoil
 
     End Sub
 
+    ''' <summary>
+    ''' Rates the coil through BravaTo.clsFluid, loaded from BravaTo.dll at run time as in
+    ''' CalculatePRINOVIOWaterCoilSelection: once to list the valid circuit counts, then once per
+    ''' count. Each count that runs without error fills one row of sngSerp, from row 0: circuit
+    ''' ratio, tubes per circuit, circuits, GPM per bank, fluid velocity, tube-side PD, dropped
+    ''' tubes. The Out* fields come from the circuit Rating presents (the desired circuit ratio,
+    ''' else the first at or above the minimum velocity, else the last). Any exception is logged and
+    ''' leaves validCircuitCount 0 and bolConfigurationError True.
+    ''' </summary>
+    Private Sub CalculatePRINOVIOWaterCoilRating(Optional prinovioDataPath As String = "", Optional isDataPathRelative As Boolean = False, Optional doExcludeRefprop As Boolean = False)
+        Try
+            Dim bravaToDllPath As String
+            Dim hdpsychtechDllPath As String
+            Dim refpropDllPath As String
+
+            If isDataPathRelative Then
+                bravaToDllPath = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BravaTo.dll")
+                hdpsychtechDllPath = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MelneNia.dll")
+                refpropDllPath = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "refprop.dll")
+            Else
+                bravaToDllPath = System.IO.Path.Combine(prinovioDataPath, "BravaTo.dll")
+                hdpsychtechDllPath = System.IO.Path.Combine(prinovioDataPath, "MelneNia.dll")
+                refpropDllPath = System.IO.Path.Combine(prinovioDataPath, "refprop.dll")
+            End If
+
+            If Not IO.File.Exists(bravaToDllPath) Then Throw New Exception("Could Not locate BravaTo.dll at location " & bravaToDllPath)
+            WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - Path to BravaTo.dll = [" & bravaToDllPath & "].", False)
+            If Not IO.File.Exists(hdpsychtechDllPath) Then Throw New Exception("Could Not locate MelneNia.dll at location " & hdpsychtechDllPath)
+            WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - Path to MelneNia.dll = [" & hdpsychtechDllPath & "].", False)
+            If Not IO.File.Exists(refpropDllPath) Then
+                WriteToDebugLog("Warning: Could Not locate refprop.dll at location " & refpropDllPath, False)
+            Else
+                WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - Path to refprop.dll = [" & refpropDllPath & "].", False)
+            End If
+
+            Dim AssemblyInstance As Reflection.Assembly = System.Reflection.Assembly.LoadFile(bravaToDllPath)
+            Dim FluidInstance As Object = Activator.CreateInstance(AssemblyInstance.GetType("BravaTo.clsFluid"))
+
+            intGoodCircuits = 0
+            ReDim sngSerp(20, 7)
+            If Not bolProgramLimits Then FluidInstance.ClearLimits()
+
+            ' The first run only lists the valid circuit counts.
+            SetupPRINOVIO(FluidInstance, True, prinovioDataPath, isDataPathRelative, doExcludeRefprop)
+            FluidInstance.Execute()
+            validCircuitCount = FluidInstance.ValidCircuits_Count()
+            WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - Valid circuit count = " & validCircuitCount & ".", True)
+            WriteToDebugLog(FluidInstance.Parameters, True)
+
+            Dim circuitList As New List(Of Integer)
+            For Each circuit As Integer In FluidInstance.ValidCircuits
+                circuitList.Add(circuit)
+            Next
+
+            For Each circuit As Integer In circuitList
+                If intGoodCircuits > 20 Then Exit For
+                SetupPRINOVIO(FluidInstance, True, prinovioDataPath, isDataPathRelative, doExcludeRefprop)
+                FluidInstance.Circuits = circuit
+                Dim returnInt As Integer = FluidInstance.Execute()
+                WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() [" & circuit & "] - Execute results = " & returnInt & ".", False)
+                If returnInt = 0 Then
+                    Dim tubesPerCircuit As Double = FluidInstance.OutTubesCirc
+                    sngSerp(intGoodCircuits, 1) = CSng(Math.Round(FluidInstance.Rows / tubesPerCircuit, 4, MidpointRounding.AwayFromZero))
+                    sngSerp(intGoodCircuits, 2) = CSng(tubesPerCircuit)
+                    sngSerp(intGoodCircuits, 3) = circuit
+                    sngSerp(intGoodCircuits, 4) = CSng(FluidInstance.OutGPM)
+                    sngSerp(intGoodCircuits, 5) = CSng(FluidInstance.OutFluidVel)
+                    sngSerp(intGoodCircuits, 6) = CSng(FluidInstance.OutFluidPD)
+                    sngSerp(intGoodCircuits, 7) = CSng(FluidInstance.OutDroppedTubes)
+                    intGoodCircuits += 1
+                End If
+            Next
+
+            ' The row Rating presents, found by Rating's own rules.
+            Dim chosenRow As Integer = -1
+            For Y As Integer = 0 To intGoodCircuits - 1
+                If sngDesiredCircuitRatio > 0 AndAlso sngSerp(Y, 1) = sngDesiredCircuitRatio Then chosenRow = Y : Exit For
+            Next
+            If chosenRow < 0 Then
+                For Y As Integer = 0 To intGoodCircuits - 1
+                    If sngSerp(Y, 5) >= cstMinFldVel Then chosenRow = Y : Exit For
+                Next
+            End If
+            If chosenRow < 0 Then chosenRow = intGoodCircuits - 1
+
+            If chosenRow >= 0 Then
+                SetupPRINOVIO(FluidInstance, True, prinovioDataPath, isDataPathRelative, doExcludeRefprop)
+                FluidInstance.Circuits = CInt(sngSerp(chosenRow, 3))
+                FluidInstance.Execute()
+                intOutRows = FluidInstance.OutRows
+                intOutFPI = FluidInstance.OutFPI
+                dblOutSCFM = FluidInstance.OutSCFM
+                dblOutACFM = FluidInstance.OutACFM
+                dblOutQT = FluidInstance.OutQcoil
+                dblOutQS = FluidInstance.OutQSCoil
+                dblOutLDB = FluidInstance.OutLDB
+                dblOutLWB = FluidInstance.OutLWB
+                dblOutGPM = FluidInstance.OutGPM
+                dblOutLWT = FluidInstance.OutLFT
+                dblOutFluidVelocity = FluidInstance.OutFluidVel
+                dblOutFluidPD = FluidInstance.OutFluidPD
+                dblOutAPD = FluidInstance.OutAPD
+                If FluidInstance.CFMT = "A" Then
+                    dblOutFaceVelocity = FluidInstance.FVOperating
+                Else
+                    dblOutFaceVelocity = FluidInstance.FVStd
+                End If
+                strOutTubeSpacing = String.Format("{0}""", FluidInstance.Sf) & " x " & String.Format("{0}""", Math.Round(CDbl(FluidInstance.Sr), 3, MidpointRounding.AwayFromZero))
+                strOutSupplyConn = ConvertConnectionSizeAndQtyToOutput(FluidInstance.OutConnNumber, FluidInstance.OutConnSize)
+                strOutReturnConn = strOutSupplyConn
+                isAHRI410Certified = FluidInstance.IsAHRI410Certified
+                isAHRICertified = FluidInstance.IsAHRICertified
+                tubeWallSurfaceTemp = CSng(FluidInstance.OutTwallfreeze)
+            End If
+        Catch ex As Exception
+            validCircuitCount = 0
+            bolConfigurationError = True
+            WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - EXCEPTION - " & ex.Message, True)
+            WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - SOURCE - " & ex.Source, True)
+            WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - STACK TRACE - " & ex.StackTrace, True)
+            If ex.InnerException IsNot Nothing Then WriteToDebugLog("CalculatePRINOVIOWaterCoilRating() - INNER EXCEPTION - " & ex.InnerException.Message, True)
+            CloseDebugLog(True)
+        End Try
+    End Sub
+
     Private Sub CoilAcceptanceTest()
 
         Dim sngMaxPD As Single
