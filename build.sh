@@ -18,6 +18,7 @@ PARTS=(
 )
 TESTS=(
   tests/MelneNia.Tests/MelneNia.Tests.csproj
+  tests/BravaTo.Tests/BravaTo.Tests.vbproj
   tests/CoilEngine.Tests/CoilEngine.Tests.vbproj
   tests/JalleLorDortatro.Tests/JalleLorDortatro.Tests.vbproj
 )
