@@ -178,7 +178,7 @@ Imports System.Reflection
                         AssemblyName = System.Reflection.Assembly.GetCallingAssembly.ManifestModule.Name.Replace(".exe", "").Replace(".dll", "").Replace(".", "")
                     End If
                 End If
-                DefaultSettingsFileLocation = System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData) + "\Dortatro\" + AssemblyName + "\Settings.xml"
+                DefaultSettingsFileLocation = Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "Dortatro", AssemblyName, "Settings.xml")
 
             End If
             ' A failed Open leaves mInstance Nothing, so every later access retries the load and

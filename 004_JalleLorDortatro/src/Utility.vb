@@ -19,7 +19,7 @@ Public Class Utility
 
     Shared ReadOnly Property AppPath() As String
         Get
-            Return System.IO.Path.GetDirectoryName([Assembly].GetExecutingAssembly().Location) & "\"
+            Return System.IO.Path.GetDirectoryName([Assembly].GetExecutingAssembly().Location) & System.IO.Path.DirectorySeparatorChar
         End Get
     End Property
 
@@ -27,7 +27,9 @@ Public Class Utility
         Get
             Dim Dir As String = Environment.GetEnvironmentVariable("SystemRoot")
             If Dir = Nothing Then Dir = Environment.GetEnvironmentVariable("windir")
-            If Not Dir.EndsWith("\") Then Dir += "\"
+            ' Without Windows, /etc holds the system-wide settings files.
+            If Dir = Nothing Then Dir = "/etc"
+            If Not Dir.EndsWith(System.IO.Path.DirectorySeparatorChar) Then Dir += System.IO.Path.DirectorySeparatorChar
             Return Dir
         End Get
     End Property
@@ -217,9 +219,9 @@ Public Class Utility
                             Case "+", "-", "^"
                                 Value = Stack(Stack.Count) & " "
                                 Stack.Remove(Stack.Count)
-                                Stack.Add(Token)
+                                Value &= PushPopRPN(Stack, Token)
                             Case ")"
-                                Value = Stack(Stack.Count) & " "
+                                Value &= Stack(Stack.Count) & " "
                                 Stack.Remove(Stack.Count)
                             Case Else
                                 Stack.Add(Token)
@@ -233,9 +235,9 @@ Public Class Utility
                             Case "+", "-", "*", "/", "\", "^"
                                 Value = Stack(Stack.Count) & " "
                                 Stack.Remove(Stack.Count)
-                                Stack.Add(Token)
+                                Value &= PushPopRPN(Stack, Token)
                             Case ")"
-                                Value = Stack(Stack.Count) & " "
+                                Value &= Stack(Stack.Count) & " "
                                 Stack.Remove(Stack.Count)
                             Case Else
                                 Stack.Add(Token)
@@ -246,9 +248,9 @@ Public Class Utility
                             Case "+", "-", "*", "/", "\", "^"
                                 Value = Stack(Stack.Count) & " "
                                 Stack.Remove(Stack.Count)
-                                Stack.Add(Token)
+                                Value &= PushPopRPN(Stack, Token)
                             Case ")"
-                                Value = Stack(Stack.Count) & " "
+                                Value &= Stack(Stack.Count) & " "
                                 Stack.Remove(Stack.Count)
                             Case Else
                                 Stack.Add(Token)

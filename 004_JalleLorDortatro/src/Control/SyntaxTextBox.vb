@@ -14,9 +14,7 @@ Public Class SyntaxTextBox
     Private Const EM_GETSCROLLPOS As Integer = (WM_USER + 221)
     Private Const EM_SETSCROLLPOS As Integer = (WM_USER + 222)
     Private Const EM_LINESCROLL As Integer = &HB6
-    Declare Auto Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
-    'Gets the scroll pos
-    Declare Function SendMessage Lib "user32.dll" Alias "SendMessageW" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByRef lParam As Point) As Integer
+    ' SendMessage comes from the User32 stand-in (stubs/User32).
 #End Region
 
 #Region " Public Properties "

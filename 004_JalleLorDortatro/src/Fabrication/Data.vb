@@ -25,7 +25,7 @@ Namespace Fabrication
                 Return mUnitINIFile
             End Get
         End Property
-        Private Shared mPathINIFile As Dortatro.IO.INIFile = New Dortatro.IO.INIFile("C:\Windows\CyreTra.ini")
+        Private Shared mPathINIFile As Dortatro.IO.INIFile = New Dortatro.IO.INIFile(WinDir & "CyreTra.ini")
         Public Shared ReadOnly Property PathINIFile() As Dortatro.IO.INIFile
             Get
                 Return mPathINIFile

@@ -192,7 +192,7 @@ Namespace IO
                 mConnection.ConnectionString = mConnectionString
                 mConnection.Open()
 
-                For Each listQuery As String In mQuery.Split(";"c)
+                For Each listQuery As String In ConnectionString.Split(";"c)
 
                     Dim TableA As New DataTable(Tables(iCount))
                     mAdapter = New OleDbDataAdapter(listQuery, CType(mConnection, OleDbConnection))
@@ -228,7 +228,7 @@ Namespace IO
                     mConnection = New SqlConnection
                 End If
 
-                mAdapter = New SqlDataAdapter(mQuery, CType(mConnection, SqlConnection))
+                mAdapter = New SqlDataAdapter(ConnectionString, CType(mConnection, SqlConnection))
                 mBuilder = New SqlCommandBuilder(mAdapter)
                 mAdapter.MissingSchemaAction = MissingSchemaAction.AddWithKey
 

@@ -21,20 +21,7 @@ Public Class INIFile
 
 #Region " Auto Translated Functions "
 
-    Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" _
-    (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, _
-    ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-
-    Private Declare Function GetPrivateProfileSection Lib "kernel32" Alias "GetPrivateProfileSectionA" _
-    (ByVal lpAppName As String, ByVal lpReturnedString As String, ByVal nSize As Integer, _
-    ByVal lpFileName As String) As Integer
-
-
-    Private Declare Function WritePrivateProfileSection Lib "kernel32" Alias "WritePrivateProfileSectionA" (ByVal lpAppName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-
-    Private Declare Function WritePrivateProfileStringA Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpSet As String, ByVal lpFileName As String) As Short
-
-    Private Declare Function GetPrivateProfileSectionNames Lib "kernel32" Alias "GetPrivateProfileSectionNamesA" (ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+    ' The profile functions come from the Kernel32Profile stand-in (stubs/Kernel32Profile).
 
 #End Region 'String manipulation functions
 
@@ -99,10 +86,11 @@ Public Class INIFile
                 Dim sSection As String = Space(I * 2)
                 Do
                     I *= 2
+                    sSection = Space(I)
                     ' The API returns the section as key=value entries, each ending in a null
                     ' character. A missing section yields "N/A".
                     y = GetPrivateProfileSection(Name, sSection, sSection.Length, mPath)
-                Loop Until y < I
+                Loop Until y < I - 2
                 If Not Left(sSection, 1) = Chr(0) Then
                     sSection = sSection.Substring(0, y)
                 Else
@@ -128,10 +116,11 @@ Public Class INIFile
             Try
                 Do
                     I *= 2
+                    sSectionNames = Space(I)
                     ' The names come back separated by null characters. The split below drops the
-                    ' empty entries left by the terminators and the unused buffer.
+                    ' empty entry left by the last terminator.
                     y = GetPrivateProfileSectionNames(sSectionNames, I, mPath)
-                Loop Until y < I
+                Loop Until y < I - 2
             Catch ex As Threading.ThreadAbortException
                 ' On thread abort this returns Nothing, so callers that loop over the result must
                 ' allow for it.
@@ -139,7 +128,7 @@ Public Class INIFile
             Catch ex As Exception
                 Throw New Exception("INIFile Error: " & ControlChars.Lf & ex.Message)
             End Try
-            sSectionNames = sSectionNames.Substring(0, I)
+            sSectionNames = sSectionNames.Substring(0, y)
             Dim sSections() As String = sSectionNames.Split(New String() {Chr(0)}, StringSplitOptions.RemoveEmptyEntries)
             Return sSections
         End Get

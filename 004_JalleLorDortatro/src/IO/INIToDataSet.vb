@@ -38,8 +38,8 @@ Public Class INIToDataSet
                     dataSet.Tables(TableName).Columns.Add("SectionName")
                 End If
 
-                ' An empty separator array makes Split break on white space.
-                For Each sectionData As String In INIFile.Section(section).Split(New Char())
+                ' The entries are separated by null characters.
+                For Each sectionData As String In INIFile.Section(section).Split(New Char() {ControlChars.NullChar})
                     ' The match is greedy, so the key is everything before the last "=" in the
                     ' piece and the value is everything after it.
                     For Each m As Match In Regex.Matches(sectionData, "(.*)=(.*)")
@@ -62,7 +62,7 @@ Public Class INIToDataSet
                 ' Columns for keys this section lacks stay DBNull in its row.
                 Dim sectionRow As DataRow = dataSet.Tables(TableName).NewRow
                 sectionRow("SectionName") = section
-                For Each sectionData As String In INIFile.Section(section).Split(New Char())
+                For Each sectionData As String In INIFile.Section(section).Split(New Char() {ControlChars.NullChar})
                     For Each m As Match In Regex.Matches(sectionData, "(.*)=(.*)")
                         'Note - Matches matches[0] is always the full raw string.  Additional Matches are caputured with (.*) and in []
                         sectionRow(m.Groups(1).Value) = m.Groups(2).Value

@@ -580,14 +580,15 @@ Namespace IO
                             ' A pass that placed no drawings adds nothing, not even an empty
                             ' Synth.
                             If DXF.MasterList.Count > 0 Then
-                                ' The name is upper-cased, so .DXF is replaced however it was
-                                ' typed: c:\a\plan.dxf gives C:\A\PLAN.SPC next to C:\A\PLAN.DXF.
+                                ' The extension is replaced however it was typed, and the name
+                                ' keeps its case (file names are case-sensitive here):
+                                ' /a/plan.dxf gives /a/plan.SPC next to /a/plan.dxf.
                                 ' Matching on DXFFile merges every block and pass that targets the
                                 ' same file into one Synth.
-                                Dim DXFFile As String = GetText(DXFFileName, Component).ToUpper
+                                Dim DXFFile As String = GetText(DXFFileName, Component)
                                 Dim CurrentDXF As Synth = Output.SynthList.Find(Function(target As Synth) target.DXFFile.ToUpper = DXFFile.ToUpper)
                                 If CurrentDXF Is Nothing Then
-                                    CurrentDXF = New Synth(DXFFile.Replace(".DXF", ".SPC"), DXFFile)
+                                    CurrentDXF = New Synth(System.IO.Path.ChangeExtension(DXFFile, ".SPC"), DXFFile)
                                 End If
                                 Dim MasterDrawing As MasterDrawing
                                 For Each MasterDrawing In DXF.MasterList
