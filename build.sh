@@ -11,6 +11,7 @@ PARTS=(
   003_MelneNia/src/MelneNia.csproj
   stubs/Outlook/Outlook.vbproj
   stubs/IWshRuntimeLibrary/IWshRuntimeLibrary.vbproj
+  stubs/Synthesis/Synthesis.vbproj
   stubs/DAO/DAO.vbproj
   005_BravaTo/src/BravaTo.vbproj
   002_CoilEngine/src/CoilEngine.vbproj
