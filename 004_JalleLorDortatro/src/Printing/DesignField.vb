@@ -187,7 +187,8 @@ Namespace Printing
 
 		Public Overrides Property Text() As String
 			Get
-				Return mField.Text
+				' Lines, boxes and images have no text; a control's Text is never Nothing (Mono's X11 window needs it).
+				Return If(mField.Text, "")
 			End Get
 			Set(ByVal value As String)
 				mField.Text = value
