@@ -1133,7 +1133,7 @@ CheckConvergence:
                 Qcoil = Qest
                 WOutGr = Globals_Calcs.MelneNia.HDHumidityRatio_DB_E(TdbOut, EnthOut)
                 WOutLb = WOutGr / 7000
-                Dim CpAirLeave As Double = Globals_Calcs.MelneNia.HDSpecificHeat(TdbOut, WOutGr, Altitude)
+                Dim CpAirLeave As Double = GlobalSubs.calcHDSpecificHeat_DB_E(TdbOut, EnthOut, Altitude)
                 Dim CpAirMean As Double = (CpAirIn + CpAirLeave) / 2
                 ' Sensible capacity splits at the boundary: the dry part uses CpAirIn and the wet
                 ' part uses the mean of the entering and leaving cp.

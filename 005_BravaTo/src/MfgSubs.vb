@@ -77,7 +77,7 @@ Module MfgSubs
                     bIs_AHD_Coil = False
                     idx = CInt(Math.Log(4, 2)) + 1 ' 4 row AH Wet Surface coils are tested as wet coils
                 End If
-                If CInt(theCoil.FluidType) <> 0 Or CDbl(theCoil.PctGlycol) <> 0 Then bCalcGlycol = True
+                If CInt(theCoil.FluidType) > 0 Or CDbl(theCoil.PctGlycol) <> 0 Then bCalcGlycol = True
                 bIs_WetCoil = Not bIs_AHD_Coil
             End If
             Dim LMT_EDB As Double = LMT_MinEDB_AHRI_410(idx)

@@ -408,7 +408,7 @@ Partial Public Class clsEvap
         ' If any of the three files yields no records, the product is zero, and one message
         ' without a number prefix is logged.
         If gNumFinTubes * gNumFinSurfaces * gNumLimits = 0 Then
-            AddError(-1, "Failed to read Datafiles in folder:[{0}].", GetThePath())
+            AddError(-1, "Failed to read Datafiles in folder:[{0}].", mstrDataPathName)
         End If
         mstrDataVersion = FinTubeCalcs.gVersionRecord.Version
 

@@ -358,7 +358,7 @@ Partial Public Class clsFluid
 
         ' The product is 0 when any one count is 0, so this single test covers all three reads.
         If (gNumFinTubes * gNumFinSurfaces * gNumLimits) = 0 Then
-            AddError(-1, "Failed to read Datafiles in folder:[{0}].", GetThePath(), "", "", "", "", "")
+            AddError(-1, "Failed to read Datafiles in folder:[{0}].", mstrDataPathName, "", "", "", "", "")
         End If
 
         'Add valid Data
