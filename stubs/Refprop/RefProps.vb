@@ -789,7 +789,7 @@ Friend Module RefProps
         For i As Integer = 0 To f.N - 1
             Dim c As RefComponent = f.Comp(i)
             lnMu += x(i) * (c.MuA + c.MuB / t)
-            lam += x(i) * c.M / mm * System.Math.Max(0.2 * c.KlA, c.KlA + c.KlB * t)
+            lam += x(i) * c.M / mm * (c.KlA + c.KlB * t)
         Next
         mu = System.Math.Exp(lnMu)
     End Sub
