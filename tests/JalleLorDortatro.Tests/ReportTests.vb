@@ -93,7 +93,7 @@ Public Class ReportTests
     ''' tests/setup.sh); pages are separated by form feeds.
     ''' </summary>
     Private Function PrintToPdf(rpt As Report) As String
-        Dim dir = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim dir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before As New HashSet(Of String)(If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf"), {}))
         rpt.Print()
         Dim until = Date.Now.AddSeconds(60)
