@@ -19,14 +19,6 @@ Public Class EvapTests
         Return c
     End Function
 
-    Private Shared Function Errors(ByVal c As BravaTo.clsEvap) As String
-        Dim s As String = ""
-        For i As Integer = 1 To c.OutErrors_Count
-            s &= c.OutErrors(i) & vbLf
-        Next
-        Return s
-    End Function
-
     <Fact>
     Public Sub Rate_GivesCapacityAndLeavingAir()
         Dim c = NewEvap("R")
@@ -40,7 +32,7 @@ Public Class EvapTests
         Assert.InRange(QS, 0.6 * Q, Q)
         Assert.InRange(c.OutAPD(0), 0.5, 1.5)
         Assert.InRange(c.OutDelPrCoil(0), 0.2, 10)
-        Assert.True(c.IsAHRI410Certified, Errors(c))
+        Assert.True(c.IsAHRI410Certified, OutErrorsText(c))
     End Sub
 
     <Fact>
@@ -81,7 +73,7 @@ Public Class EvapTests
         c.Rows = 0 : c.FPI = 0 : c.Circuits = 0
         c.TargetCapacity = 100000
         Assert.Equal(0, c.Execute())
-        Assert.True(c.OutQcoil(1) >= 100000, Errors(c))
+        Assert.True(c.OutQcoil(1) >= 100000, OutErrorsText(c))
         Assert.True(c.OutQcoil(2) < 100000)
         Assert.InRange(c.OutRows(1), 1, 12)
         Assert.InRange(c.OutFPI(1), 4, 16)
@@ -105,7 +97,7 @@ Public Class EvapTests
         Dim c = NewEvap("R")
         c.FPI = 20
         Assert.Equal(-1, c.Execute())
-        Assert.Contains("Fins per inch (20 FPI) is outside of the range of   4 thru  16", Errors(c))
+        Assert.Contains("Fins per inch (20 FPI) is outside of the range of   4 thru  16", OutErrorsText(c))
     End Sub
 
     <Fact>
@@ -114,9 +106,9 @@ Public Class EvapTests
         IO.Directory.CreateDirectory(Folder)
         Dim c = NewEvap("R")
         c.DataFilePath = Folder
-        Assert.Contains("Failed to read Datafiles", Errors(c))
+        Assert.Contains("Failed to read Datafiles in folder:[" & Folder & "]", OutErrorsText(c))
         Assert.Equal(17007, c.Execute())
-        Assert.Contains("Cannot find the fin surface", Errors(c))
+        Assert.Contains("Cannot find the fin surface", OutErrorsText(c))
     End Sub
 
     <Fact>
@@ -125,7 +117,7 @@ Public Class EvapTests
         c.RefFileName = "R999.FLD"
         Assert.Equal(0, c.Ref)
         Assert.Equal(-1, c.Execute())
-        Assert.Contains("Illegal Refrigerant", Errors(c))
+        Assert.Contains("Illegal Refrigerant", OutErrorsText(c))
     End Sub
 
 End Class

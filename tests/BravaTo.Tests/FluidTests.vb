@@ -19,14 +19,6 @@ Public Class FluidTests
         Return c
     End Function
 
-    Private Shared Function Errors(ByVal c As BravaTo.clsFluid) As String
-        Dim s As String = ""
-        For i As Integer = 1 To c.OutErrors_Count
-            s &= c.OutErrors(i) & vbLf
-        Next
-        Return s
-    End Function
-
     <Theory>
     <InlineData(0, 0, 45.0, 1.0)>
     <InlineData(-1, 0, 45.0, 1.0)>
@@ -54,7 +46,7 @@ Public Class FluidTests
         c.Rows = 0 : c.FPI = 0 : c.Circuits = 0
         c.TargetCapacity = 90000
         Assert.Equal(0, c.Execute())
-        Assert.True(c.OutQcoil(1) >= 90000, Errors(c))
+        Assert.True(c.OutQcoil(1) >= 90000, OutErrorsText(c))
         Assert.True(c.OutQcoil(2) < 90000)
         Assert.InRange(c.OutRows(1), 1, 12)
         Assert.InRange(c.OutFPI(1), 4, 16)
@@ -78,7 +70,7 @@ Public Class FluidTests
         ' 10 % ethylene glycol freezes near 25 F.
         Dim c = NewFluid("R", 1, 10, 20)
         Assert.NotEqual(0, c.Execute())
-        Assert.Contains("at or below the freezing point", Errors(c))
+        Assert.Contains("at or below the freezing point", OutErrorsText(c))
     End Sub
 
 End Class
