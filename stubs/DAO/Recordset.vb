@@ -235,7 +235,9 @@ Namespace DAO
                        String.Join(", ", Enumerable.Range(0, names.Length).Select(Function(i) "@p" & i)) & ")", buffer)
                 Dim rowId As Long = CLng(db.Read("SELECT last_insert_rowid()").Rows(0)(0))
                 Dim values As Object() = db.Read("SELECT * FROM [" & table & "] WHERE _rowid_ = @p0", {rowId}).Rows(0)
+                Dim atEnd As Boolean = position >= rows.Count
                 rows.Add(New Row With {.RowId = rowId, .Values = Stored(values, 0), .Added = True})
+                If atEnd Then position = rows.Count
             Else
                 Dim row As Row = Current()
                 Dim changes As New List(Of String)
