@@ -69,6 +69,7 @@ Namespace Microsoft.Office.Interop.Outlook
             Using Msg As New MailMessage()
                 Msg.From = New MailAddress(Environment.UserName & "@localhost")
                 Msg.Subject = Subject
+                Msg.Body = ""
                 Msg.Headers.Add("X-Unsent", "1")
                 For Each F As String In Attachments.Files
                     Msg.Attachments.Add(New Attachment(F))
