@@ -18,12 +18,13 @@ Module GlobalSubs
     Private mStatePoints As New List(Of String)
 
     ''' <summary>
-    ''' When deci is below 0, the decimals follow the size: 3 up to 10, 2 above 10, 1 above 100 and
-    ''' 0 above 1000. With width 1 the value is written unformatted.
+    ''' NortaTec's RFormat, taking its arguments by value. When deci is below 0, the decimals follow
+    ''' the size: 3 up to 10, 2 above 10, 1 above 100 and 0 above 1000. With width 1 the value is
+    ''' written unformatted.
     ''' </summary>
-    Public Function RFormat(ByRef theValue As Object,
-                            Optional ByRef theWidth As Int16 = 1,
-                            Optional ByRef deci As Int16 = -1) As String
+    Public Function RFormat(ByVal theValue As Object,
+                            Optional ByVal theWidth As Int16 = 1,
+                            Optional ByVal deci As Int16 = -1) As String
 
         Dim sngVal As Single, sFmt As String, sOut As String
 
