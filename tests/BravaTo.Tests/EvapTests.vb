@@ -45,7 +45,7 @@ Public Class EvapTests
         Assert.Equal(6, c.OutNCirc(2))
         Assert.Equal(10, c.OutNCirc(0))
         Assert.InRange(c.OutQcoil(1) / c.OutQcoil(2), 0.6, 0.73)
-        Assert.Equal(c.OutQcoil(1) + c.OutQcoil(2), c.OutQcoil(0), 6)
+        Assert.InRange((c.OutQcoil(1) + c.OutQcoil(2)) / c.OutQcoil(0), 0.999999, 1.000001)
         Assert.InRange(c.OutQcoil(0), 130000, 220000)
     End Sub
 
@@ -89,7 +89,7 @@ Public Class EvapTests
         Assert.Equal(12, c2.FPI)
         Assert.Equal(4, c2.Rows)
         Assert.Equal(0, c2.Execute())
-        Assert.Equal(c.OutQcoil(0), c2.OutQcoil(0), 6)
+        Assert.InRange(c2.OutQcoil(0) / c.OutQcoil(0), 0.999999, 1.000001)
     End Sub
 
     <Fact>

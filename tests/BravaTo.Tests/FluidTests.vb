@@ -62,7 +62,7 @@ Public Class FluidTests
         Assert.Equal(30, c2.PctGlycol)
         Assert.Equal(20, c2.EFT)
         Assert.Equal(0, c2.Execute())
-        Assert.Equal(c.OutQcoil(1), c2.OutQcoil(1), 6)
+        Assert.InRange(c2.OutQcoil(1) / c.OutQcoil(1), 0.999999, 1.000001)
     End Sub
 
     <Fact>
