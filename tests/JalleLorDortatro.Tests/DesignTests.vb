@@ -15,7 +15,7 @@ Public Class DesignTests
             design.DisplayedHeight = 1100
             form.Show()
             design.ResetDesignFields()
-            Assert.Equal(8, design.Fields.Count)
+            Assert.Equal(9, design.Fields.Count)
             ' The page header title sits at its absolute page y again.
             Assert.Contains(design.Fields, Function(f) f.Text = "Inventory list" AndAlso f.Top = 90)
 

@@ -21,6 +21,7 @@ Friend Module ReportSample
                 {"GROUP", "NAME~Kinds", "TOP~130", "HEADER~25", "DETAIL~20", "DETAIL~20", "CONDITION~Data!Qty<10", "FOOTER~20", "TABLE~Data", "FIELD~Kind"},
                 {"STRING", "TEXT~{Header!Title.0}", "LEFT~50", "TOP~50", "WIDTH~500", "HEIGHT~30", "FONTSIZE~14", "FONTSTYLE~1"},
                 {"STRING", "TEXT~Inventory list", "LEFT~50", "TOP~90", "WIDTH~300", "HEIGHT~25"},
+                {"DYNAMICIMAGE", "TEXT~{Header!Logo.0}", "LEFT~650", "TOP~50", "WIDTH~100", "HEIGHT~40", "IMAGELAYOUT~1"},
                 {"STRING", "TEXT~Kind @|@Data!Kind.#", "LEFT~50", "TOP~130", "WIDTH~300", "HEIGHT~20"},
                 {"STRING", "TEXT~{Data!Name.#} x {Data!Qty.#}", "LEFT~80", "TOP~155", "WIDTH~400", "HEIGHT~20"},
                 {"STRING", "TEXT~large lot {Data!Name.#}", "LEFT~80", "TOP~175", "WIDTH~400", "HEIGHT~20"},
@@ -34,7 +35,12 @@ Friend Module ReportSample
         Dim ds As New DataSet("ReportData")
         Dim h = ds.Tables.Add("Header")
         h.Columns.Add("Title", GetType(String))
-        h.Rows.Add("Stock of Depot North")
+        h.Columns.Add("Logo", GetType(Byte()))
+        Using logo As New Drawing.Bitmap(20, 8), png As New MemoryStream()
+            Drawing.Graphics.FromImage(logo).Clear(Drawing.Color.Red)
+            logo.Save(png, Drawing.Imaging.ImageFormat.Png)
+            h.Rows.Add("Stock of Depot North", png.ToArray())
+        End Using
         Dim d = ds.Tables.Add("Data")
         d.Columns.Add("Kind", GetType(String))
         d.Columns.Add("Name", GetType(String))

@@ -62,7 +62,9 @@ Public Class ReportTests
         Assert.Contains("Page 1 of 2", text)
         Assert.Contains("Closing remark", text)
         Assert.Contains("Notes on Stock of Depot North", text)
-        Assert.Equal(2, text.Split(ChrW(12)).Count(Function(s) s.Trim() <> ""))
+        Assert.Equal(2, text.Split(ChrW(12)).Count(Function(s) s.Trim() <> "" AndAlso Not s.Contains("x-ppi")))
+        ' The logo comes from the Header row's PNG bytes (a DynamicImage field).
+        Assert.Matches("\n\s+1\s+0\s+image\s+20\s+8\s", text)
     End Sub
 
     <Fact>
@@ -106,15 +108,22 @@ Public Class ReportTests
         Dim text As String = ""
         For i = 1 To 20
             Thread.Sleep(500)
-            Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-            Using p = Process.Start(psi)
-                text = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-                If p.ExitCode = 0 AndAlso text.Trim() <> "" Then Exit For
-            End Using
+            text = Run("pdftotext", "-layout """ & pdf & """ -")
+            If text.Trim() <> "" Then Exit For
         Next
+        ' The list of the PDF's images follows the text.
+        text &= Run("pdfimages", "-list """ & pdf & """")
         If Environment.GetEnvironmentVariable("KEEP_PDF") Is Nothing Then File.Delete(pdf)
         Return text
+    End Function
+
+    Private Function Run(tool As String, args As String) As String
+        Dim psi As New ProcessStartInfo(tool, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p = Process.Start(psi)
+            Dim output = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return If(p.ExitCode = 0, output, "")
+        End Using
     End Function
 
 End Class

@@ -586,9 +586,9 @@ Public Class PrintPage
                 End If
                 ' The background is filled inside the same transform, so it turns with the text.
                 e.Graphics.FillRectangle(New SolidBrush(Field.BackColor), DisplayArea)
-                ' With a TextScale the text area is scaled to where libgdiplus puts text, and the
+                ' With a PointScale the text area is scaled to where libgdiplus puts text, and the
                 ' clip is set in the page unit instead of by DrawString.
-                Dim S As Single = PrinterProperties.TextScale
+                Dim S As Single = PrinterProperties.PointScale
                 Dim Format As StringFormat = Field.StringFormat
                 If S <> 1 Then
                     Format = CType(Field.StringFormat.Clone(), StringFormat)
@@ -617,7 +617,8 @@ Public Class PrintPage
             Case [Enum].FieldType.StaticImage, [Enum].FieldType.DynamicImage
                 ' Only ImageSourceArea of the image, in pixels, is drawn, scaled into the display
                 ' area.
-                e.Graphics.DrawImage(Field.Image, DisplayArea, _
+                Dim S As Single = PrinterProperties.PointScale
+                e.Graphics.DrawImage(Field.Image, Rectangle.Round(New RectangleF(DisplayArea.X * S, DisplayArea.Y * S, DisplayArea.Width * S, DisplayArea.Height * S)), _
                                                        Field.ImageSourceArea.X, _
                                                        Field.ImageSourceArea.Y, _
                                                        Field.ImageSourceArea.Width, _

@@ -246,10 +246,10 @@ Namespace Printing.SubClass
             End Set
         End Property
         ''' <summary>
-        ''' Mono's libgdiplus places printed text in points whatever the page unit, while lines,
-        ''' boxes and images follow it (hundredths of an inch); text areas are scaled by this.
+        ''' Mono's libgdiplus places printed text and images in points whatever the page unit, while
+        ''' lines and boxes follow it (hundredths of an inch); text and image areas are scaled by this.
         ''' </summary>
-        Public Shared Property TextScale As Single = 1
+        Public Shared Property PointScale As Single = 1
         ''' <summary>
         ''' Page size follows the orientation, and the printer margin offsets depend on whether the
         ''' output is printed or previewed. PageNumber is left unchanged.
@@ -275,9 +275,9 @@ Namespace Printing.SubClass
                 ' subtracted from the current adjustment. CInt rounds halves to even, so 0 - 12.5
                 ' becomes -12.
                 Me.AdjustY = CInt(Me.AdjustY - PrintDocument.DefaultPageSettings.HardMarginY)
-                TextScale = If(Type.GetType("Mono.Runtime") Is Nothing, 1.0F, 0.72F)
+                PointScale = If(Type.GetType("Mono.Runtime") Is Nothing, 1.0F, 0.72F)
             Else
-                TextScale = 1
+                PointScale = 1
                 ' we're previewing
                 Me.AdjustX = 0
                 ' Preview discards any earlier adjustment.
