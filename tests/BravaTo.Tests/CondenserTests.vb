@@ -19,14 +19,6 @@ Public Class CondenserTests
         Return c
     End Function
 
-    Friend Shared Function Errors(ByVal c As BravaTo.clsCondenser) As String
-        Dim s As String = ""
-        For i As Integer = 1 To c.OutErrors_Count
-            s &= c.OutErrors(i) & vbLf
-        Next
-        Return s
-    End Function
-
     ''' <summary>Refrigerant enthalpy drop from the hot gas to the given leaving temperature, Btu/lb.</summary>
     Private Shared Function EnthalpyDrop(ByVal Tleaving As Double) As Double
         Dim f As New BravaTo.clsNISTFluid
@@ -166,7 +158,7 @@ Public Class CondenserTests
         Dim c = NewCondenser("R")
         c.MaxRefPd = 1.0
         Assert.Equal(10001, c.Execute())
-        Assert.Contains("10001", Errors(c))
+        Assert.Contains("10001", OutErrorsText(c))
     End Sub
 
 End Class
