@@ -16,12 +16,14 @@ PARTS=(
   005_BravaTo/src/BravaTo.vbproj
   002_CoilEngine/src/CoilEngine.vbproj
   004_JalleLorDortatro/src/JalleLorDortatro.vbproj
+  001_NortaTec/src/NortaTec.vbproj
 )
 TESTS=(
   tests/MelneNia.Tests/MelneNia.Tests.csproj
   tests/BravaTo.Tests/BravaTo.Tests.vbproj
   tests/CoilEngine.Tests/CoilEngine.Tests.vbproj
   tests/JalleLorDortatro.Tests/JalleLorDortatro.Tests.vbproj
+  tests/NortaTec.Tests/NortaTec.Tests.vbproj
 )
 
 for p in "${PARTS[@]}" "${TESTS[@]}"; do

@@ -47,6 +47,7 @@ Partial Friend Class MainFrm
             LoadControls()
             LoadDataToForm(False)
             cbMode.SelectedIndex = 0
+            ResetDefaults((cbMode.Text))
             bolLoadflag = True
             startupDone = True
         Catch ex As Exception
@@ -83,6 +84,8 @@ Partial Friend Class MainFrm
         End Try
         rsTemp = Nothing
         Coildb = Nothing
+        ' With the database closed, the handlers must not save into it.
+        bolLoadflag = False
         startupDone = False
     End Sub
 
