@@ -257,8 +257,9 @@ Module GlobalSubs
     ''' failure gstrMelneNiaStatus tells why and Nothing is returned.
     ''' </summary>
     Public Function LoadHDPsyTech() As Object
-        Dim thePath As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(GetType(GlobalSubs).Assembly.Location), Globals_Calcs.HDPSYTECH_DLL_NAME)
+        Dim thePath As String = Globals_Calcs.HDPSYTECH_DLL_NAME
         Try
+            thePath = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(GetType(GlobalSubs).Assembly.Location), thePath)
             LoadHDPsyTech = System.Reflection.Assembly.LoadFrom(thePath).CreateInstance("MelneNia.clsMelneNia")
             gstrMelneNiaStatus = ""
         Catch ex As Exception
