@@ -388,6 +388,14 @@ Public Class FTP
         'This is the command port data recived event
         'Examine the reply and examin the number
 
+        ' Replies that arrive in one read are handled one at a time, in order.
+        Dim FirstReply As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(sMessage, "^\d{3} [^\n]*\n", System.Text.RegularExpressions.RegexOptions.Multiline)
+        If FirstReply.Success AndAlso FirstReply.Index + FirstReply.Length < sMessage.Length Then
+            mCommunicationSocket_Data_Recived(oSocket, sMessage.Substring(0, FirstReply.Index + FirstReply.Length))
+            mCommunicationSocket_Data_Recived(oSocket, sMessage.Substring(FirstReply.Index + FirstReply.Length))
+            Exit Sub
+        End If
+
         Dim sData() As String 'This will be our ftp status response - its multiline in nature
 
         'Cumulative Responses, each response ends with regex "\n{0,1}\d{3}?\s"

@@ -27,7 +27,8 @@ Public Class NETMail
         End If
 
         Dim netMailSender As New SmtpClient(MailServer)
-        netMailSender.UseDefaultCredentials = True
+        ' Mono has no default (Windows) credentials to send; there the mail goes without them.
+        If System.Environment.OSVersion.Platform = PlatformID.Win32NT Then netMailSender.UseDefaultCredentials = True
         Try
             netMailSender.Send(mailing)
             ' Add a notification just to make sure it goes to default outlook
