@@ -51,7 +51,7 @@ Module Condenser
         Dim UAds, UAcd, UAfl, UAsc, EffCd, fDs, fCd, fFlood, WLo, WHi, WPrev, DelPrPrev As Double
         Dim Qds, Qcd, Qfl, Qsc, Tfl, QcdMax As Double
         Dim LenCirc, LenSc, DelPrDS, DelPrTP, DelPrFl, fTP, VelLiq, dPLiq, PhiSum, PhiWt, MartExp, MNfactor As Double
-        Dim VolTube, VolBend, VolCirc, VolSc, VolHG, VolDL, VolLL, HdrID, HdrLen, RhoTP, RhoIn, MuIn, SatT As Double
+        Dim VolTube, VolBend, VolCirc, VolSc, VolHG, VolDL, VolLL, HdrID, HdrLen, RhoTP, RhoIn, MuIn As Double
         Dim ConnName As String
 
         ' A given flow is read before the outputs are reset: mode C always brings one, mode P
