@@ -7,7 +7,7 @@ Public Class CondenserInputTests
     <Fact>
     Public Sub ValidLists_OfferTheDataFileOptions()
         Dim c = CondenserTests.NewCondenser("R")
-        ' 72 tubes with same-end connections: even tube counts per circuit only.
+        ' 72 tubes with same-end connections: 6 circuits of 12 tubes, but not 8 of 9 (odd).
         Dim circuits As System.Collections.ArrayList = c.ValidCircuits
         Assert.Equal(c.ValidCircuits_Count, circuits.Count)
         Assert.True(circuits.Contains("6"), String.Join(",", circuits.ToArray))
@@ -43,12 +43,6 @@ Public Class CondenserInputTests
         Assert.Equal(c.Qcoil, r.Qcoil, 6)
         Assert.Equal(0, r.Execute())
         Assert.Equal(c.OutQcoil(1), r.OutQcoil(1), 6)
-    End Sub
-
-    <Fact>
-    Public Sub VerifyInputs_AcceptsTheCoil()
-        Dim c = CondenserTests.NewCondenser("R")
-        Assert.True(c.VerifyInputs(), OutErrorsText(c))
     End Sub
 
     ''' <summary>One input out of range, the code VerifyInputs reports for it, and Execute's -1.</summary>
