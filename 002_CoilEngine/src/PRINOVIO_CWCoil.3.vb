@@ -50,6 +50,7 @@ Partial Public Class PRINOVIO_CWCoil
         ' overwrite each other.
         Dim debugFileinfo As New IO.FileInfo(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "/PRINOVIO_CW Coil Engine Log - " & DateTime.Now.ToString("[yyyy-MM-dd HH-mm-ss]") & " - " & DateTime.UtcNow.Ticks.ToString() & ".txt")
         ' The returned stream holds the file open until CloseDebugLog.
+        debugFileinfo.Directory.Create()
         debugFileStream = debugFileinfo.Create()
     End Sub
 
@@ -65,8 +66,11 @@ Partial Public Class PRINOVIO_CWCoil
             debugFileStream = Nothing
             If doOpen Then
                 ' The name is captured before Close, and the file is opened through its shell file
-                ' association.
-                Process.Start(foreFileName)
+                ' association. Where no program opens text files the log just stays on the Desktop.
+                Try
+                    Process.Start(foreFileName)
+                Catch ex As System.ComponentModel.Win32Exception
+                End Try
             End If
         End If
     End Sub
@@ -119,15 +123,15 @@ Partial Public Class PRINOVIO_CWCoil
                 'Get out if a configuration error exists. 
                 If bolConfigurationError = True Then Exit Sub
 
-                ' Sized to intGoodCircuits + 1 so the loops below can index the flags from 1 to
-                ' intGoodCircuits; slot 0 is never set.
+                ' Sized to intGoodCircuits + 1; the loops below index the flags from 0 to
+                ' intGoodCircuits - 1, as sngSerp rows are read.
                 ReDim bolACOK(intGoodCircuits)
 
                 ' With no good circuits the search stops with bolQsMatch still False, so the check
                 ' after the loop reports that no all-sensible circuits were found.
                 If intGoodCircuits > 0 Then
                     ' iterate through the valid circuits
-                    For X = 1 To intGoodCircuits
+                    For X = 0 To intGoodCircuits - 1
                         ' Setup for DLL method for calculating Qs, Qt, Pd etc. uses these variables.
                         sngCircuitRatio = sngSerp(X, 1)
                         ' Assigning a Single to a Short rounds to the nearest whole number, and
@@ -142,7 +146,7 @@ Partial Public Class PRINOVIO_CWCoil
                     Next
                     ' Determine all Sensible Circuits have been achieved.
                     bolQsMatch = True ' Assume the best
-                    For X = 1 To intGoodCircuits
+                    For X = 0 To intGoodCircuits - 1
                         If Not bolACOK(X) Then bolQsMatch = False
                     Next
                     If bolQsMatch Then

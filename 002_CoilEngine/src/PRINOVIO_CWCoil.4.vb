@@ -115,7 +115,7 @@ Partial Public Class PRINOVIO_CWCoil
         If sngDesiredMaxPD = Nothing Then
             coilPRINOVIO.MaxFluidPD = 60
         Else
-            coilPRINOVIO.MaxFluidPD = sngDesiredPD
+            coilPRINOVIO.MaxFluidPD = sngDesiredMaxPD
         End If
         WriteToDebugLog("MaxFluidPD = " & coilPRINOVIO.MaxFluidPD, False)
 

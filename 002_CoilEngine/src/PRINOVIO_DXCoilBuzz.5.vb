@@ -35,6 +35,7 @@ Partial Public Class PRINOVIO_DXCoilBuzz
         ' would otherwise overwrite the earlier file.
         Dim logFilePath As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop) & "/PRINOVIO_DX Coil Engine Log - " & DateTime.Now.ToString("[yyyy-MM-dd HH-mm-ss]") & " - " & DateTime.UtcNow.Ticks.ToString() & ".txt"
         Dim desktopFile As FileInfo = New FileInfo(logFilePath)
+        desktopFile.Directory.Create()
         debugFileStream = desktopFile.Create()
     End Sub
 
@@ -46,8 +47,12 @@ Partial Public Class PRINOVIO_DXCoilBuzz
             debugFileStream.Close()
             debugFileStream = Nothing
 
+            ' Where no program opens text files the log just stays on the Desktop.
             If doOpen Then
-                System.Diagnostics.Process.Start(logFilePath)
+                Try
+                    System.Diagnostics.Process.Start(logFilePath)
+                Catch ex As System.ComponentModel.Win32Exception
+                End Try
             End If
         End If
     End Sub

@@ -807,6 +807,7 @@ Partial Public Class PRINOVIO_HWCoil
         ' Any open log is closed first. Ticks are added to the name so two logs started in the
         ' same second do not collide. Dashes replace colons, which are not allowed in file names.
         Dim info As FileInfo = New FileInfo(Environment.GetFolderPath(Environment.SpecialFolder.Desktop) + "/PRINOVIO_HW Coil Engine Log - " + DateTime.Now.ToString("[yyyy-MM-dd HH-mm-ss]") + " - " + DateTime.UtcNow.Ticks.ToString() + ".txt")
+        info.Directory.Create()
         debugFileStream = info.Create()
     End Sub
 
@@ -818,8 +819,12 @@ Partial Public Class PRINOVIO_HWCoil
             debugFileStream = Nothing
 
             If (doOpen = True) Then
-                ' Opens the log with the application registered for .txt files.
-                System.Diagnostics.Process.Start(filePath)
+                ' Opens the log with the application registered for .txt files. Where there is
+                ' none the log just stays on the Desktop.
+                Try
+                    System.Diagnostics.Process.Start(filePath)
+                Catch ex As System.ComponentModel.Win32Exception
+                End Try
             End If
         End If
     End Sub

@@ -100,7 +100,7 @@ Partial Public Class PRINOVIO_HWCoil
         If sngDesiredMaxPD = 0 Then
             coilPRINOVIO.MaxFluidPD = 60
         Else
-            coilPRINOVIO.MaxFluidPD = sngDesiredPD
+            coilPRINOVIO.MaxFluidPD = sngDesiredMaxPD
         End If
         WriteToDebugLog("MaxFluidPD = " & coilPRINOVIO.MaxFluidPD, False)
 
