@@ -108,7 +108,10 @@ Public Class CondenserInputTests
         Dim c = CondenserTests.NewCondenser("R")
         c.FPI = 20
         c.ClearLimits(True)
-        Assert.Equal(0, c.Execute())
+        Dim rc As Integer = c.Execute()
+        ' The limits are shared by every coil in the process; put them back.
+        c.ClearLimits(False)
+        Assert.Equal(0, rc)
         Assert.InRange(c.OutQcoil(1), 40000, 120000)
     End Sub
 
