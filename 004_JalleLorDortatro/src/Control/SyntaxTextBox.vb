@@ -76,6 +76,7 @@ Public Class SyntaxTextBox
 #Region " Public Methods "
 
     Sub New()
+        InitializeComponent()
         ' colors
         Keywords = New List(Of KeyWord)
         IntelliSenseLocationOffset = New Point(0, 17)
