@@ -140,6 +140,8 @@ Partial Class MainFrm
     Public Sub ShowAdvancedTab()
         TabControl1.TabPages.Add(TabCXAdv)
         TabControl1.TabPages.Remove(TabStandard)
+        TabControl1.Visible = True
+        PanelStandard.Visible = False
         TabCXAdv.Text = AdvTabTitle(adv_cbMode.Text)
         AdvShowOutputTabs(True)
     End Sub
@@ -153,6 +155,8 @@ Partial Class MainFrm
         TabStandard.Text = AdvTabTitle(cbMode.Text)
         TabControl1.TabPages.Remove(TabCXAdv)
         AdvShowOutputTabs(False)
+        TabControl1.Visible = False
+        PanelStandard.Visible = True
     End Sub
 
     Private Sub adv_optFullCircuits_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles adv_optFullCircuits.CheckedChanged

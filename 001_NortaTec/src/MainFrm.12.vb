@@ -66,8 +66,7 @@ Partial Friend Class MainFrm
         lbRow.Text = "Rows"
         lbFpi.Text = "FPI"
 
-        ' Walls, fin thicknesses and FPI follow the tube size.
-        cbTubeDia_SelectedIndexChanged(cbTubeDia, New System.EventArgs())
+        ' Walls, fin thicknesses and FPI follow the tube size (cbTubeDia_SelectedIndexChanged).
         If strCoilType = "BC" Then
             cbFinThickness.Items.Clear()
             cbFinThickness.Items.Add("0.008")
@@ -112,7 +111,7 @@ Partial Friend Class MainFrm
         lbFluidWeight.Visible = False : txFluidWeight.Visible = False : lbFluidWeightUnits.Visible = False
         FluidFoulingInterior.Visible = isWater : FluidFoulingLable.Visible = isWater
         lbEWT.Visible = Not isRefrigerant : txEWT.Visible = Not isRefrigerant : lbEWTUnits.Visible = Not isRefrigerant
-        OptLWT.Visible = isWater : OptGPM.Visible = isWater : txEnteringLWTGPM.Visible = isWater
+        LWTGPMfrm.Visible = isWater
         lbEnteringLWTGPMUnits.Visible = isWater AndAlso OptLWT.Checked
         lbSuctTemp.Visible = isRefrigerant : txSuctTemp.Visible = isRefrigerant : lbSuctTempUnits.Visible = isRefrigerant
         lbSHVapTemp.Visible = isRefrigerant : txSHVapTemp.Visible = isRefrigerant : lbSHVapTempUnits.Visible = isRefrigerant
@@ -123,7 +122,7 @@ Partial Friend Class MainFrm
         ' temperatures in the suction, superheat and leaving boxes (SaveData).
         Select Case strCoilType
             Case "ST"
-                lbEWT.Text = "Steam Press." : lbEWTUnits.Text = "psig"
+                lbEWT.Text = "STMP" : lbEWTUnits.Text = "psig"
                 lbFluidVel.Text = "Steam Temp" : lbFluidVelUnits.Text = "dF"
                 lbLeavingLWTGPM.Text = "Cond. Rate" : lbLeavingLWTGPMUnits.Text = "lb/hr"
             Case "DX"
@@ -168,10 +167,17 @@ Partial Friend Class MainFrm
         txQuantity.Text = Trim(Str(rs.Fields("QT").Value))
         txFinH.Text = Trim(Str(Val(String.Format("{0:0.##}", rs.Fields("CH").Value))))
         txFinL.Text = Trim(Str(Val(String.Format("{0:0.##}", rs.Fields("CL").Value))))
-        If Not String.IsNullOrEmpty(Trim(rs.Fields("TUBEDIA").Value)) AndAlso cbTubeDia.Items.Contains(Trim(rs.Fields("TUBEDIA").Value)) Then
-            cbTubeDia.Text = Trim(rs.Fields("TUBEDIA").Value)
-            cbTubeDia_SelectedIndexChanged(cbTubeDia, New System.EventArgs())
+        ' A steam coil's tube size gives its duty: 1-1/8 tubes are steam distributing.
+        If strCoilType = "ST" AndAlso Trim(rs.Fields("TUBEDIA").Value) = "1-1/8" Then
+            cbDuty.SelectedIndex = 1
+            cbTubeDia.Items.Clear()
+            cbTubeDia.Items.Add("1-1/8")
+            cbConnections.Items.Clear()
+            cbConnections.Items.AddRange(New Object() {"Type NS - Same End", "Type NO - Opp.End", "Type NOD - 2 Supplies, Opp.End"})
+            lbConnection.Visible = True : cbConnections.Visible = True
+            lbHand.Visible = False : cbHand.Visible = False
         End If
+        If cbTubeDia.Items.Contains(Trim(rs.Fields("TUBEDIA").Value)) Then cbTubeDia.Text = Trim(rs.Fields("TUBEDIA").Value)
         If rs.Fields("Row").Value > 0 Then cbRows.Text = Trim(Str(rs.Fields("Row").Value))
         If rs.Fields("FPI").Value > 0 Then cbFpi.Text = Trim(Str(rs.Fields("FPI").Value))
         FluidFoulingInterior.Text = String.Format("{0:0.00000}", rs.Fields("FFI").Value)
@@ -297,7 +303,7 @@ Partial Friend Class MainFrm
         Dim minFPI As Integer
 
         If bolLoadflag Then ResetDefaults((cbMode.Text))
-        If strCoilType = "ST" Or strCoilType = "CA" Then Exit Sub
+        If strCoilType = "CA" Then Exit Sub
 
         cbTubeWall.Items.Clear()
         cbFinThickness.Items.Clear()
@@ -306,8 +312,21 @@ Partial Friend Class MainFrm
                 cbTubeWall.Items.AddRange(New Object() {"0.017", "0.025"})
                 cbFinThickness.Items.Add("0.006")
                 minFPI = 8
+            Case "1-1/8"
+                ' Steam distributing, as SelectDuty lists it.
+                cbTubeWall.Items.AddRange(New Object() {"0.035", "0.049"})
+                If cbFinMaterial.Text = "AL" OrElse bolProgramLimits Then
+                    cbFinThickness.Items.Add("0.010")
+                Else
+                    cbFinThickness.Items.AddRange(New Object() {"0.006", "0.008", "0.010"})
+                End If
+                minFPI = 5
             Case Else
-                cbTubeWall.Items.AddRange(New Object() {"0.020", "0.025", "0.035", "0.049"})
+                If strCoilType = "ST" Then
+                    cbTubeWall.Items.AddRange(New Object() {"0.025", "0.035", "0.049"})
+                Else
+                    cbTubeWall.Items.AddRange(New Object() {"0.020", "0.025", "0.035", "0.049"})
+                End If
                 If cbFinMaterial.Text = "AL" Then
                     cbFinThickness.Items.AddRange(New Object() {"0.008", "0.010"})
                 Else

@@ -93,10 +93,10 @@ Public Class StartUpJobs
                     Main.cboCoilType.SelectedIndex = index
                     Assert.Equal(codes(index), strCoilType)
                     If codes(index) = "CA" Then
-                        Assert.True(Main.TabControl1.TabPages.Contains(Main.TabCXAdv))
+                        Assert.True(Main.TabControl1.Visible AndAlso Main.TabControl1.TabPages.Contains(Main.TabCXAdv))
                         Main.adv_txEDB.Text = CStr(60 + index)
                     Else
-                        Assert.False(Main.TabControl1.TabPages.Contains(Main.TabCXAdv))
+                        Assert.False(Main.TabControl1.Visible)
                         Main.txEDB.Text = CStr(60 + index)
                         For Each mode As String In {"SELECTION", "RATING"}
                             Main.cbMode.SelectedIndex = If(mode = "SELECTION", 1, 0)
