@@ -321,6 +321,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
 
                                                 intOutRows = evapInst1.OutRows
 
+                                                intOutNCirc = evapInst1.OutNCirc
+
                                                 intOutFPI = Convert.ToInt16(evapInst1.OutFPI)
 
                                                 ' Rebuilds total capacity from the per-circuit
@@ -385,6 +387,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
                                             dblOutACFM = evapInst1.OutACFM
 
                                             intOutRows = evapInst1.OutRows
+
+                                            intOutNCirc = evapInst1.OutNCirc
 
                                             intOutFPI = Convert.ToInt16(evapInst1.OutFPI)
 
@@ -462,6 +466,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
 
 
                                             intOutRows = evapInst1.OutRows
+
+                                            intOutNCirc = evapInst1.OutNCirc
 
                                             intOutFPI = Convert.ToInt16(evapInst1.OutFPI)
 

@@ -714,7 +714,6 @@ Partial Public Class PRINOVIO_HWCoil
                 strOutReturnConn = strOutSupplyConn
                 isAHRI410Certified = FluidInstance.IsAHRI410Certified
                 isAHRICertified = FluidInstance.IsAHRICertified
-                tubeWallSurfaceTemp = CSng(FluidInstance.OutTwallfreeze)
             End If
         Catch ex As Exception
             validCircuitCount = 0
