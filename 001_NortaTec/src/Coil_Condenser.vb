@@ -241,8 +241,8 @@ Module Coil_Condenser
         MainFrm.txLeavingLWTGPM.Text = String.Format("{0:0.0}", ACD.BubbleT)
 
         ' Passes are rows divided by circuit ratio, rounded to a whole number; for example, 4 rows
-        ' at ratio 2 give "2".
-        ACD.PASS = String.Format("{0:#0}", ACD.Row / ACD.SER)
+        ' at ratio 2 give "2". No circuit ratio gives no passes.
+        ACD.PASS = If(ACD.SER > 0, CSng(String.Format("{0:#0}", ACD.Row / ACD.SER)), 0)
 
         ACD.Cir = clsCX.GetNumCircuits
         MainFrm.txFluidVel.Text = String.Format("{0:#0}", CSng(ACD.Cir))

@@ -221,8 +221,8 @@ Module Coil_DXCoil
         MainFrm.txFaceVel.Text = String.Format("{0:0.0}", ACD.FaceVel)
         MainFrm.txFluidVel.Text = String.Format("{0:#0}", ACD.Cir)
         ' Passes are rows divided by the circuit ratio, rounded to a whole number by the format.
-        ' For example, 6 rows with SER 4 gives 1.5, shown as 2.
-        ACD.PASS = CSng(String.Format("{0:#0}", ACD.Row / ACD.SER))
+        ' For example, 6 rows with SER 4 gives 1.5, shown as 2. No circuit ratio gives no passes.
+        ACD.PASS = If(ACD.SER > 0, CSng(String.Format("{0:#0}", ACD.Row / ACD.SER)), 0)
         ' Tons per circuit: Btu/h divided by 12000, then by coil quantity and circuit count. For
         ' example, 240000 Btu/h with 2 coils and 10 circuits gives 1.00.
         ACD.CIRLoad = ACD.TTH / 12000 / ACD.QT / ACD.Cir

@@ -671,7 +671,7 @@ Partial Module Coil_IOValidation
 		Dim DLLAssembly = System.Reflection.Assembly.LoadFile(pathToDLL)
 		Dim classType = DLLAssembly.GetType("MelneNia.clsMelneNia")
 		Dim methodObject = Activator.CreateInstance(classType)
-		SADP = methodObject.HDWetBulb(LDB, Elevation, ratio)
+		SADP = methodObject.HDWetBulb(LDB, ratio, Elevation)
 
 		Select Case strCoilType
 			Case "CW", "DX" ' Coil Type name

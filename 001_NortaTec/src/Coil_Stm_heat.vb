@@ -285,7 +285,7 @@ Module Coil_Stm_heat
                     If ACD.Row <= 2 Then
                         ACD.HAND = 3
                         ACD.HANDText = "Opposite End"
-                        MainFrm.cbHand.SelectedIndex = 2
+                        MainFrm.cbHand.SelectedIndex = 1
                     Else
                         ACD.HAND = 1
                         ACD.HANDText = "SAME END"

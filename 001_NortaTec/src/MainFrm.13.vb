@@ -12,6 +12,13 @@ Partial Friend Class MainFrm
         SaveData(rsTemp, Me)
         rsTemp.Seek("=", SeekValue)
         AssignToStructure(False)
+        ' In Selection the engines take the rows as the fewest and the FPI as the most to try, so
+        ' "Auto" starts from the first rows and the last FPI the lists offer.
+        If ACD.CHO = "S" Then
+            If ACD.Row <= 0 Then ACD.Row = Val(cbRows.Items(Math.Min(1, cbRows.Items.Count - 1)))
+            If ACD.FPI <= 0 Then ACD.FPI = Val(cbFpi.Items(cbFpi.Items.Count - 1))
+        End If
+        intGoodCircuits = 0
         Select Case strCoilType
             Case "CW", "HW" : CalculateWC()
             Case "DX" : CalculateDX()
@@ -20,12 +27,69 @@ Partial Friend Class MainFrm
             Case "CX" : CalculateCX()
             Case "CA" : AdvExecuteCondenser()
         End Select
+        If intGoodCircuits <= 0 Then Exit Sub
+
+        ' A result: the good circuits (a steam coil has none to pick) and what ResetDefaults took
+        ' away.
+        If strCoilType <> "ST" Then LoadCircuitGrid()
+        mnuSave.Enabled = (UCase(cbMode.Text) = "RATING")
+        tsbSave.Enabled = mnuSave.Enabled
+        tsbPrint.Enabled = True
+        mnuPrint.Enabled = True
+        mnuPsychometricChart.Enabled = True
+        cbConnections.Enabled = True
     End Sub
 
     ''' <summary>
-    ''' Connection choices for the circuit picked in the grid; the RUN work fills strConnText.
+    ''' One row per good circuit from Serp: the circuit ratio (cell 0, which a picked row runs
+    ''' with), the circuit count, then the flow, velocity and pressure drop of a water coil or the
+    ''' load and pressure drop of a refrigerant coil. The row of the circuit that ran is selected.
     ''' </summary>
-    Public Sub LoadMinimizedConnectionData(ByVal serpentine As Single)
+    Private Sub LoadCircuitGrid()
+        Dim isWater As Boolean = (strCoilType = "CW" Or strCoilType = "HW" Or strCoilType = "BC")
+        Dim headers As String() = If(isWater, New String() {"Circuit Ratio", "Circuits", "GPM", "Velocity (fps)", "Fluid PD (ft)"},
+                                     New String() {"Circuit Ratio", "Circuits", "Circuit Load (tons)", "Refrig. PD (psi)"})
+        Dim columns As Integer() = If(isWater, New Integer() {1, 3, 4, 5, 6}, New Integer() {1, 3, 5, 6})
+
+        dgvCircuitGrid.Rows.Clear()
+        dgvCircuitGrid.Columns.Clear()
+        For c As Integer = 0 To headers.Length - 1
+            dgvCircuitGrid.Columns.Add("col" & c, headers(c))
+            dgvCircuitGrid.Columns(c).DefaultCellStyle.Format = If(c = 1, "0", "0.0###")
+        Next c
+        For n As Integer = 1 To Math.Min(intGoodCircuits, Serp.GetUpperBound(0))
+            Dim row As Integer = dgvCircuitGrid.Rows.Add()
+            For c As Integer = 0 To columns.Length - 1
+                dgvCircuitGrid.Rows(row).Cells(c).Value = Serp(n, columns(c))
+            Next c
+            If Serp(n, 1) = ACD.SER Then dgvCircuitGrid.Rows(row).Selected = True
+        Next n
+        dgvCircuitGrid.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' Connection choices for the water flow of the circuit picked in the grid: automatic sizing,
+    ''' then each connection size from the one that flow needs up to the largest. strConnText(k)
+    ''' goes with sngConnSize(k) and intTotalConnQty(k); entry 0 is never offered.
+    ''' </summary>
+    Public Sub LoadMinimizedConnectionData(ByVal gpm As Single)
+        Dim sizes As Single() = {1, 1.25, 1.5, 2, 2.5, 3}
+        ' The most flow each size takes, as the engine sizes a connection by flow; above the last,
+        ' two of the largest.
+        Dim maxGPM As Single() = {11, 20, 35, 65, 115, 170}
+
+        strConnText.Clear()
+        strConnText.Add("")
+        strConnText.Add("Automatic Size Calculation")
+        sngConnSize(1) = 0 : intTotalConnQty(1) = 0
+        For s As Integer = 0 To sizes.Length - 1
+            If gpm <= maxGPM(s) OrElse s = sizes.Length - 1 Then
+                Dim k As Integer = strConnText.Count
+                sngConnSize(k) = sizes(s)
+                intTotalConnQty(k) = If(gpm > maxGPM(maxGPM.Length - 1), 2, 1)
+                strConnText.Add("(" & intTotalConnQty(k) & ") " & Fraction(sizes(s)) & """")
+            End If
+        Next s
     End Sub
 
     ''' <summary>

@@ -165,7 +165,7 @@ Partial Class MainFrm
         Me.adv_cbFinThickness.Cursor = System.Windows.Forms.Cursors.Default
         Me.adv_cbFinThickness.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.adv_cbFinThickness.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.adv_cbFinThickness.Items.AddRange(New Object() {"""0.0060""", """0.0080""", """0.0100"""})
+        Me.adv_cbFinThickness.Items.AddRange(New Object() {"0.0060", "0.0080", "0.0100"})
         Me.adv_cbFinThickness.Location = New System.Drawing.Point(176, 295)
         Me.adv_cbFinThickness.Name = "adv_cbFinThickness"
         Me.adv_cbFinThickness.RightToLeft = System.Windows.Forms.RightToLeft.No

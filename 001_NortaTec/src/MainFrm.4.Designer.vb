@@ -1105,7 +1105,7 @@ Partial Class MainFrm
         Me.cbCircuting.Cursor = System.Windows.Forms.Cursors.Default
         Me.cbCircuting.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cbCircuting.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cbCircuting.Items.AddRange(New Object() {"No Circuit Splits", "Intertwine Split (50/50)", "Intertwine/Face Split(25/25/25/25)", "Face Split (1 to 4)"})
+        Me.cbCircuting.Items.AddRange(New Object() {"No Circuit Splits", "Intertwine Split (50/50)", "Intertwine/Face Split (25/25/25/25)", "Face Split (1 to 4)"})
         Me.cbCircuting.Location = New System.Drawing.Point(121, 477)
         Me.cbCircuting.Name = "cbCircuting"
         Me.cbCircuting.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -1243,7 +1243,7 @@ Partial Class MainFrm
         Me.cbFinThickness.Cursor = System.Windows.Forms.Cursors.Default
         Me.cbFinThickness.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.cbFinThickness.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.cbFinThickness.Items.AddRange(New Object() {"""0.006""", """0.008""", """0.010"""})
+        Me.cbFinThickness.Items.AddRange(New Object() {"0.006", "0.008", "0.010"})
         Me.cbFinThickness.Location = New System.Drawing.Point(121, 382)
         Me.cbFinThickness.Name = "cbFinThickness"
         Me.cbFinThickness.RightToLeft = System.Windows.Forms.RightToLeft.No

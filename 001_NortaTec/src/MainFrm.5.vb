@@ -678,7 +678,7 @@ Partial Friend Class MainFrm
 			iniFPI = Trim(iFPI)
 		End If
 	End Sub
-	Private Sub cbFpi_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub cbFpi_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbFpi.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If Not IsNumeric(Chr(KeyAscii)) And Not (KeyAscii = 8) And Not (KeyAscii = 46) Then 'disallow anything but numbers, decimals, backspace
 			KeyAscii = 0
