@@ -1,8 +1,8 @@
 Imports CommandString = JalleLor.Dortatro.Fabrication.Data.CommandString
 
 ''' <summary>
-''' Fabrication.Data up to its databases (SQL Server and Jet, which nothing here serves): its
-''' settings files and the CNCParts commands it builds.
+''' The data jobs: Fabrication.Data up to its databases (SQL Server and Jet, which nothing here
+''' serves), and DataSetProvider through ODBC with Debian's SQLite driver (libsqliteodbc).
 ''' </summary>
 Public Class DataTests
 
@@ -37,6 +37,32 @@ Public Class DataTests
         Remove.AddDeleteWhereField(CommandString.eColumn.id, "12")
         Assert.Equal("DELETE FROM CNCParts WHERE [ProductionWeek]=#1/2/2026# and [id]=12", Remove.Value)
         Assert.Equal("DELETE FROM CNCParts WHERE [ProductionWeek]='1/2/2026' and [id]='12'", Remove.Value(False))
+    End Sub
+
+    <Fact>
+    Public Sub DataSetProviderFillsAndUpdatesThroughOdbc()
+        Dim Database As String = Path.GetTempFileName()
+        Using Setup As New System.Data.Odbc.OdbcConnection("Driver=SQLite3;Database=" & Database)
+            Setup.Open()
+            For Each Sql As String In {"CREATE TABLE Coils (Id INTEGER PRIMARY KEY, Name TEXT, Rows INTEGER)",
+                                       "INSERT INTO Coils VALUES (1, 'CW-1', 4)", "INSERT INTO Coils VALUES (2, 'DX-2', 8)"}
+                Using Command As New System.Data.Odbc.OdbcCommand(Sql, Setup)
+                    Command.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Try
+            Dim Provider As New JalleLor.Dortatro.IO.DataSetProvider(JalleLor.Dortatro.IO.DataSetProvider.DatabaseType.Odbc)
+            Provider.ConnectionString = "Driver=SQLite3;Database=" & Database
+            Provider.AddQuery("Coils", "SELECT Id, Name, Rows FROM Coils ORDER BY Id")
+            Dim Coils As DataTable = Provider.DataSet.Tables("Coils")
+            Assert.Equal({"CW-1", "DX-2"}, Coils.Rows.Cast(Of DataRow).Select(Function(R) R("Name").ToString()).ToArray())
+            Coils.Rows(1)("Rows") = 6
+            Provider.Update()
+            Assert.Equal(6L, CLng(Provider.DataSet(True).Tables("Coils").Rows(1)("Rows")))
+        Finally
+            File.Delete(Database)
+        End Try
     End Sub
 
 End Class
