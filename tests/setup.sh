@@ -10,4 +10,6 @@ if command -v cupsd >/dev/null 2>&1; then
   # cups-pdf writes each job as ${HOME}/PDF/<title>-job_<n>.pdf of the submitting user (the report tests read it there).
   [ -f /etc/cups/cups-pdf.conf ] && sed -i 's|^#\?Out .*|Out ${HOME}/PDF|' /etc/cups/cups-pdf.conf
 fi
+# The program's update host is this machine: the update test serves its .appinstaller on 127.0.0.1:80.
+grep -q "updates\.example" /etc/hosts 2>/dev/null || echo "127.0.0.1 updates.example" >> /etc/hosts
 exit 0

@@ -19,7 +19,7 @@ Public Class FormAboutDalnoVia
         '
         If My.Application.IsNetworkDeployed Then
             Me.LabelAboutDalnoViaVersion.Text = _
-              String.Format("Version {0}", My.Application.Deployment.CurrentVersion.ToString())
+              String.Format("Version {0}", DeploymentVersion())
         Else
             Me.LabelAboutDalnoViaVersion.Text = _
               String.Format("Version {0}", My.Application.Info.Version.ToString())
@@ -27,6 +27,14 @@ Public Class FormAboutDalnoVia
         ' The panel text comes from the assembly description.
         Me.LabelAboutDalnoVia.Text = My.Application.Info.Description
     End Sub
+
+    ''' <summary>
+    ''' The ClickOnce version, in a method of its own: where System.Deployment has no
+    ''' ApplicationDeployment (Mono), only a call of this method fails, not the whole Load.
+    ''' </summary>
+    Private Function DeploymentVersion() As String
+        Return My.Application.Deployment.CurrentVersion.ToString()
+    End Function
 
 
 #End Region

@@ -3,6 +3,7 @@ Friend Class frmPsychometric
     Inherits System.Windows.Forms.Form
     Dim State As New PsychStore
     Dim colPointData As New Collection 'PsychStore
+    Friend Chart As frmPsychometricChart
     Private Sub cboProcessType_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboProcessType.SelectedIndexChanged
         ' The match is on the upper-cased item text, so renaming an item in the designer also
         ' requires changing these Case strings and the ones in SetStatePoints.
@@ -15,6 +16,12 @@ Friend Class frmPsychometric
     End Sub
 
     Private Sub cmdDisplay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDisplay.Click
+        ' Each Display charts the points as they stand now, in place of the last chart.
+        colPointData = New Collection
+        SetStatePoints()
+        If Chart IsNot Nothing Then Chart.Close()
+        Chart = New frmPsychometricChart(colPointData, ACD.ALTD)
+        Chart.Show(Me)
     End Sub
 
     Private Sub cmdReturn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReturn.Click
@@ -96,7 +103,7 @@ Friend Class frmPsychometric
                     ' empty or non-numeric text.
                     .PointDryBulb = CType(_txtPointDryBulb_0.Text, Single)
                     .PointWaterVariableName = "WB"
-                    .PointWaterVariableValue = CType(_txtPointDryBulb_0.Text, Single)
+                    .PointWaterVariableValue = CType(_txtPointWetBulb_0.Text, Single)
                     .PointAirflow = CType(_txtPointCFM_0.Text, Single)
                     .PointAirflowUOM = 0
                     .PointStandardAir = True
@@ -111,8 +118,8 @@ Friend Class frmPsychometric
                     .PointLabel = "R/A"
                     .PointDryBulb = CType(_txtPointDryBulb_1.Text, Single)
                     .PointWaterVariableName = "WB"
-                    .PointWaterVariableValue = CType(_txtPointDryBulb_1.Text, Single)
-                    .PointAirflow = CType(_txtPointCFM_0.Text, Single)
+                    .PointWaterVariableValue = CType(_txtPointWetBulb_1.Text, Single)
+                    .PointAirflow = CType(_txtPointCFM_1.Text, Single)
                     .PointAirflowUOM = 0
                     .PointStandardAir = True
                     .PointProcessName = "Add State Point"
@@ -167,13 +174,12 @@ Friend Class frmPsychometric
     ''' 12000 and 18000.
     ''' </summary>
     Private Sub PointCFM(ByVal index As Integer)
-        Dim TmpCFM2 As Short
-        Dim TmpCFM1 As Short
+        Dim TmpCFM2 As Integer
+        Dim TmpCFM1 As Integer
 
         Select Case index
             Case 0
-                ' CDbl throws on empty or non-numeric text, and assigning a result outside the
-                ' Short range (-32768 to 32767) throws OverflowException.
+                ' CDbl throws on empty or non-numeric text.
                 TmpCFM1 = Int(CDbl(_txtPointCFM_0.Text))
             Case Else
                 TmpCFM1 = Int(CDbl(_txtPointCFM_1.Text))

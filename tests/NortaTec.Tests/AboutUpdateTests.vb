@@ -1,0 +1,180 @@
+Imports System.Windows.Forms
+Imports NortaTec
+Imports NortaTec.Coil_Global
+
+''' <summary>
+''' Runs an action on the form thread and answers the modal windows it opens: each, as it comes
+''' up, goes to the next answer, which reads it and closes it. Every answer must have had its
+''' window by the time the action returns.
+''' </summary>
+Friend Module ModalAnswers
+    Sub Answer(action As Action, ParamArray answers() As Action(Of Form))
+        Run(Sub()
+                Dim handled As New List(Of Form)
+                Dim index As Integer = 0
+                Dim failure As Exception = Nothing
+                Using timer As New Timer With {.Interval = 100}
+                    AddHandler timer.Tick, Sub()
+                                               handled.RemoveAll(Function(f) Not f.Visible)
+                                               Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                                               If top Is Nothing OrElse handled.Contains(top) Then Return
+                                               handled.Add(top)
+                                               Try
+                                                   If index >= answers.Length Then Throw New Exception("Unexpected window: " & top.Text)
+                                                   index += 1
+                                                   answers(index - 1)(top)
+                                               Catch ex As Exception
+                                                   If failure Is Nothing Then failure = ex
+                                                   top.DialogResult = DialogResult.Cancel
+                                               End Try
+                                           End Sub
+                    timer.Start()
+                    action()
+                End Using
+                If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+                Assert.Equal(answers.Length, index)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An answer for a message box: checks its caption and presses the button given.
+    ''' </summary>
+    Function Reply(caption As String, button As DialogResult) As Action(Of Form)
+        Return Sub(box As Form)
+                   Assert.Equal(caption, box.Text)
+                   box.DialogResult = button
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' NortaTec's own version, which My.Application gives the program here: the entry assembly
+    ''' is the test runner's, so it reads the assembly that asked first, the program at start-up.
+    ''' </summary>
+    ReadOnly Property ProgramVersion As Version
+        Get
+            Return GetType(MainFrm).Assembly.GetName().Version
+        End Get
+    End Property
+End Module
+
+Public Class HelpMenuJobs
+
+    <Fact>
+    Public Sub EachBuildsAboutFormOpensWithTheVersion()
+        StartFresh()
+        Dim build As CompanyBuild = CoilSelectionBuild
+        Try
+            ' The DalnoVia build's own form reads ClickOnce's version only where it is deployed so.
+            For Each company As CompanyBuild In {CompanyBuild.Dortatro, CompanyBuild.DalnoVia}
+                CoilSelectionBuild = company
+                Answer(Sub() Main.AboutToolStripMenuItem.PerformClick(),
+                       Sub(form As Form)
+                           Dim version As Label, close As Button
+                           If company = CompanyBuild.DalnoVia Then
+                               Dim about As FormAboutDalnoVia = Assert.IsType(Of FormAboutDalnoVia)(form)
+                               version = about.LabelAboutDalnoViaVersion : close = about.ButtonAboutDalnoViaClose
+                           Else
+                               Dim about As About = Assert.IsType(Of About)(form)
+                               version = about.LabelAboutVersion : close = about.ButtonAboutClose
+                           End If
+                           Assert.Equal("Version " & ProgramVersion.ToString, version.Text)
+                           close.PerformClick()
+                       End Sub)
+            Next
+        Finally
+            CoilSelectionBuild = build
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The update host is this machine (tests/setup.sh maps it to 127.0.0.1), served here from a
+    ''' folder that holds the build's .appinstaller.
+    ''' </summary>
+    <Fact>
+    Public Sub CheckForUpdateReportsANewerAndAnEqualVersion()
+        Dim site As String = Path.Combine(Path.GetTempPath(), "nortatec-updates-" & Guid.NewGuid.ToString("N"))
+        Dim folder As String = Path.Combine(site, "apps", "coilselection", "dortatro")
+        Directory.CreateDirectory(folder)
+        Dim installer As String = Path.Combine(folder, "CoilSelectionMSIX.appinstaller")
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server 80 --bind 127.0.0.1 --directory " & site) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Try
+            Dim ready As Boolean = False
+            For tries As Integer = 1 To 50
+                Try
+                    Using client As New Net.Sockets.TcpClient("127.0.0.1", 80)
+                        ready = True
+                    End Using
+                    Exit For
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Assert.True(ready, "No HTTP server on 127.0.0.1:80")
+
+            StartFresh()
+            Dim v As Version = ProgramVersion
+            File.WriteAllText(installer, AppInstaller(New Version(v.Major, v.Minor, v.Build + 1, 0)))
+            Answer(Sub() Main.CheckForUpdateToolStripMenuItem.PerformClick(), Reply("Update Available", DialogResult.Cancel))
+            File.WriteAllText(installer, AppInstaller(v))
+            Answer(Sub() Main.CheckForUpdateToolStripMenuItem.PerformClick(), Reply("Latest version installed", DialogResult.OK))
+        Finally
+            server.Kill()
+            server.WaitForExit()
+            Directory.Delete(site, True)
+        End Try
+    End Sub
+
+    Private Shared Function AppInstaller(version As Version) As String
+        Return "<?xml version=""1.0"" encoding=""utf-8""?>" & vbLf &
+               "<AppInstaller xmlns=""http://schemas.microsoft.com/appx/appinstaller/2018"" Version=""" & version.ToString & """ Uri=""http://updates.example/apps/coilselection/dortatro/CoilSelectionMSIX.appinstaller"">" & vbLf &
+               "  <MainBundle Name=""CoilSelection"" Version=""" & version.ToString & """ Uri=""http://updates.example/apps/coilselection/dortatro/CoilSelection.msixbundle"" />" & vbLf &
+               "</AppInstaller>"
+    End Function
+
+    ''' <summary>
+    ''' Mono opens a web or mail address only through an opener such as xdg-open, which this
+    ''' machine lacks: Process.Start fails at once and each item falls back to its message.
+    ''' </summary>
+    <Fact>
+    Public Sub DownloadPageAndContactUsFallBackToTheirAddresses()
+        StartFresh()
+        Answer(Sub() Main.DownloadPageToolStripMenuItem.PerformClick(),
+               Reply("Open download page?", DialogResult.OK), Reply("Unable to open download page.", DialogResult.OK))
+        Answer(Sub() Main.ContactUsToolStripMenuItem.PerformClick(), Reply("Contact Us", DialogResult.OK))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsFormShowsTheUserSettingsAndDataPath()
+        StartFresh()
+        Answer(Sub() Main.DebugInfoToolStripMenuItem.PerformClick(),
+               Sub(form As Form)
+                   Dim rows As Dictionary(Of String, Object) = Assert.IsType(Of FormDebug)(form).DataGridViewUserSettings.Rows.Cast(Of DataGridViewRow) _
+                       .Where(Function(r) Not r.IsNewRow).ToDictionary(Function(r) CStr(r.Cells(0).Value), Function(r) r.Cells(1).Value)
+                   Assert.Equal(ProgramVersion.ToString, rows("xml setting: LastVersionRan"))
+                   Assert.Equal(strDataPath, rows("Data Path"))
+                   Assert.Equal("", rows("Update Notice"))
+                   form.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFailedSaveShowsTheErrorReport()
+        StartFresh()
+        ' The coil tag column holds 20 characters.
+        Dim tag As New String("T"c, 25)
+        Run(Sub() Main.cbCoilTag.Text = tag)
+        Answer(Sub() SaveData(rsTemp, Main),
+               Sub(form As Form)
+                   Dim report As String = Assert.IsType(Of FormError)(form).TextBoxErrorMessage.Text
+                   Assert.StartsWith("Error: The field is too small", report)
+                   Assert.Contains("Database CoilTag size: 20", report)
+                   Assert.Contains("System CoilTag: " & tag, report)
+                   form.Close()
+               End Sub)
+        Run(Sub()
+                Main.cbCoilTag.Text = "-"
+                Main.Close()
+            End Sub)
+    End Sub
+
+End Class
