@@ -84,8 +84,10 @@ Partial Friend Class MainFrm
         End Try
         rsTemp = Nothing
         Coildb = Nothing
-        ' With the database closed, the handlers must not save into it.
+        ' With the database closed, the handlers must not save into it (nor the circuit grid,
+        ' whose selection Mono clears while disposing it, rerun the coil).
         bolLoadflag = False
+        CoilsRan = False
         startupDone = False
     End Sub
 
