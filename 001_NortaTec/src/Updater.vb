@@ -12,7 +12,7 @@ Public Class Updater
     Public ReadOnly appTestDownloadLink As String = "http://updates.example/apps/coilselection/test/index.html" 'The Link to go the the download page
     Public ReadOnly appTELVINIAInstallerPath As String = "http://updates.example/apps/coilselection/telvinia/TELVINIACoilSelectionMSIX.appinstaller" 'This is the file the coil selection software uses to download and update the program
     Public ReadOnly appTELVINIADownloadLink As String = "http://updates.example/apps/coilselection/telvinia/index.html" 'The Link to go the the download page
-    Public ReadOnly programDataPath As String = "\Dortatro\CoilSelection\" 'The path that the installers are to be copied to
+    Public ReadOnly programDataPath As String = "\Dortatro\CoilSelection\".Replace("\"c, Path.DirectorySeparatorChar) 'The path that the installers are to be copied to
 
     'The code is made to be modular, so new companies can be added as identified, simply add the text, the path, a new entry in UpdateCompany enum, and update all IF statements as needed
     Enum UpdateCompany

@@ -57,6 +57,37 @@ Friend Module ModalAnswers
     End Property
 End Module
 
+''' <summary>
+''' Ctrl and Shift held down on the test display through the X test extension, as a user holds
+''' them: the program reads them from the X events of its focused window.
+''' </summary>
+Friend Module CtrlShift
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Function XOpenDisplay(name As IntPtr) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Function XKeysymToKeycode(display As IntPtr, keysym As IntPtr) As Byte
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Function XCloseDisplay(display As IntPtr) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libXtst.so.6")> Private Function XTestFakeKeyEvent(display As IntPtr, keycode As UInteger, isPress As Boolean, delay As UIntPtr) As Integer
+    End Function
+
+    ''' <summary>Presses (or lets go of) Ctrl and Shift over the active form; call on the form thread.</summary>
+    Sub Hold(down As Boolean)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        For Each keysym As Integer In {&HFFE3, &HFFE1}
+            XTestFakeKeyEvent(display, XKeysymToKeycode(display, New IntPtr(keysym)), down, UIntPtr.Zero)
+        Next
+        ' Closing the connection sends the events.
+        XCloseDisplay(display)
+        Dim wanted As Keys = If(down, Keys.Control Or Keys.Shift, Keys.None)
+        For tries As Integer = 1 To 100
+            Application.DoEvents()
+            If Control.ModifierKeys = wanted Then Exit For
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+End Module
+
 Public Class HelpMenuJobs
 
     <Fact>
@@ -144,8 +175,17 @@ Public Class HelpMenuJobs
     End Sub
 
     <Fact>
-    Public Sub SettingsFormShowsTheUserSettingsAndDataPath()
+    Public Sub CtrlShiftOnHelpShowsTheSettingsWithTheirValues()
         StartFresh()
+        Run(Sub()
+                Main.HelpToolStripMenuItem.PerformClick()
+                Assert.False(Main.DebugInfoToolStripMenuItem.Available)
+                Main.Activate()
+                Hold(True)
+                Main.HelpToolStripMenuItem.PerformClick()
+                Hold(False)
+                Assert.True(Main.DebugInfoToolStripMenuItem.Available AndAlso Main.ViewDatabaseToolStripMenuItem.Available)
+            End Sub)
         Answer(Sub() Main.DebugInfoToolStripMenuItem.PerformClick(),
                Sub(form As Form)
                    Dim rows As Dictionary(Of String, Object) = Assert.IsType(Of FormDebug)(form).DataGridViewUserSettings.Rows.Cast(Of DataGridViewRow) _
