@@ -86,7 +86,7 @@ Partial Friend Class MainFrm
         cbCasing.Text = "Flanged"
 
         cbCircuting.Items.Clear()
-        cbCircuting.Items.AddRange(New Object() {"No Circuit Splits", "Intertwine Split (50/50)", "Intertwine/Face Split(25/25/25/25)", "Face Split (1 to 4)"})
+        cbCircuting.Items.AddRange(New Object() {"No Circuit Splits", "Intertwine Split (50/50)", "Intertwine/Face Split (25/25/25/25)", "Face Split (1 to 4)"})
         cbCircuting.Text = CStr(cbCircuting.Items(0))
 
         cbConnections.Items.Clear()

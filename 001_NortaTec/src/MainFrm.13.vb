@@ -51,18 +51,28 @@ Partial Friend Class MainFrm
                                      New String() {"Circuit Ratio", "Circuits", "Circuit Load (tons)", "Refrig. PD (psi)"})
         Dim columns As Integer() = If(isWater, New Integer() {1, 3, 4, 5, 6}, New Integer() {1, 3, 5, 6})
 
-        dgvCircuitGrid.Rows.Clear()
-        dgvCircuitGrid.Columns.Clear()
-        For c As Integer = 0 To headers.Length - 1
-            dgvCircuitGrid.Columns.Add("col" & c, headers(c))
-            dgvCircuitGrid.Columns(c).DefaultCellStyle.Format = If(c = 1, "0", "0.0###")
-        Next c
-        For n As Integer = 1 To Math.Min(intGoodCircuits, Serp.GetUpperBound(0))
-            Dim row As Integer = dgvCircuitGrid.Rows.Add()
-            For c As Integer = 0 To columns.Length - 1
-                dgvCircuitGrid.Rows(row).Cells(c).Value = Serp(n, columns(c))
+        Dim count As Integer = Math.Min(intGoodCircuits, Serp.GetUpperBound(0))
+
+        ' A row picked in the grid runs the same circuits again from inside the grid's selection
+        ' change: then the rows stay as they are and only their values are renewed.
+        Dim same As Boolean = (dgvCircuitGrid.Rows.Count = count AndAlso dgvCircuitGrid.Columns.Count = headers.Length)
+        For n As Integer = 1 To count
+            same = same AndAlso dgvCircuitGrid.Columns(2).HeaderText = headers(2) AndAlso CSng(dgvCircuitGrid.Rows(n - 1).Cells(0).Value) = Serp(n, 1)
+        Next n
+        If Not same Then
+            dgvCircuitGrid.Rows.Clear()
+            dgvCircuitGrid.Columns.Clear()
+            For c As Integer = 0 To headers.Length - 1
+                dgvCircuitGrid.Columns.Add("col" & c, headers(c))
+                dgvCircuitGrid.Columns(c).DefaultCellStyle.Format = If(c = 1, "0", "0.0###")
             Next c
-            If Serp(n, 1) = ACD.SER Then dgvCircuitGrid.Rows(row).Selected = True
+            dgvCircuitGrid.Rows.Add(count)
+        End If
+        For n As Integer = 1 To count
+            For c As Integer = 0 To columns.Length - 1
+                dgvCircuitGrid.Rows(n - 1).Cells(c).Value = Serp(n, columns(c))
+            Next c
+            If Not same AndAlso Serp(n, 1) = ACD.SER Then dgvCircuitGrid.Rows(n - 1).Selected = True
         Next n
         dgvCircuitGrid.Visible = True
     End Sub
