@@ -160,6 +160,13 @@ Public Class RunCoilJobs
 
                 Select_(Main.txLDB, "90")
                 Assert.True(Number(Main.txLDB) >= 90)
+
+                ' Above 50 psig a standard steam coil of up to 2 rows is single pass, connected at
+                ' the opposite end, with the 0.049 wall.
+                Main.txEWT.Text = "60"
+                Assert.Equal({"Steam Pressure Notice", "WARNING"}, PressRun())
+                Assert.Equal({"Opposite End", "0.049"}, {Main.cbHand.Text, Main.cbTubeWall.Text})
+                Assert.StartsWith("5SS - 1 - ", Main.txModel.Text)
                 Main.Close()
             End Sub)
     End Sub
