@@ -22,6 +22,10 @@ Module Coil_CXAdvanced
 
     Public coilOptions As New CoilConstruction
 
+    ' BravaTo's condenser (BravaTo.clsCondenser), late-bound, and the folder it was loaded from.
+    Private oCondenser As Object
+    Private sCondenserFolder As String
+
 
 #Region " Advanced UI Initialization "
 
@@ -56,7 +60,86 @@ Module Coil_CXAdvanced
 
 #Region " Load Data Files "
 
+    ''' <summary>
+    ''' Fills the advanced lists from a new condenser's Valid* lists (a new one offers the options
+    ''' of every tube size), chooses the mode and circuits the record was saved with, shows the
+    ''' controls of that mode and clears the results.
+    ''' </summary>
     Public Sub AdvLoadControls(ByVal sMode As String, ByRef rs As DAO.Recordset)
+        bAdvOptionsLoaded = False
+        oCondenser = Nothing
+        If AdvCondenser() Is Nothing Then Return
+
+        coilOptions.LoadOptionsFromArray(oCondenser.ValidCoilOptions.ToArray)
+        coilOptions.LoadRefrigerants(oCondenser.ValidRefrigerantNames.ToArray, oCondenser.ValidRefrigerants.ToArray)
+        AdvFillList(MainFrm.adv_cbTubeDia, coilOptions.TubeDiameters)
+        AdvFillList(MainFrm.adv_cbTubeMatl, coilOptions.TubeMaterials)
+        AdvFillList(MainFrm.adv_cbTubeWall, coilOptions.TubeWalls)
+        AdvFillList(MainFrm.adv_cbFinMatl, coilOptions.FinMaterials)
+        AdvFillList(MainFrm.adv_cbFinThickness, coilOptions.FinThicknesses)
+        AdvFillList(MainFrm.adv_cbFluid, coilOptions.Refrigerants)
+        AdvFillList(MainFrm.adv_cbConnType, oCondenser.ValidConnectionMaterials)
+
+        ' A fin surface such as "3S (1 X 0.866)" is the tube size in eighths and the fin type.
+        Dim finTypes As New List(Of String)
+        For Each sSurface As String In oCondenser.ValidFinSurfaces
+            If Not finTypes.Contains(Mid(sSurface, 2, 1)) Then finTypes.Add(Mid(sSurface, 2, 1))
+        Next
+        AdvFillList(MainFrm.adv_cbFinType, finTypes)
+
+        rs.Seek("=", SeekValue)
+        If AdvExecutionModeFromString(rs.Fields("Mode").Value.ToString) <> "" Then sMode = rs.Fields("Mode").Value.ToString
+        MainFrm.adv_cbMode.Text = UCase(sMode)
+        ' The circuits of the last run; AdvLoadDataToForm leaves the list alone.
+        If rs.Fields("Cir").Value > 0 Then MainFrm.adv_cbNumCircuits.Text = CStr(rs.Fields("Cir").Value)
+        MainFrm.TabCXAdv.Text = AdvTabTitle(sMode)
+        AdvShowHideControls(AdvExecutionModeFromString(sMode))
+        AdvClearOutputs()
+        bAdvOptionsLoaded = True
+    End Sub
+
+    ''' <summary>
+    ''' The folder BravaTo.dll and its data files are read from: the folder chosen on the Test
+    ''' menu (entry 2), otherwise the program's own.
+    ''' </summary>
+    Private Function AdvDataFolder() As String
+        If MainFrm.ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 2 Then Return MainFrm.xmlSettings.Retrieve("CustomPRINOVIODataFolder")
+        Return AppDomain.CurrentDomain.BaseDirectory
+    End Function
+
+    ''' <summary>
+    ''' The condenser, loaded by path from the data folder as the PRINOVIO coils load BravaTo. A
+    ''' change of folder loads a new one; Nothing, after a message, when the library cannot be
+    ''' loaded.
+    ''' </summary>
+    Private Function AdvCondenser() As Object
+        Dim sFolder As String = AdvDataFolder()
+        If oCondenser Is Nothing OrElse sFolder <> sCondenserFolder Then
+            Try
+                Dim prinovioAssembly As System.Reflection.Assembly = System.Reflection.Assembly.LoadFile(IO.Path.Combine(sFolder, "BravaTo.dll"))
+                oCondenser = Activator.CreateInstance(prinovioAssembly.GetType("BravaTo.clsCondenser"))
+                oCondenser.DataFilePath = sFolder
+                sCondenserFolder = sFolder
+            Catch ex As Exception
+                oCondenser = Nothing
+                ' The inputs wait for lists from a condenser that loads.
+                bAdvOptionsLoaded = False
+                MsgBox("Could not load BravaTo.dll from " & sFolder & "." & vbCrLf & ex.Message, vbExclamation, PRINOVIODesc)
+            End Try
+        End If
+        Return oCondenser
+    End Function
+
+    ''' <summary>
+    ''' Replaces a list's entries and keeps the text shown.
+    ''' </summary>
+    Private Sub AdvFillList(ByVal cbList As ComboBox, ByVal oItems As IEnumerable)
+        Dim sText As String = cbList.Text
+        cbList.Items.Clear()
+        For Each oItem As Object In oItems
+            cbList.Items.Add(oItem)
+        Next
+        cbList.Text = sText
     End Sub
 
 #End Region
@@ -78,8 +161,110 @@ Module Coil_CXAdvanced
 #End Region
 
 #Region " Load From Form To Coil "
+    ''' <summary>
+    ''' Puts the advanced tab's inputs on the condenser for the mode chosen and shows that mode's
+    ''' controls, the other air flow and, in rating, the circuits offered. The tube and fin
+    ''' materials and thicknesses go on before the tube size, and the fin size, EDB and elevation
+    ''' before the air flow, as the condenser works its values out from those held. False until
+    ''' the lists are loaded, for an unknown mode, or with no condenser.
+    ''' </summary>
     Public Function AdvLoadInputsToCondenser() As Boolean
-        Return False
+        If Not bAdvOptionsLoaded Then Return False
+        Dim sMode As String = AdvExecutionModeFromString(MainFrm.adv_cbMode.Text)
+        If sMode = "" OrElse AdvCondenser() Is Nothing Then Return False
+
+        AdvShowHideControls(sMode)
+        MainFrm.TabCXAdv.Text = AdvTabTitle(MainFrm.adv_cbMode.Text)
+
+        Dim bRate As Boolean = (sMode = MODE_RATE)
+        Dim bReclaim As Boolean = (sMode = MODE_RECLAIM)
+        With MainFrm
+            ' Reads the limits again, on or off as the Admin menu has them.
+            oCondenser.ClearLimits(Not bolProgramLimits)
+            oCondenser.ExecutionMode = sMode
+
+            oCondenser.TubeMatl = .adv_cbTubeMatl.Text
+            oCondenser.TubeThickness = Val(.adv_cbTubeWall.Text)
+            oCondenser.RifledTube = .adv_chkRifled.Checked
+            oCondenser.FinMatl = .adv_cbFinMatl.Text
+            oCondenser.FinThickness = Val(.adv_cbFinThickness.Text)
+            oCondenser.TubeOD = AdvTubeDiameterInEighths(Trim(.adv_cbTubeDia.Text))
+            oCondenser.FIN_TYPE = Trim(.adv_cbFinType.Text)
+            oCondenser.FinHeight = Val(.adv_txFinH.Text)
+            oCondenser.FinLength = Val(.adv_txFinL.Text)
+            oCondenser.FFInside = Val(.adv_txInsideTubeFF.Text)
+            oCondenser.FFOutside = Val(.adv_txOutsideSurfaceFF.Text)
+            oCondenser.Conn_Tube = .adv_cbConnType.Text
+            oCondenser.SameEnd = .adv_chkSameEnd.Checked
+            oCondenser.FlowType = .adv_cbFlowType.SelectedIndex
+
+            ' The refrigerant's number from the list; a name not listed goes on as it is, and the
+            ' condenser refuses it.
+            Dim iRef As Integer = Array.IndexOf(coilOptions.Refrigerants, UCase(Replace(Trim(.adv_cbFluid.Text), "-", "")))
+            If iRef >= 0 Then
+                oCondenser.Ref = coilOptions.RefrigerantValues(iRef)
+            Else
+                oCondenser.RefFileName = Trim(.adv_cbFluid.Text)
+                oCondenser.Ref = 0
+            End If
+            oCondenser.CondTemp = Val(.adv_txCondTemp.Text)
+            oCondenser.VaporTemp = Val(.adv_txVaporTemp.Text)
+            oCondenser.HotGasHeaderLength = Val(.adv_txHotGasHeaderLen.Text)
+            oCondenser.DrainHeaderLength = Val(.adv_txDrainHeaderLen.Text)
+            oCondenser.LiquidHeaderLength = Val(.adv_txLiquidHeaderLen.Text)
+
+            oCondenser.EDB = Val(.adv_txEDB.Text)
+            oCondenser.ALTD = Val(.adv_txElevation.Text)
+            If .adv_optACFM.Checked Then
+                oCondenser.ACFM = Val(ConvertString(.adv_txInputCFM.Text))
+                .adv_lblOutputCFM.Text = String.Format("{0:###,##0}", oCondenser.SCFM)
+            Else
+                oCondenser.SCFM = Val(ConvertString(.adv_txInputCFM.Text))
+                .adv_lblOutputCFM.Text = String.Format("{0:###,##0}", oCondenser.ACFM)
+            End If
+
+            ' Rating takes the coil as given. Selection and reclaim choose rows, fins and
+            ' circuits for a capacity or leaving air temperature.
+            If bRate Then
+                oCondenser.Rows = CInt(Val(.adv_cbRows.Text))
+                oCondenser.FPI = CInt(Val(.adv_cbFpi.Text))
+                oCondenser.Circuits = CInt(Val(.adv_cbNumCircuits.Text))
+                ' Full circuits: the subcooler box counts tubes. User circuits: it counts circuits of
+                ' the given tubes each, beside the condensing circuits' tubes.
+                If .adv_optFullCircuits.Checked Then
+                    oCondenser.Tubes = 0
+                    oCondenser.ScCircuits = 0
+                    oCondenser.ScTubes = Val(.adv_txSubCoolerTubes.Text)
+                Else
+                    oCondenser.Tubes = Val(.adv_txTubesPerCircuit.Text)
+                    oCondenser.ScCircuits = CInt(Val(.adv_txSubCoolerTubes.Text))
+                    oCondenser.ScTubes = Val(.adv_txSubCoolerTubesPerCirc.Text)
+                End If
+                oCondenser.TargetCapacity = 0
+                oCondenser.TargetLDB = 0
+                oCondenser.TargetLRT = 0
+            Else
+                oCondenser.Rows = 0
+                oCondenser.FPI = 0
+                oCondenser.Circuits = 0
+                oCondenser.Tubes = 0
+                oCondenser.ScCircuits = 0
+                oCondenser.ScTubes = 0
+                oCondenser.TargetCapacity = Val(ConvertString(.adv_txTotalBTU.Text))
+                oCondenser.TargetLDB = Val(.adv_txLDB.Text)
+                oCondenser.TargetLRT = If(bReclaim, 0, Val(.adv_txLeavingLWTGPM.Text))
+            End If
+
+            ' Reclaim shares the system's heat of rejection (or refrigerant flow) by a
+            ' condensing load within a largest refrigerant pressure drop.
+            oCondenser.TargetLoadPct = If(bReclaim, Val(.rec_txCondLoad.Text), 0)
+            oCondenser.THR = If(bReclaim, Val(ConvertString(.rec_txTHR.Text)), 0)
+            oCondenser.Wr = If(bReclaim, Val(ConvertString(.rec_txFlowRate.Text)), 0)
+            If bReclaim Then oCondenser.MaxRefPd = Val(.rec_txMaxRefPD.Text)
+        End With
+
+        If bRate Then AdvSetCircuitGrid() Else MainFrm.adv_dgvCircuitGrid.Visible = False
+        Return True
     End Function
 
 #End Region
@@ -120,8 +305,128 @@ Module Coil_CXAdvanced
         bXferOK = AdvLoadInputsToCondenser()
         If Not bXferOK Then Return
 
-        Return
+        ' The mode chosen runs; its messages show under the inputs, and its output tab only when
+        ' it gives a coil.
+        sExecString = AdvExecutionModeFromString(MainFrm.adv_cbMode.Text)
+        bShowRatingTab = False
+        bShowSelectionTab = False
+        bShowReclaimTab = False
+        If sExecString = MODE_RATE Then AdvClearOutputs()
+        bLoadOK = (oCondenser.Execute() = 0)
+        AdvShowErrors()
+        If Not bLoadOK Then
+            AdvShowOutputTabs(False)
+            Return
+        End If
 
+        With MainFrm
+            .adv_txFaceVel.Text = RFormat(oCondenser.FVOperating, 8)
+            .adv_txAPD.Text = RFormat(oCondenser.OutAPD(1), 8)
+            .adv_txNumCircuits.Text = CStr(oCondenser.OutNCirc(1))
+            .adv_txFluidPD.Text = RFormat(oCondenser.OutDelPrCoil(1), 8)
+            .ARINoticeAdvanced.Text = If(bolShowARInotices AndAlso Not oCondenser.IsAHRICertified, ARINotCertified, "")
+
+            Select Case sExecString
+                Case MODE_RATE
+                    bShowRatingTab = True
+                    .adv_txTotalBTU.Text = String.Format("{0:###,##0}", oCondenser.OutQcoil(1))
+                    .adv_txLDB.Text = RFormat(oCondenser.OutLDB(1), 8)
+                    .adv_txLeavingLWTGPM.Text = RFormat(oCondenser.OutTrq10(1), 8)
+                    .adv_txTrq20.Text = RFormat(oCondenser.OutTrq20(1), 8)
+                    .adv_txPrq20.Text = RFormat(oCondenser.OutPrq20(1), 8)
+                    .adv_txQcds.Text = RFormat(oCondenser.OutQcds(1), 8)
+                    .adv_txrQdsQcds.Text = RFormat(oCondenser.OutrQdsQcds(1), 8)
+                    .adv_txGLIDEi.Text = RFormat(oCondenser.OutGLIDEi(1), 8)
+                    .adv_txNtsc.Text = RFormat(oCondenser.Ntsc, 8)
+                    .adv_txQsub.Text = RFormat(oCondenser.Qsub, 8)
+                    .adv_txNcsc.Text = RFormat(oCondenser.Ncsc, 8)
+                    .adv_txDelPrsc.Text = RFormat(oCondenser.OutDelPrsc(1), 8)
+                    .adv_txTrq10.Text = RFormat(oCondenser.OutTrq10(1), 8)
+                    .adv_txAmtSubcooling.Text = RFormat(oCondenser.OutAmtSubcooling(1), 8)
+                    .adv_txDelPrCoil.Text = RFormat(oCondenser.OutDelPrCoil(1), 8)
+                    .adv_txQcoil.Text = RFormat(oCondenser.OutQcoil(1), 8)
+                    .adv_txOutConnLL.Text = oCondenser.OutConnLL(1)
+                    .adv_txOutConnDL.Text = oCondenser.OutConnDL(1)
+                    .adv_txOutConnHG.Text = oCondenser.OutConnHG(1)
+                    .adv_txCoilRefCharge.Text = RFormat(oCondenser.OutCoilRefCharge(1), 8)
+                    .adv_txTotalRefCharge.Text = RFormat(oCondenser.OutTotalRefCharge(1), 8)
+                    .adv_txFloodRefCharge.Text = RFormat(oCondenser.OutFloodRefCharge(1), 8)
+                    .lblFaceArea.Text = "Face Area " & RFormat(oCondenser.FA, 8) & " sq ft"
+                    .lblSf.Text = "Tube Spacing " & RFormat(oCondenser.Sf, 8) & " in"
+                    .lblDotDit.Text = "Tube OD / ID " & RFormat(oCondenser.Dot, 8) & " / " & RFormat(oCondenser.Dit, 8) & " in"
+                    .lblNt.Text = "Tubes " & oCondenser.NumberTubes
+                    AdvLoadValidOptions()
+
+                Case MODE_SELECTION, MODE_RECLAIM
+                    ' Coil 1 is the coil chosen; coil 2, when there is one, the largest that fell
+                    ' short of the load.
+                    bShowSelectionTab = (sExecString = MODE_SELECTION)
+                    bShowReclaimTab = (sExecString = MODE_RECLAIM)
+                    iStart = 1
+                    iEnd = Math.Min(CInt(oCondenser.OutCount), 2)
+                    iStep = 1
+                    For iCoil As Integer = iStart To iEnd Step iStep
+                        If bShowSelectionTab Then
+                            AdvShowCoil(iCoil, If(iCoil = 1, .sel_lvHGConnections, .sel_lvHGConnections2),
+                                        If(iCoil = 1, {.sel_txRows, .sel_txFpi, .sel_txNumCircuits, .sel_txStandardCFM, .sel_txLDB, .sel_txHeatRejection, .sel_txAPD, .sel_txRPD, .sel_txConnLL, .sel_txConnHG, .sel_txCoilCharge, .sel_txTotalCharge, .sel_txFloodCharge},
+                                                      {.sel_txRows2, .sel_txFpi2, .sel_txNumCircuits2, .sel_txStandardCFM2, .sel_txLDB2, .sel_txHeatRejection2, .sel_txAPD2, .sel_txRPD2, .sel_txConnLL2, .sel_txConnHG2, .sel_txCoilCharge2, .sel_txTotalCharge2, .sel_txFloodCharge2}))
+                            Dim selBoxes As TextBox() = If(iCoil = 1, {.sel_txSatLiqTemp, .sel_txGlide, .sel_txLiqTempSc, .sel_txScTubes, .sel_txScCircuits, .sel_txActualSubcooling, .sel_txFlowRate},
+                                                                      {.sel_txSatLiqTemp2, .sel_txGlide2, .sel_txLiqTempSc2, .sel_txScTubes2, .sel_txScCircuits2, .sel_txActualSubcooling2, .sel_txFlowRate2})
+                            selBoxes(0).Text = RFormat(oCondenser.OutTrq20(iCoil), 8)
+                            selBoxes(1).Text = RFormat(oCondenser.OutGLIDEi(iCoil), 8)
+                            selBoxes(2).Text = RFormat(oCondenser.OutTrq10(iCoil), 8)
+                            selBoxes(3).Text = RFormat(oCondenser.OutSCTubes(iCoil), 8)
+                            selBoxes(4).Text = RFormat(oCondenser.OutSCCirc(iCoil), 8)
+                            selBoxes(5).Text = RFormat(oCondenser.OutAmtSubcooling(iCoil), 8)
+                            selBoxes(6).Text = RFormat(oCondenser.OutWr(iCoil), 8)
+                        Else
+                            AdvShowCoil(iCoil, If(iCoil = 1, .rec_lvHGConnections, .rec_lvHGConnections2),
+                                        If(iCoil = 1, {.rec_txRows, .rec_txFpi, .rec_txNumCircuits, .rec_txStandardCFM, .rec_txLDB, .rec_txHeatRejection, .rec_txAPD, .rec_txRPD, .rec_txConnLL, .rec_txConnHG, .rec_txCoilCharge, .rec_txTotalCharge, .rec_txFloodCharge},
+                                                      {.rec_txRows2, .rec_txFpi2, .rec_txNumCircuits2, .rec_txStandardCFM2, .rec_txLDB2, .rec_txHeatRejection2, .rec_txAPD2, .rec_txRPD2, .rec_txConnLL2, .rec_txConnHG2, .rec_txCoilCharge2, .rec_txTotalCharge2, .rec_txFloodCharge2}))
+                            Dim recBoxes As TextBox() = If(iCoil = 1, {.rec_txRefTempLvg, .rec_txGlide, .rec_txTargetCondLoad, .rec_txTargetTHR, .rec_txTargetFlowRate, .rec_txTargetQual},
+                                                                      {.rec_txRefTempLvg2, .rec_txGlide2, .rec_txTargetCondLoad2, .rec_txTargetTHR2, .rec_txTargetFlowRate2, .rec_txTargetQual2})
+                            recBoxes(0).Text = RFormat(oCondenser.OutTrq10(iCoil), 8)
+                            recBoxes(1).Text = RFormat(oCondenser.OutGLIDEi(iCoil), 8)
+                            recBoxes(2).Text = RFormat(oCondenser.TargetLoadPct, 8)
+                            recBoxes(3).Text = String.Format("{0:###,##0}", oCondenser.THR)
+                            recBoxes(4).Text = RFormat(oCondenser.OutWr(iCoil), 8)
+                            recBoxes(5).Text = RFormat(oCondenser.PCQual, 8)
+                        End If
+                    Next iCoil
+                    .sel_Panel2.Visible = (iEnd > 1)
+                    .rec_Panel2.Visible = (iEnd > 1)
+            End Select
+        End With
+
+        AdvShowOutputTabs(True)
+    End Sub
+
+    ''' <summary>
+    ''' One coil's column of the selection or reclaim tab: rows, FPI, circuits, standard CFM,
+    ''' leaving air, heat rejection, air and refrigerant pressure drops, the liquid and hot gas
+    ''' connections and the three charges, then the hot gas connections it could take.
+    ''' </summary>
+    Private Sub AdvShowCoil(ByVal iCoil As Integer, ByVal lvConnections As ListView, ByVal txBoxes As TextBox())
+        txBoxes(0).Text = CStr(oCondenser.OutRows(iCoil))
+        txBoxes(1).Text = CStr(oCondenser.OutFPI(iCoil))
+        txBoxes(2).Text = CStr(oCondenser.OutNCirc(iCoil))
+        txBoxes(3).Text = String.Format("{0:###,##0}", oCondenser.OutSCFM(iCoil))
+        txBoxes(4).Text = RFormat(oCondenser.OutLDB(iCoil), 8)
+        txBoxes(5).Text = String.Format("{0:###,##0}", oCondenser.OutQcoil(iCoil))
+        txBoxes(6).Text = RFormat(oCondenser.OutAPD(iCoil), 8)
+        txBoxes(7).Text = RFormat(oCondenser.OutDelPrCoil(iCoil), 8)
+        txBoxes(8).Text = oCondenser.OutConnLL(iCoil)
+        txBoxes(9).Text = oCondenser.OutConnHG(iCoil)
+        txBoxes(10).Text = RFormat(oCondenser.OutCoilRefCharge(iCoil), 8)
+        txBoxes(11).Text = RFormat(oCondenser.OutTotalRefCharge(iCoil), 8)
+        txBoxes(12).Text = RFormat(oCondenser.OutFloodRefCharge(iCoil), 8)
+
+        ' Size, velocity (fpm) and temperature drop of each hot gas connection; the list is keyed
+        ' from 0.
+        lvConnections.Items.Clear()
+        For k As Integer = 0 To oCondenser.OutConnHGListCount(iCoil) - 1
+            lvConnections.Items.Add(New ListViewItem(New String() {oCondenser.OutConnHGList(iCoil, k), RFormat(oCondenser.OutConnHGFPM(iCoil, k), 8), RFormat(oCondenser.OutConnHGDelT(iCoil, k), 8)}))
+        Next k
     End Sub
 #End Region
 
@@ -287,6 +592,12 @@ Module Coil_CXAdvanced
 
         Dim sMsg As String = ""
         Dim iOut As Int32
+        ' Every message of the condenser's last run, one a line.
+        For iOut = 1 To oCondenser.OutErrors_Count
+            sMsg &= oCondenser.OutErrors(iOut) & vbCrLf
+        Next iOut
+        MainFrm.txtNotes.Text = sMsg
+        MainFrm.txtNotes.Visible = (sMsg <> "")
     End Sub
 
 #End Region
@@ -307,14 +618,36 @@ Module Coil_CXAdvanced
         Dim j As Integer, iPass As Integer
         Dim dMinSerp As Double, dMaxSerp As Double, dLocSerp As Double, dFit As Double
 
+        ' One row and one list entry per circuit count the condenser offers for this coil, with
+        ' its serpentine (rows over tubes per circuit) and passes (tubes per circuit). The input
+        ' handlers stay idle while the list is refilled.
+        Dim oCircuits As ArrayList = oCondenser.ValidCircuits
+        Dim iRows As Integer = CInt(Val(MainFrm.adv_cbRows.Text))
+        sComboEntry = MainFrm.adv_cbNumCircuits.Text
+        bAdvOptionsLoaded = False
+        MainFrm.adv_cbNumCircuits.Items.Clear()
+        MainFrm.adv_dgvCircuitGrid.RowCount = Math.Max(oCircuits.Count, 1)
+        For j = 0 To oCircuits.Count - 1
+            MainFrm.adv_cbNumCircuits.Items.Add(Trim(oCircuits(j)))
+            dLocSerp = CalculateSerpentine(Val(MainFrm.adv_txFinH.Text), AdvTubeSpacing(Trim(MainFrm.adv_cbTubeDia.Text)), iRows, CInt(oCircuits(j)))
+            iPass = CInt(iRows / dLocSerp)
+            MainFrm.adv_dgvCircuitGrid.Rows(j).SetValues(Format(dLocSerp, "0.###"), iPass, Trim(oCircuits(j)))
+        Next j
+        MainFrm.adv_cbNumCircuits.Text = sComboEntry
+        bAdvOptionsLoaded = True
+        MainFrm.adv_dgvCircuitGrid.Visible = (oCircuits.Count > 0)
     End Sub
 
 #End Region
 
 #Region " Load Valid Options From Fin Database "
 
+    ''' <summary>
+    ''' The fin, tube and header records of the data files for the coil's tube size.
+    ''' </summary>
     Private Sub AdvLoadValidOptions()
         MainFrm.lstValidOptions.Items.Clear()
+        MainFrm.lstValidOptions.Items.AddRange(oCondenser.ValidCoilOptions.ToArray)
     End Sub
 #End Region
 
@@ -408,7 +741,7 @@ Module Coil_CXAdvanced
         rs.Fields("SameEnd").Value = MainFrm.adv_chkSameEnd.Checked     '54  (String)
         rs.Fields("ScCircuits").Value = CInt(Val(MainFrm.sel_txScCircuits.Text))  ' 55
         rs.Fields("ScTubes").Value = CDbl(Val(MainFrm.sel_txScTubes.Text))     ' 56 (String)
-        rs.Fields("TargetCapacity").Value = CDbl(Val(MainFrm.adv_txTotalBTU.Text))               ' 57
+        rs.Fields("TargetCapacity").Value = CDbl(Val(ConvertString(MainFrm.adv_txTotalBTU.Text)))               ' 57
         rs.Fields("TargetLDB").Value = CDbl(Val(MainFrm.adv_txLDB.Text))       ' 58
         rs.Fields("TargetLoadPct").Value = CDbl(Val(MainFrm.rec_txCondLoad.Text)) ' 59
         rs.Fields("TargetLRT").Value = CDbl(Val(MainFrm.adv_txLeavingLWTGPM.Text)) ' 60

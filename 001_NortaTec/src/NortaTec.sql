@@ -259,7 +259,7 @@ INSERT INTO TempCoilsBack (
    4000, 4000, '5/8', 0.02, 'CU', 0.006, 'Standard', 'Plain', 'No Circuit Splits', 'R-410A', 'Same End', 0, 0,
    0, 0, 0, 110, 120, 160, NULL),
   (7, 'CA', 'Heating', 'RATING', 'default', '0', 'NM', 'Dortatro', 1, 60, 89, 2, 12, 'AL', 'Flanged', 95, 0,
-   10000, 10000, '3/8', 0.017, 'CU', 0.006, 'W', 'Smooth', '-', 'R-22', 'Same End', 0, 0, 0, 0, 0, 0, 120, 160,
+   10000, 10000, '3/8', 0.014, 'CU', 0.0057, 'S', 'Smooth', '-', 'R-22', 'Same End', 0, 0, 0, 0, 0, 0, 120, 160,
    'L');
 INSERT INTO TempCoils SELECT * FROM TempCoilsBack;
 
