@@ -135,10 +135,12 @@ Partial Class MainFrm
 #Region "CX Advanced"
 
     ''' <summary>
-    ''' Swaps the standard tab for the advanced one and titles it from the advanced mode.
+    ''' Swaps the standard tab for the advanced one and titles it from the advanced mode. The
+    ''' advanced tab is chosen before the standard one goes (Mono shows no page otherwise).
     ''' </summary>
     Public Sub ShowAdvancedTab()
         TabControl1.TabPages.Add(TabCXAdv)
+        TabControl1.SelectedTab = TabCXAdv
         TabControl1.TabPages.Remove(TabStandard)
         TabControl1.Visible = True
         PanelStandard.Visible = False

@@ -167,4 +167,45 @@ Public Class CondenserAdvJobs
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The Test menu's folder supplies BravaTo's condenser and its data, in place of the
+    ''' program's own folder.
+    ''' </summary>
+    <Fact>
+    Public Sub TheTestMenusFolderSuppliesTheCondenser()
+        StartFresh()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "nortatec-bravato-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(folder)
+        Run(Sub()
+                Main.xmlSettings.Update("CustomPRINOVIODataFolder", folder)
+                Main.ToolStripComboBoxPRINOVIODataFiles.Items.Add(Path.GetFileName(folder))
+                Main.ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 2
+            End Sub)
+        ' No library there: a message, and the coil waits for one.
+        Answer(Sub() Main.cboCoilType.SelectedIndex = 6, Reply(PRINOVIODesc, DialogResult.OK))
+
+        ' The library without its data files offers no tubes and rates nothing.
+        For Each library As String In {"BravaTo.dll", "MelneNia.dll"}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, library), Path.Combine(folder, library))
+        Next
+        Run(Sub()
+                Main.cboCoilType.SelectedIndex = 0
+                Main.cboCoilType.SelectedIndex = 6
+                Assert.Empty(Main.adv_cbTubeDia.Items)
+                Main.adv_cbNumCircuits.Text = "10"
+                Main.btnAdvRun.PerformClick()
+                Assert.Contains("18120 - Cannot find Fin Surface", Main.txtNotes.Text)
+                Assert.DoesNotContain(Main.TabRating, Pages)
+
+                ' The program's own folder again.
+                Main.ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 1
+                Main.cboCoilType.SelectedIndex = 0
+                Main.cboCoilType.SelectedIndex = 6
+                Assert.Contains("3/8", Main.adv_cbTubeDia.Items.Cast(Of String))
+                Main.btnAdvRun.PerformClick()
+                Assert.Contains(Main.TabRating, Pages)
+                Main.Close()
+            End Sub)
+    End Sub
+
 End Class
