@@ -164,7 +164,7 @@ Partial Module Coil_General
                 ' Each replacement needs the exact imperial wording. If the note text changes,
                 ' that note stays unconverted.
                 nn = Replace(note, "If EDB is less than or equal to 32°F", "If EDB is less than or equal to 0°C")
-                nn = Replace(nn, "Test recommends 5 psig", "Test recommends 34.5 kPa")
+                nn = Replace(nn, CompanyName & " recommends 5 psig", CompanyName & " recommends 34.5 kPa")
                 nn = Replace(nn, "recommends Cooling Coil FV < 550 fpm", "recommends Cooling Coil FV < 2.794 m/s")
                 nn = Replace(nn, "below recommended minimum of 2.5 fps", "below recommended minimum of 0.8 m/s")
                 nn = Replace(nn, "Dehumidifying coils with fins taller than 60"" may experience moisture carryover.", "Dehumidifying coils with fins taller than 1524 mm may experience moisture carryover.")
@@ -190,11 +190,11 @@ Partial Module Coil_General
         ' Any build other than the two named here prints Test.png.
         Select Case CoilSelectionBuild
             Case CompanyBuild.Dortatro
-                img = New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\Dortatro.png"))
+                img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "Dortatro.png"))
             Case CompanyBuild.DalnoVia
-                img = New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\DalnoVia.png"))
+                img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "DalnoVia.png"))
             Case Else
-                img = New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\Test.png"))
+                img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "Test.png"))
         End Select
         img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
         ' GetBuffer returns the stream's own array, which stays usable after Close.
@@ -203,7 +203,7 @@ Partial Module Coil_General
 
         If TAHRI Then
             Dim msahri As New IO.MemoryStream
-            Dim imgahri As New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\410MarkAHRI.png"))
+            Dim imgahri As New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "410MarkAHRI.png"))
             imgahri.Save(msahri, System.Drawing.Imaging.ImageFormat.Png)
             hdr.BRAROTIA_AHRILogo = msahri.GetBuffer
             msahri.Close()
@@ -292,11 +292,11 @@ Partial Module Coil_General
                     If bolReportInSIUnits Then
                         Dim nn As String
                         nn = Replace(note, "If EDB is less than or equal to 32°F", "If EDB is less than or equal to 0°C")
-                        nn = Replace(nn, "Test recommends 5 psig", "Test recommends 34.5 kPa")
+                        nn = Replace(nn, CompanyName & " recommends 5 psig", CompanyName & " recommends 34.5 kPa")
                         nn = Replace(nn, "recommends Cooling Coil FV < 550 fpm", "recommends Cooling Coil FV < 2.794 m/s")
                         nn = Replace(nn, "below recommended minimum of 2.5 fps", "below recommended minimum of 0.8 m/s")
                         nn = Replace(nn, "Dehumidifying coils with fins taller than 60"" may experience moisture carryover.", "Dehumidifying coils with fins taller than 1524 mm may experience moisture carryover.")
-                        nn = Replace(nn, CStr(ACD.DP) & " psig is outside the range of 2-8 psig recommended for application.", (ACD.DP * 6.895).ToString("F2") & " kPa is outside the range of 13.79-55.16 kPa recommended for application.")
+                        nn = Replace(nn, CStr(ACD.DP) & " psi is outside the range of 2-8 psi recommended for application.", (ACD.DP * 6.895).ToString("F2") & " kPa is outside the range of 13.79-55.16 kPa recommended for application.")
                         MyRow("ACD_Note1") &= nn & vbLf & vbLf
                     Else
                         MyRow("ACD_Note1") &= note & vbLf & vbLf
@@ -312,11 +312,11 @@ Partial Module Coil_General
                 Dim img As Bitmap
                 Select Case CoilSelectionBuild
                     Case CompanyBuild.Dortatro
-                        img = New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\Dortatro.png"))
+                        img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "Dortatro.png"))
                     Case CompanyBuild.DalnoVia
-                        img = New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\DalnoVia.png"))
+                        img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "DalnoVia.png"))
                     Case Else
-                        img = New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\Test.png"))
+                        img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "Test.png"))
                 End Select
                 img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                 hdr.BRAROTIA_LOGO = ms.GetBuffer
@@ -324,7 +324,7 @@ Partial Module Coil_General
 
                 If TAHRI Then
                     Dim msahri As New IO.MemoryStream
-                    Dim imgahri As New Bitmap(Path.Combine(cstINIPath, "Reports\Logo\410MarkAHRI.png"))
+                    Dim imgahri As New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "410MarkAHRI.png"))
                     imgahri.Save(msahri, System.Drawing.Imaging.ImageFormat.Png)
                     hdr.BRAROTIA_AHRILogo = msahri.GetBuffer
                     msahri.Close()

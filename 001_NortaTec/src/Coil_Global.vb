@@ -116,10 +116,10 @@ Module Coil_Global
     Public intNumberCircuit As Integer 'integer that holds the total number of circuits on a coil selection
     Public boolIsNCS As Boolean = True
     ''' <summary>
-    ''' Evaluated once, when the module is first used. It always ends with a backslash, so a file
-    ''' name can be appended directly.
+    ''' Evaluated once, when the module is first used. It always ends with the path separator, so a
+    ''' file name can be appended directly.
     ''' </summary>
-    Public cstINIPath As String = My.Application.Info.DirectoryPath.ToString & "\"
+    Public cstINIPath As String = My.Application.Info.DirectoryPath.ToString & IO.Path.DirectorySeparatorChar
     ''' <summary>
     ''' Five rows by six columns, with indices 0..4 and 0..5.
     ''' </summary>

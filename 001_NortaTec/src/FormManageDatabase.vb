@@ -111,7 +111,7 @@ Public Class FormManageDatabase
     Private Function CreateBackup() As Boolean
         Dim backupFolder As String = GetBackupFolderDate()
         Directory.CreateDirectory(strDataPath + backupFolder)
-        MainFrm.CopyDatabase(strDataPath + databaseName + databaseExtension, strDataPath + backupFolder + "\" + databaseName + databaseExtension, False)
+        MainFrm.CopyDatabase(strDataPath + databaseName + databaseExtension, strDataPath + backupFolder + Path.DirectorySeparatorChar + databaseName + databaseExtension, False)
     End Function
 
     Private Sub ButtonCompactDatabase_Click(sender As System.Object, e As System.EventArgs) Handles ButtonCompactDatabase.Click

@@ -203,7 +203,7 @@ Friend Class JobTagDelete
                     rsCoilTag.MoveFirst()
                     TempFields = rsCoilTag.Fields("CoilType").Value
                     ' Maps the coil type code to the PrimaryKey value sought in rsTemp, from CW =
-                    ' 1 through CX = 6.
+                    ' 1 through CA = 7.
                     If TempFields = "CW" Then
                         SeekValue = 1
                     ElseIf TempFields = "HW" Then
@@ -216,16 +216,18 @@ Friend Class JobTagDelete
                         SeekValue = 5
                     ElseIf TempFields = "CX" Then
                         SeekValue = 6
+                    ElseIf TempFields = "CA" Then
+                        SeekValue = 7
                     End If
 
                     rsTemp.Index = "PrimaryKey"
                     rsTemp.Seek("=", SeekValue)
                     rsTemp.Edit()
                     ' Copies by field position into the rsTemp row for this coil type, so rsTemp
-                    ' must share CoilJobs' column order. Nulls become 1.
+                    ' must share CoilJobs' column order. Nulls stay Null.
                     For i = 0 To rsCoilTag.Fields.Count - 1
                         If IsDBNull(rsCoilTag.Fields(i).Value) Then
-                            rsTemp.Fields(i).Value = 1
+                            rsTemp.Fields(i).Value = DBNull.Value
                         Else : rsTemp.Fields(i).Value = Trim(rsCoilTag.Fields(i).Value)
                         End If
                     Next i
@@ -274,11 +276,11 @@ Friend Class JobTagDelete
                     For k = 1 To rsJobSel.RecordCount
                         PrintBatchTb.AddNew()
                         ' Fields are copied by position, so PrintBatch must list its columns in
-                        ' the same order as CoilJobs. Null fields are stored as 1 and text is
+                        ' the same order as CoilJobs. Null fields stay Null and text is
                         ' trimmed.
                         For i = 0 To rsJobSel.Fields.Count - 1
                             If IsDBNull(rsJobSel.Fields(i).Value) Then
-                                PrintBatchTb.Fields(i).Value = 1
+                                PrintBatchTb.Fields(i).Value = DBNull.Value
                             Else : PrintBatchTb.Fields(i).Value = Trim(rsJobSel.Fields(i).Value)
                             End If
 

@@ -62,7 +62,7 @@ Partial Class MainFrm
     ''' <summary>
     ''' After the If below, bolReportInSIUnits equals the new checked state.
     ''' </summary>
-    Private Sub ReportInSIUnitsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ReportInSIUnitsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ReportInSIUnitsToolStripMenuItem.Click
         ReportInSIUnitsToolStripMenuItem.Checked = Not ReportInSIUnitsToolStripMenuItem.Checked
         bolReportInSIUnits = Not ReportInSIUnitsToolStripMenuItem.Checked
 

@@ -269,7 +269,7 @@ Partial Friend Class MainFrm
 		bolLoadflag = True
 	End Sub
 	
-	Private Sub tsbSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbSave.Click
+	Private Sub tsbSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbSave.Click, mnuSave.Click
 		System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 		' The form is written to rsTemp first; the print batch and job saves that follow read from
 		' it.
@@ -279,7 +279,7 @@ Partial Friend Class MainFrm
 		System.Windows.Forms.Cursor.Current = Cursors.Default
 	End Sub
 	
-	Private Sub tsbPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbPrint.Click
+	Private Sub tsbPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbPrint.Click, mnuPrint.Click
 		Try
 			Dim prtDialog As New PrintDialog
 			' The dialog starts on the printer saved last time.
@@ -313,6 +313,24 @@ Partial Friend Class MainFrm
 			System.Windows.Forms.Cursor.Current = Cursors.Default
 			Me.Enabled = True
 		End Try
+	End Sub
+	
+	Private Sub mnuPrintBatch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintBatch.Click
+		frmBatchPrint.ShowDialog()
+	End Sub
+	
+	Private Sub mnuPrintSavedJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPrintSavedJob.Click
+		' A saved coil prints through the working row of its own type, so the form's coil type gets
+		' its row back afterwards.
+		Dim formSeekValue As Byte = SeekValue
+		bolPrintSavedJob = True
+		JobTagDelete.ShowDialog()
+		bolPrintSavedJob = False
+		SeekValue = formSeekValue
+	End Sub
+	
+	Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
+		Me.Close()
 	End Sub
 	
 	Private Sub dgvCircuitGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvCircuitGrid.KeyDown

@@ -248,10 +248,6 @@ Friend Class frmBatchPrint
                 control.Enabled = False
             Next
 
-            ' Create an event handler to fire when printing is done.
-
-            AddHandler PrintWorker.RunWorkerCompleted, AddressOf PrintingDone
-
             ' The printer name is passed as the worker argument, so DoWork reads no dialog state
             ' from the background thread.
             PrintWorker.RunWorkerAsync(dlgPrintCAD.PrinterSettings.PrinterName.ToString)
@@ -279,7 +275,7 @@ Friend Class frmBatchPrint
     ''' Called through RunWorkerCompleted once the worker finishes. It re-enables the form and
     ''' clears the batch state.
     ''' </summary>
-    Private Sub PrintingDone()
+    Private Sub PrintingDone() Handles PrintWorker.RunWorkerCompleted
 
         '   After printing is complete, reset the SortIndex parameters
         '   Blank them so as not to offset future batch printings

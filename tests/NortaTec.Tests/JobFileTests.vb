@@ -1,0 +1,133 @@
+Imports System.Windows.Forms
+Imports NortaTec
+Imports NortaTec.Coil_Global
+
+''' <summary>
+''' What the user does on the job forms, whose lists and buttons act when the mouse button is
+''' released.
+''' </summary>
+Friend Module JobForms
+    Sub Release(control As Control)
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+    End Sub
+
+    ''' <summary>Clicks the list's entry that starts with text.</summary>
+    Sub Pick(list As ListBox, text As String)
+        list.ClearSelected()
+        list.SelectedIndex = list.Items.Cast(Of Object).ToList.FindIndex(Function(item) CStr(item).StartsWith(text))
+        Assert.NotEqual(-1, list.SelectedIndex)
+        Release(list)
+    End Sub
+
+    ''' <summary>Runs the coil on the form under a job name and tag and saves it (File > Save).</summary>
+    Sub SaveCoil(job As String, tag As String, Optional answers As Action(Of Form)() = Nothing)
+        Run(Sub()
+                Main.txJobName.Text = job
+                Main.cbCoilTag.Text = tag
+            End Sub)
+        Answer(Sub() Main.btnRunCoil.PerformClick())
+        Answer(Sub() Main.mnuSave.PerformClick(), If(answers, {}))
+    End Sub
+
+    ''' <summary>The saved coils of a job, by tag, as the database holds them (on the form thread).</summary>
+    Function Saved(job As String) As Dictionary(Of String, Double)
+        Dim coils As New Dictionary(Of String, Double)
+        Dim rs As DAO.Recordset = Coildb.OpenRecordset("SELECT * FROM CoilJobs WHERE JobName = '" & job & "'")
+        Do Until rs.EOF
+            coils.Add(rs.Fields("ID").Value, rs.Fields("EDB").Value)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Return coils
+    End Function
+End Module
+
+Public Class JobFileJobs
+
+    <Fact>
+    Public Sub SavesATagAndAsksBeforeOverwritingIt()
+        StartFresh()
+        Run(Sub() Main.txEDB.Text = "78")
+        SaveCoil("Save job", "AHU-1")
+        Run(Sub() Assert.Equal(New Dictionary(Of String, Double) From {{"AHU-1", 78}}, Saved("Save job")))
+
+        Run(Sub() Main.txEDB.Text = "79")
+        SaveCoil("Save job", "AHU-1", {Reply("Overwrite Existing File?", DialogResult.No)})
+        Run(Sub() Assert.Equal(78, Saved("Save job")("AHU-1")))
+        SaveCoil("Save job", "AHU-1", {Reply("Overwrite Existing File?", DialogResult.Yes)})
+        Run(Sub() Assert.Equal(79, Saved("Save job")("AHU-1")))
+        Run(Sub() Main.Close())
+    End Sub
+
+    <Fact>
+    Public Sub OpensASavedCoil()
+        StartFresh()
+        Run(Sub() Main.txEDB.Text = "76")
+        SaveCoil("Open job", "AHU-2")
+        Answer(Sub() Main.tsbNew.PerformClick())
+        Run(Sub() Assert.Equal("default", Main.txJobName.Text))
+
+        Answer(Sub() Main.tsbOpen.PerformClick(),
+               Sub(form As Form)
+                   Dim open As FileOpen_Renamed = Assert.IsType(Of FileOpen_Renamed)(form)
+                   Pick(open.JobList, "Open job")
+                   Pick(open.TagList, "AHU-2")
+               End Sub)
+        Run(Sub()
+                Assert.Equal("Open job", Main.txJobName.Text)
+                Assert.False(Main.txJobName.Enabled)
+                Assert.Equal("AHU-2", Main.cbCoilTag.Text)
+                Assert.Equal("76", Main.txEDB.Text)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewEmptiesTheBatchAndBringsBackTheDefaultCoils()
+        StartFresh()
+        Run(Sub()
+                Main.BatchPrintingToolStripMenuItem.PerformClick()
+                Main.txEDB.Text = "77"
+            End Sub)
+        SaveCoil("New job", "AHU-3")
+        Answer(Sub() Main.tsbPrint.PerformClick(), PrintOK)
+        Run(Sub() Assert.Equal(1, Coildb.OpenRecordset("PrintBatch").RecordCount))
+
+        Answer(Sub() Main.tsbNew.PerformClick())
+        Run(Sub()
+                Assert.Equal(0, Coildb.OpenRecordset("PrintBatch").RecordCount)
+                Assert.Equal("default", Main.txJobName.Text)
+                Assert.Equal(Trim(Str(Coildb.OpenRecordset("TempCoilsBack").Fields("EDB").Value)), Main.txEDB.Text)
+                Main.BatchPrintingToolStripMenuItem.PerformClick()
+                Main.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DeletesATagThenTheWholeJob()
+        StartFresh()
+        SaveCoil("Delete job", "AHU-4")
+        SaveCoil("Delete job", "AHU-5")
+        Answer(Sub() Main.DeleteJobsToolStripMenuItem.PerformClick(),
+               Sub(form As Form)
+                   Dim files As JobTagDelete = Assert.IsType(Of JobTagDelete)(form)
+                   Assert.Equal("Delete", files.Delete.Text)
+                   Pick(files.JobList, "Delete job")
+                   Pick(files.TagList, "AHU-4")
+                   Release(files.Delete)
+                   Assert.Equal({"AHU-5"}, files.TagList.Items.Cast(Of String))
+                   Assert.Equal({"AHU-5"}, Saved("Delete job").Keys)
+                   Pick(files.JobList, "Delete job")
+                   Release(files.Delete)
+                   Assert.DoesNotContain("Delete job", files.JobList.Items.Cast(Of String))
+                   Release(files.Return_Renamed)
+               End Sub,
+               Reply("Remove Individual Coil?", DialogResult.Yes),
+               Reply("Remove Entire Job?", DialogResult.Yes))
+        Run(Sub()
+                Assert.Empty(Saved("Delete job"))
+                Main.Close()
+            End Sub)
+    End Sub
+
+End Class
