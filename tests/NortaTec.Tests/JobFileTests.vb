@@ -29,6 +29,17 @@ Friend Module JobForms
         Answer(Sub() Main.mnuSave.PerformClick(), If(answers, {}))
     End Sub
 
+    ''' <summary>
+    ''' An answer for a message box that tells of a refusal: checks its text (which Mono's message
+    ''' box keeps in msgbox_text) and closes it.
+    ''' </summary>
+    Function Refusal(message As String) As Action(Of Form)
+        Return Sub(box As Form)
+                   Assert.Equal(message, box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                   box.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
     ''' <summary>The saved coils of a job, by tag, as the database holds them (on the form thread).</summary>
     Function Saved(job As String) As Dictionary(Of String, Double)
         Dim coils As New Dictionary(Of String, Double)
@@ -126,6 +137,38 @@ Public Class JobFileJobs
                Reply("Remove Entire Job?", DialogResult.Yes))
         Run(Sub()
                 Assert.Empty(Saved("Delete job"))
+                Main.Close()
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The default job is kept, and so is the last saved coil of all: here the only one left once
+    ''' the default row is gone (as in a database brought in from elsewhere).
+    ''' </summary>
+    <Fact>
+    Public Sub RefusesToDeleteTheDefaultJobOrTheLastSavedCoil()
+        StartFresh()
+        SaveCoil("Last job", "AHU-10")
+        Answer(Sub() Main.DeleteJobsToolStripMenuItem.PerformClick(),
+               Sub(form As Form)
+                   Dim files As JobTagDelete = Assert.IsType(Of JobTagDelete)(form)
+                   Pick(files.JobList, "default")
+                   Release(files.Delete)
+                   Assert.Equal({"-"}, Saved("default").Keys)
+
+                   Coildb.Execute("DELETE * FROM CoilJobs WHERE JobName = 'default'")
+                   Pick(files.JobList, "Last job")
+                   Pick(files.TagList, "AHU-10")
+                   Release(files.Delete)
+                   Pick(files.JobList, "Last job")
+                   Release(files.Delete)
+                   Release(files.Return_Renamed)
+               End Sub,
+               Reply("Remove Entire Job?", DialogResult.Yes), Refusal("The default coil or job cannot be deleted!"),
+               Reply("Remove Individual Coil?", DialogResult.Yes), Refusal("The last coil or job cannot be deleted!"),
+               Reply("Remove Entire Job?", DialogResult.Yes), Refusal("The last coil or job cannot be deleted!"))
+        Run(Sub()
+                Assert.Equal({"AHU-10"}, Saved("Last job").Keys)
                 Main.Close()
             End Sub)
     End Sub

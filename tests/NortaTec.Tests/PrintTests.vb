@@ -32,6 +32,34 @@ Friend Module Printed
         End Using
     End Function
 
+    ''' <summary>Runs the coil on the form under a job name and tag, then File > Print (a print, or a
+    ''' place in the batch).</summary>
+    Sub PrintCoil(job As String, tag As String)
+        Run(Sub()
+                Main.txJobName.Text = job
+                Main.cbCoilTag.Text = tag
+            End Sub)
+        Answer(Sub() Main.btnRunCoil.PerformClick())
+        Answer(Sub() Main.mnuPrint.PerformClick(), PrintOK)
+    End Sub
+
+    ''' <summary>The batch form's print of the coils on its print list, once the print dialog is
+    ''' answered; returns when the printing is done.</summary>
+    Sub PrintTheList(batch As frmBatchPrint)
+        Release(batch.PrintAllCoils)
+        Dim until As Date = Date.Now.AddSeconds(60)
+        Do While batch.PrintProgress.Visible AndAlso Date.Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Assert.False(batch.PrintProgress.Visible)
+    End Sub
+
+    ''' <summary>The pages of a printed PDF's text.</summary>
+    Function Pages(text As String) As String()
+        Return text.Split(ChrW(12)).Where(Function(page) page.Trim <> "").ToArray
+    End Function
+
     ''' <summary>The print dialog's answer: its OK, on the printer it offers.</summary>
     ReadOnly Property PrintOK As Action(Of Form)
         Get
@@ -57,6 +85,168 @@ Public Class PrintJobs
         Run(Sub()
                 Assert.Contains("AHU-1", text)
                 Assert.Contains(Main.txTotalBTU.Text, text)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QueuesCoilsAndPrintsTheBatch()
+        StartFresh()
+        Dim job As String = "Batch " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
+        Try
+            PrintCoil(job, "AHU-6")
+            PrintCoil(job, "AHU-7")
+        Finally
+            Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
+        End Try
+        Answer(Sub() Main.mnuPrintBatch.PerformClick(),
+               Sub(form As Form)
+                   Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
+                   Assert.Equal("Batch Printing", batch.Text)
+                   Release(batch.InsertAllTags)
+                   Assert.Equal(2, batch.SortTagList.Items.Count)
+                   PrintTheList(batch)
+                   Release(batch.Return_Renamed)
+               End Sub,
+               PrintOK)
+        Dim printed As String() = Pages(Pdf(job))
+        Assert.Equal(2, printed.Length)
+        Assert.Contains("AHU-6", printed(0))
+        Assert.Contains("AHU-7", printed(1))
+        Run(Sub()
+                Assert.False(bolBatchPrinting)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PrintsASavedJob()
+        StartFresh()
+        Dim job As String = "Saved " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        SaveCoil(job, "AHU-8")
+        SaveCoil(job, "AHU-9")
+        Answer(Sub() Main.mnuPrintSavedJob.PerformClick(),
+               Sub(form As Form)
+                   Dim files As JobTagDelete = Assert.IsType(Of JobTagDelete)(form)
+                   Assert.Equal("Print", files.Delete.Text)
+                   Pick(files.JobList, job)
+                   Release(files.Delete)
+                   Release(files.Return_Renamed)
+               End Sub,
+               Sub(form As Form)
+                   Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
+                   Assert.Equal("Print Saved Job", batch.Text)
+                   Release(batch.InsertAllTags)
+                   PrintTheList(batch)
+                   Release(batch.Return_Renamed)
+               End Sub,
+               PrintOK)
+        Dim printed As String() = Pages(Pdf(job))
+        Assert.Equal(2, printed.Length)
+        Assert.Contains("AHU-8", printed(0))
+        Assert.Contains("AHU-9", printed(1))
+        Run(Sub()
+                Assert.False(bolPrintSavedJob)
+                Assert.False(bolBatchPrinting)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A steam coil on 20 F air, printed in SI units: its sizes and temperatures, and the note on
+    ''' freezing air, which names the company.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintsAReportInSIUnits()
+        StartFresh()
+        Dim job As String = "SI " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Run(Sub()
+                Main.cboCoilType.SelectedIndex = 3
+                Main.txEDB.Text = "20"
+                Main.ReportInSIUnitsToolStripMenuItem.PerformClick()
+                Assert.True(bolReportInSIUnits)
+            End Sub)
+        Try
+            PrintCoil(job, "ST-1")
+        Finally
+            bolReportInSIUnits = False
+        End Try
+        Dim text As String = System.Text.RegularExpressions.Regex.Replace(Pdf(job), "\s+", " ")
+        Assert.Contains("Fin Height 609.60 mm", text)
+        Assert.Contains("Entering Air DB -6.7 °C", text)
+        Assert.Contains("If EDB is less than or equal to 0°C, " & CompanyName & " recommends 34.5 kPa minimum.", text)
+        Assert.DoesNotContain("psig", text)
+        Run(Sub() Main.Close())
+    End Sub
+
+    ''' <summary>
+    ''' Of the queued coils, the print list's, in its order: here the third, then the first; the
+    ''' order numbers are cleared for the next batch.
+    ''' </summary>
+    <Fact>
+    Public Sub BatchPrintsTheListsCoilsInItsOrder()
+        StartFresh()
+        Dim job As String = "Order " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
+        Try
+            PrintCoil(job, "AHU-11")
+            PrintCoil(job, "AHU-12")
+            PrintCoil(job, "AHU-13")
+        Finally
+            Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
+        End Try
+        Answer(Sub() Main.mnuPrintBatch.PerformClick(),
+               Sub(form As Form)
+                   Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
+                   Pick(batch.TagList, "AHU-13")
+                   Release(batch.InsertTag)
+                   Pick(batch.TagList, "AHU-11")
+                   Release(batch.InsertTag)
+                   PrintTheList(batch)
+                   Assert.Empty(batch.SortTagList.Items)
+                   Assert.Equal(0, Coildb.OpenRecordset("SELECT * FROM PrintBatch WHERE SortIndex > 0").RecordCount)
+                   Release(batch.Return_Renamed)
+               End Sub,
+               PrintOK)
+        Dim printed As String() = Pages(Pdf(job))
+        Assert.Equal(2, printed.Length)
+        Assert.Contains("AHU-13", printed(0))
+        Assert.Contains("AHU-11", printed(1))
+        Run(Sub() Main.Close())
+    End Sub
+
+    ''' <summary>
+    ''' A saved CX Coil (advanced) prints through the CA working row, with its empty connection
+    ''' fields empty; the coil on the form keeps its own row.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintsASavedCoilThroughTheWorkingRowOfItsType()
+        StartFresh()
+        Dim job As String = "CA " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Run(Sub()
+                ' The seeded CA coil saved under a job, as SaveDataToCoilJobs keeps coils.
+                Coildb.Execute("INSERT INTO CoilJobs SELECT * FROM TempCoils WHERE CoilIndex = 7")
+                Coildb.Execute("UPDATE CoilJobs SET JobName = '" & job & "', ID = 'CA-1' WHERE CoilIndex = 7")
+            End Sub)
+        Answer(Sub() Main.mnuPrintSavedJob.PerformClick(),
+               Sub(form As Form)
+                   Dim files As JobTagDelete = Assert.IsType(Of JobTagDelete)(form)
+                   Pick(files.JobList, job)
+                   Pick(files.TagList, "CA-1")
+                   Release(files.Delete)
+                   Release(files.Return_Renamed)
+               End Sub,
+               PrintOK)
+        Dim text As String = System.Text.RegularExpressions.Regex.Replace(Pdf(job), "\s+", " ")
+        Assert.Contains("Condenser Coil", text)
+        Assert.Contains("Liquid Line Drain Line Hot Gas Line Refrigerant Charge", text)
+        Run(Sub()
+                Assert.Equal(1, CInt(SeekValue))
+                rsTemp.Seek("=", 1)
+                Assert.Equal("CW", rsTemp.Fields("CoilType").Value)
+                rsTemp.Seek("=", 7)
+                Assert.Equal("CA-1", rsTemp.Fields("ID").Value)
                 Main.Close()
             End Sub)
     End Sub
