@@ -43,6 +43,23 @@ Friend Module Printed
         Answer(Sub() Main.mnuPrint.PerformClick(), PrintOK)
     End Sub
 
+    ''' <summary>A job name that no other print carries.</summary>
+    Function NewJob(kind As String) As String
+        Return kind & " " & Guid.NewGuid.ToString("N").Substring(0, 8)
+    End Function
+
+    ''' <summary>With Tools > Batch Printing checked, File > Print of each tag's run queues it.</summary>
+    Sub Queue(job As String, ParamArray tags As String())
+        Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
+        Try
+            For Each tag As String In tags
+                PrintCoil(job, tag)
+            Next
+        Finally
+            Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
+        End Try
+    End Sub
+
     ''' <summary>The batch form's print of the coils on its print list, once the print dialog is
     ''' answered; returns when the printing is done.</summary>
     Sub PrintTheList(batch As frmBatchPrint)
@@ -73,7 +90,7 @@ Public Class PrintJobs
     <Fact>
     Public Sub PrintsTheCoilOnTheFormWithItsResults()
         StartFresh()
-        Dim job As String = "Print " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim job As String = NewJob("Print")
         Run(Sub()
                 Main.txJobName.Text = job
                 Main.cbCoilTag.Text = "AHU-1"
@@ -92,14 +109,8 @@ Public Class PrintJobs
     <Fact>
     Public Sub QueuesCoilsAndPrintsTheBatch()
         StartFresh()
-        Dim job As String = "Batch " & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
-        Try
-            PrintCoil(job, "AHU-6")
-            PrintCoil(job, "AHU-7")
-        Finally
-            Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
-        End Try
+        Dim job As String = NewJob("Batch")
+        Queue(job, "AHU-6", "AHU-7")
         Answer(Sub() Main.mnuPrintBatch.PerformClick(),
                Sub(form As Form)
                    Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
@@ -123,7 +134,7 @@ Public Class PrintJobs
     <Fact>
     Public Sub PrintsASavedJob()
         StartFresh()
-        Dim job As String = "Saved " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim job As String = NewJob("Saved")
         SaveCoil(job, "AHU-8")
         SaveCoil(job, "AHU-9")
         Answer(Sub() Main.mnuPrintSavedJob.PerformClick(),
@@ -160,7 +171,7 @@ Public Class PrintJobs
     <Fact>
     Public Sub PrintsAReportInSIUnits()
         StartFresh()
-        Dim job As String = "SI " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim job As String = NewJob("SI")
         Run(Sub()
                 Main.cboCoilType.SelectedIndex = 3
                 Main.txEDB.Text = "20"
@@ -187,15 +198,8 @@ Public Class PrintJobs
     <Fact>
     Public Sub BatchPrintsTheListsCoilsInItsOrder()
         StartFresh()
-        Dim job As String = "Order " & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
-        Try
-            PrintCoil(job, "AHU-11")
-            PrintCoil(job, "AHU-12")
-            PrintCoil(job, "AHU-13")
-        Finally
-            Run(Sub() Main.BatchPrintingToolStripMenuItem.PerformClick())
-        End Try
+        Dim job As String = NewJob("Order")
+        Queue(job, "AHU-11", "AHU-12", "AHU-13")
         Answer(Sub() Main.mnuPrintBatch.PerformClick(),
                Sub(form As Form)
                    Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
@@ -223,7 +227,7 @@ Public Class PrintJobs
     <Fact>
     Public Sub PrintsASavedCoilThroughTheWorkingRowOfItsType()
         StartFresh()
-        Dim job As String = "CA " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim job As String = NewJob("CA")
         Run(Sub()
                 ' The seeded CA coil saved under a job, as SaveDataToCoilJobs keeps coils.
                 Coildb.Execute("INSERT INTO CoilJobs SELECT * FROM TempCoils WHERE CoilIndex = 7")
