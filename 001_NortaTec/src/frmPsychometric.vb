@@ -3,7 +3,6 @@ Friend Class frmPsychometric
     Inherits System.Windows.Forms.Form
     Dim State As New PsychStore
     Dim colPointData As New Collection 'PsychStore
-    Friend Chart As frmPsychometricChart
     Private Sub cboProcessType_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboProcessType.SelectedIndexChanged
         ' The match is on the upper-cased item text, so renaming an item in the designer also
         ' requires changing these Case strings and the ones in SetStatePoints.
@@ -16,12 +15,12 @@ Friend Class frmPsychometric
     End Sub
 
     Private Sub cmdDisplay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDisplay.Click
-        ' Each Display charts the points as they stand now, in place of the last chart.
+        ' Each Display charts the points as they stand now.
         colPointData = New Collection
         SetStatePoints()
-        If Chart IsNot Nothing Then Chart.Close()
-        Chart = New frmPsychometricChart(colPointData, ACD.ALTD)
-        Chart.Show(Me)
+        Using chart As New frmPsychometricChart(colPointData, ACD.ALTD)
+            chart.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub cmdReturn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdReturn.Click

@@ -19,14 +19,18 @@ Friend Module ModalAnswers
                                                Dim top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
                                                If top Is Nothing OrElse handled.Contains(top) Then Return
                                                handled.Add(top)
-                                               Try
-                                                   If index >= answers.Length Then Throw New Exception("Unexpected window: " & top.Text)
-                                                   index += 1
-                                                   answers(index - 1)(top)
-                                               Catch ex As Exception
-                                                   If failure Is Nothing Then failure = ex
-                                                   top.DialogResult = DialogResult.Cancel
-                                               End Try
+                                               Dim answer As Action(Of Form) = If(index < answers.Length, answers(index), Nothing)
+                                               index += 1
+                                               ' Answered from the window's own loop, so an answer may open a further window.
+                                               top.BeginInvoke(New MethodInvoker(Sub()
+                                                                                     Try
+                                                                                         If answer Is Nothing Then Throw New Exception("Unexpected window: " & top.Text)
+                                                                                         answer(top)
+                                                                                     Catch ex As Exception
+                                                                                         If failure Is Nothing Then failure = ex
+                                                                                         top.DialogResult = DialogResult.Cancel
+                                                                                     End Try
+                                                                                 End Sub))
                                            End Sub
                     timer.Start()
                     action()

@@ -27,9 +27,11 @@ Public Class PsychrometricChartJobs
                    psych.cboProcessType.SelectedIndex = process
                    fill(psych)
                    psych.cmdDisplay.PerformClick()
-                   Assert.True(psych.Chart.Visible)
-                   check(psych.Chart)
                    psych.cmdReturn.PerformClick()
+               End Sub,
+               Sub(form As Form)
+                   check(Assert.IsType(Of frmPsychometricChart)(form))
+                   form.Close()
                End Sub)
     End Sub
 
