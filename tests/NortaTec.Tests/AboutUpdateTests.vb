@@ -131,7 +131,7 @@ Public Class HelpMenuJobs
         Dim folder As String = Path.Combine(site, "apps", "coilselection", "dortatro")
         Directory.CreateDirectory(folder)
         Dim installer As String = Path.Combine(folder, "CoilSelectionMSIX.appinstaller")
-        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server 80 --bind 127.0.0.1 --directory " & site) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server 80 --bind 127.0.0.1 --directory " & site) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Try
             Dim ready As Boolean = False
             For tries As Integer = 1 To 50
