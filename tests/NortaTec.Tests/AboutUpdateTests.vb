@@ -199,6 +199,8 @@ Public Class HelpMenuJobs
                    Assert.Equal("", rows("Update Notice"))
                    form.Close()
                End Sub)
+        ' View Data opens the data folder through an opener this machine lacks, and says so.
+        Answer(Sub() Main.ViewDatabaseToolStripMenuItem.PerformClick(), Reply("View database error", DialogResult.OK))
     End Sub
 
     <Fact>
