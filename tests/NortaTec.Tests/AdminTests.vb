@@ -4,8 +4,8 @@ Imports NortaTec.Coil_Global
 
 ''' <summary>
 ''' The Admin and Test menus (hidden unless shown) change what the next RUN checks or takes.
-''' Disable Refprop and the PRINOVIO debug log and data folder are read by no run of this program
-''' (only 002's PRINOVIO engines take such options), so they have no test here.
+''' Disable Refprop and the PRINOVIO debug log are read by no run of this program (only 002's
+''' PRINOVIO engines take such options), so they have no test; the PRINOVIO folder's is with CA's.
 ''' </summary>
 Public Class AdminAndTestMenuJobs
 
