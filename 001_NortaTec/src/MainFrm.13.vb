@@ -79,27 +79,30 @@ Partial Friend Class MainFrm
 
     ''' <summary>
     ''' Connection choices for the water flow of the circuit picked in the grid: automatic sizing,
-    ''' then each connection size from the one that flow needs up to the largest. strConnText(k)
-    ''' goes with sngConnSize(k) and intTotalConnQty(k); entry 0 is never offered.
+    ''' then one, two or three connections, each the smallest size that carries its share of the
+    ''' flow. strConnText(k) goes with sngConnSize(k) and intTotalConnQty(k); entry 0 is never
+    ''' offered.
     ''' </summary>
     Public Sub LoadMinimizedConnectionData(ByVal gpm As Single)
         Dim sizes As Single() = {1, 1.25, 1.5, 2, 2.5, 3}
-        ' The most flow each size takes, as the engine sizes a connection by flow; above the last,
-        ' two of the largest.
+        ' The most flow each size takes, as the engine sizes a connection by flow.
         Dim maxGPM As Single() = {11, 20, 35, 65, 115, 170}
 
         strConnText.Clear()
         strConnText.Add("")
         strConnText.Add("Automatic Size Calculation")
         sngConnSize(1) = 0 : intTotalConnQty(1) = 0
-        For s As Integer = 0 To sizes.Length - 1
-            If gpm <= maxGPM(s) OrElse s = sizes.Length - 1 Then
-                Dim k As Integer = strConnText.Count
-                sngConnSize(k) = sizes(s)
-                intTotalConnQty(k) = If(gpm > maxGPM(maxGPM.Length - 1), 2, 1)
-                strConnText.Add("(" & intTotalConnQty(k) & ") " & Fraction(sizes(s)) & """")
-            End If
-        Next s
+        For qty As Short = 1 To 3
+            For s As Integer = 0 To sizes.Length - 1
+                If gpm / qty <= maxGPM(s) Then
+                    Dim k As Integer = strConnText.Count
+                    sngConnSize(k) = sizes(s)
+                    intTotalConnQty(k) = qty
+                    strConnText.Add("(" & qty & ") " & Fraction(sizes(s)) & """")
+                    Exit For
+                End If
+            Next s
+        Next qty
     End Sub
 
     ''' <summary>

@@ -11,37 +11,39 @@ Public Class InputChecks
     <Fact>
     Public Sub OutOfRangeInputsAreCorrectedAndReported()
         StartFresh()
+        ' A chilled water coil takes 50 to 140 F entering air.
+        Typing("txEDB", "150", "txElevation", "EDB WARNING")
+        Run(Sub() Assert.Equal("140", Main.txEDB.Text))
+        Typing("txEDB", "78", "txElevation")
+        Run(Sub() Assert.Equal("78", Main.txEDB.Text))
+
+        ' Airflow past the program's limit, then past 1600 fpm on the 24 x 48 face (8 sq ft).
+        Typing("txInputCFM", "2000000", "txEDB", "CFM WARNING", "FACE VELOCITY WARNING")
+        Run(Sub() Assert.Equal(8 * 1600 - 1, Number(Main.txInputCFM)))
+        Typing("txInputCFM", "4000", "txEDB")
+        Run(Sub() Assert.Equal({"4,000", "500"}, {Main.txInputCFM.Text, Main.txFaceVel.Text}))
+
+        ' Elevation is held to 0 to 15000 ft.
+        Typing("txElevation", "20000", "txEDB")
+        Run(Sub() Assert.Equal("15000", Main.txElevation.Text))
+        Typing("txElevation", "1000", "txEDB")
+
+        ' A changed input takes the last run's results and their save away.
+        PressRun()
+        Run(Sub() Assert.True(Main.tsbSave.Enabled AndAlso Main.dgvCircuitGrid.Visible))
+        Typing("txEDB", "80", "txElevation")
         Run(Sub()
-                ' A chilled water coil takes 50 to 140 F entering air.
-                Assert.Equal({"EDB WARNING"}, Typing(Main.txEDB, "150", Main.txElevation))
-                Assert.Equal("140", Main.txEDB.Text)
-                Assert.Empty(Typing(Main.txEDB, "78", Main.txElevation))
-                Assert.Equal("78", Main.txEDB.Text)
-
-                ' Airflow past the program's limit, then past 1600 fpm on the 24 x 48 face (8 sq ft).
-                Assert.Equal({"CFM WARNING", "FACE VELOCITY WARNING"}, Typing(Main.txInputCFM, "2000000", Main.txEDB))
-                Assert.Equal(8 * 1600 - 1, RunCoilJobs.Number(Main.txInputCFM))
-                Assert.Empty(Typing(Main.txInputCFM, "4000", Main.txEDB))
-                Assert.Equal({"4,000", "500"}, {Main.txInputCFM.Text, Main.txFaceVel.Text})
-
-                ' Elevation is held to 0 to 15000 ft.
-                Assert.Empty(Typing(Main.txElevation, "20000", Main.txEDB))
-                Assert.Equal("15000", Main.txElevation.Text)
-                Typing(Main.txElevation, "1000", Main.txEDB)
-
-                ' A changed input takes the last run's results and their save away.
-                RunCoilJobs.PressRun()
-                Assert.True(Main.tsbSave.Enabled AndAlso Main.dgvCircuitGrid.Visible)
-                Typing(Main.txEDB, "80", Main.txElevation)
                 Assert.False(Main.tsbSave.Enabled OrElse Main.dgvCircuitGrid.Visible)
                 Assert.Equal("0", Main.txTotalBTU.Text)
-
-                ' In Selection the leaving wet bulb cannot go below the dew point the leaving dry
-                ' bulb allows at this elevation.
                 Main.cbMode.SelectedIndex = 1
                 Main.txLDB.Text = "55"
-                Assert.Equal({"LWB WARNING"}, Typing(Main.txLWB, "30", Main.txFluidPD))
-                Assert.InRange(RunCoilJobs.Number(Main.txLWB), 36, 42)
+            End Sub)
+
+        ' In Selection the leaving wet bulb cannot go below the saturation the leaving dry bulb
+        ' allows at this elevation.
+        Typing("txLWB", "30", "txFluidPD", "LWB WARNING")
+        Run(Sub()
+                Assert.InRange(Number(Main.txLWB), 36, 42)
                 Main.Close()
             End Sub)
     End Sub
@@ -59,12 +61,13 @@ Public Class InputChecks
                 For Each box As Control In {Main.cbRows, Main.cbTubeDia, Main.cbCasing, Main.cbCircuting, Main.cbTubeSurface}
                     Assert.False(Takes(box, "4"c))
                 Next
+            End Sub)
 
-                ' Text that is not on a list goes back to the list's first entry.
-                Typing(Main.cbRows, "7", Main.txEDB)
-                Assert.Equal("2", Main.cbRows.Text)
-                Typing(Main.cbTubeDia, "3/4", Main.txEDB)
-                Assert.Equal("1/2", Main.cbTubeDia.Text)
+        ' Text that is not on a list goes back to the list's first entry.
+        Typing("cbRows", "7", "txEDB")
+        Typing("cbTubeDia", "3/4", "txEDB")
+        Run(Sub()
+                Assert.Equal({"2", "1/2"}, {Main.cbRows.Text, Main.cbTubeDia.Text})
                 Main.Close()
             End Sub)
     End Sub
