@@ -30,6 +30,9 @@ Public Class FormManageDatabase
                     ' the file it uses.
                     If Coildb IsNot Nothing Then
                         Coildb.Close()
+                        ' Closed, it must not be written again: Mono clears the circuit grid's selection
+                        ' while the restart disposes the form, which would rerun the coil.
+                        CoilsRan = False
                     End If
                     ' The backup runs after Close and before the overwrite, so the previous
                     ' database survives in its dated folder.
@@ -53,6 +56,7 @@ Public Class FormManageDatabase
             If dialogResult = DialogResult.OK Then
                 If Coildb IsNot Nothing Then
                     Coildb.Close()
+                    CoilsRan = False
                 End If
                 CreateBackup()
                 ' Only the file is removed here. Nothing in this form creates the replacement.
@@ -80,6 +84,7 @@ Public Class FormManageDatabase
             If dialogResult = DialogResult.OK Then
                 If Coildb IsNot Nothing Then
                     Coildb.Close()
+                    CoilsRan = False
                 End If
                 ' Export takes a backup and restarts as well, even though it only reads the
                 ' current file.
@@ -121,6 +126,7 @@ Public Class FormManageDatabase
                 If File.Exists(strDataPath + databaseName + databaseExtension) Then
                     If Coildb IsNot Nothing Then
                         Coildb.Close()
+                        CoilsRan = False
                     End If
                     ' DAO CompactDatabase cannot compact a file in place, so it writes to a
                     ' separate NortaTecCompact.mdb that then replaces the original. The file must
