@@ -450,6 +450,7 @@ Module Coil_CXAdvanced
                 MainFrm.adv_lnkStatus.Visible = True
 
                 MainFrm.mnuPrint.Enabled = True
+                MainFrm.tsbPrint.Enabled = True
             Else
                 ' Hide the tab
                 MainFrm.TabControl1.TabPages.Remove(MainFrm.TabRating)
@@ -462,6 +463,7 @@ Module Coil_CXAdvanced
                 MainFrm.adv_lnkStatus.Visible = True
 
                 MainFrm.mnuPrint.Enabled = True
+                MainFrm.tsbPrint.Enabled = True
             Else
                 ' Hide the tab
                 MainFrm.TabControl1.TabPages.Remove(MainFrm.TabSelection)
@@ -474,6 +476,7 @@ Module Coil_CXAdvanced
                 MainFrm.adv_lnkStatus.Visible = True
 
                 MainFrm.mnuPrint.Enabled = True
+                MainFrm.tsbPrint.Enabled = True
             Else
                 ' Hide the tab
                 MainFrm.TabControl1.TabPages.Remove(MainFrm.TabReclaim)
@@ -490,6 +493,7 @@ Module Coil_CXAdvanced
 
             ' Disable the print menu
             MainFrm.mnuPrint.Enabled = False
+            MainFrm.tsbPrint.Enabled = False
         End If
     End Sub
 

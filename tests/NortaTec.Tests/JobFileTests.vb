@@ -173,4 +173,15 @@ Public Class JobFileJobs
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ExitClosesTheProgram()
+        StartFresh()
+        Run(Sub()
+                Dim form As MainFrm = Main
+                Main.mnuExit.PerformClick()
+                Assert.True(form.IsDisposed)
+                Assert.Null(Coildb)
+            End Sub)
+    End Sub
+
 End Class

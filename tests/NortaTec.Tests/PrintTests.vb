@@ -24,6 +24,11 @@ Friend Module Printed
         Throw New Exception("No PDF with """ & marker & """ in " & dir)
     End Function
 
+    ''' <summary>A text with each run of white space as one blank, as the words of the report read.</summary>
+    Function Words(text As String) As String
+        Return System.Text.RegularExpressions.Regex.Replace(text, "\s+", " ")
+    End Function
+
     Private Function PdfText(file As String) As String
         Using tool As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             Dim text As String = tool.StandardOutput.ReadToEnd()
@@ -183,7 +188,7 @@ Public Class PrintJobs
         Finally
             bolReportInSIUnits = False
         End Try
-        Dim text As String = System.Text.RegularExpressions.Regex.Replace(Pdf(job), "\s+", " ")
+        Dim text As String = Words(Pdf(job))
         Assert.Contains("Fin Height 609.60 mm", text)
         Assert.Contains("Entering Air DB -6.7 °C", text)
         Assert.Contains("If EDB is less than or equal to 0°C, " & CompanyName & " recommends 34.5 kPa minimum.", text)
@@ -242,7 +247,7 @@ Public Class PrintJobs
                    Release(files.Return_Renamed)
                End Sub,
                PrintOK)
-        Dim text As String = System.Text.RegularExpressions.Regex.Replace(Pdf(job), "\s+", " ")
+        Dim text As String = Words(Pdf(job))
         Assert.Contains("Condenser Coil", text)
         Assert.Contains("Liquid Line Drain Line Hot Gas Line Refrigerant Charge", text)
         Run(Sub()
@@ -251,6 +256,28 @@ Public Class PrintJobs
                 Assert.Equal("CW", rsTemp.Fields("CoilType").Value)
                 rsTemp.Seek("=", 7)
                 Assert.Equal("CA-1", rsTemp.Fields("ID").Value)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    ''' <summary>The CX Coil (advanced) run prints from the toolbar like the other coils.</summary>
+    <Fact>
+    Public Sub PrintsTheAdvancedCondenserRun()
+        StartFresh()
+        Dim job As String = NewJob("Condenser")
+        Run(Sub()
+                Main.cboCoilType.SelectedIndex = 6
+                Main.txJobName.Text = job
+                Main.cbCoilTag.Text = "CA-2"
+                Main.adv_cbNumCircuits.Text = "10"
+                Main.btnAdvRun.PerformClick()
+                Assert.True(Main.tsbPrint.Enabled)
+            End Sub)
+        Answer(Sub() Main.tsbPrint.PerformClick(), PrintOK)
+        Dim text As String = Words(Pdf(job))
+        Run(Sub()
+                Assert.Contains("Coil Tag CA-2", text)
+                Assert.Contains("Coil Capacity " & ConvertString(Main.adv_txTotalBTU.Text), text)
                 Main.Close()
             End Sub)
     End Sub
