@@ -79,7 +79,7 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub cbRows_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbRows.Leave
-        If cbRows.Items.Count > 0 AndAlso Not cbRows.Items.Contains(Trim(cbRows.Text)) Then cbRows.Text = CStr(cbRows.Items(0))
+        If Not cbRows.Items.Contains(Trim(cbRows.Text)) Then cbRows.Text = CStr(cbRows.Items(0))
     End Sub
 
     Private Sub cbTubeDia_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTubeDia.Enter
