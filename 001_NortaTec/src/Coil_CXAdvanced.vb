@@ -689,7 +689,7 @@ Module Coil_CXAdvanced
 
         rs.Fields("TTH").Value = CDbl(Val(ConvertString(MainFrm.adv_txTotalBTU.Text)))     ' 16
         rs.Fields("LDB").Value = CDbl(Val(MainFrm.adv_txLDB.Text))             ' 43
-        rs.Fields("FaceVel").Value = CDbl(Val(MainFrm.txFaceVel.Text))         ' 30
+        rs.Fields("FaceVel").Value = CDbl(Val(MainFrm.adv_txFaceVel.Text))         ' 30
         rs.Fields("APD").Value = CDbl(Val(MainFrm.adv_txAPD.Text))             ' 17
 
         rs.Fields("TUBEDIA").Value = MainFrm.adv_cbTubeDia.Text           '20

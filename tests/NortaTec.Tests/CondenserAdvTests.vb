@@ -34,6 +34,12 @@ Public Class CondenserAdvJobs
                 Assert.Equal("10", Main.adv_txNumCircuits.Text)
                 Assert.InRange(Val(Main.adv_txLeavingLWTGPM.Text), 100, 120)
                 Assert.NotEqual("", Main.adv_txOutConnHG.Text)
+
+                ' Saved with the coil, the results go to the report.
+                SaveData(rsTemp, Main)
+                rsTemp.Seek("=", 7)
+                AssignToStructure(False)
+                Assert.Equal({CSng(q), CSng(Val(Main.adv_txFaceVel.Text)), CSng(Val(Main.adv_txAPD.Text))}, {ACD.TTH, ACD.FaceVel, ACD.APD})
                 Main.Close()
             End Sub)
     End Sub
