@@ -1,7 +1,6 @@
 ' Stands in for Access's DAO engine (DAO.DBEngine, its Errors collection and the enums NortaTec
 ' uses), and for the default engine that VB6-upgraded code reaches as DAODBEngine_definst.
 ' Databases are SQLite files, opened through Mono.Data.Sqlite; file names may use "\".
-Imports System
 Imports System.Collections.ObjectModel
 Imports System.IO
 Imports System.Runtime.InteropServices

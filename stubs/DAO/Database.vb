@@ -2,8 +2,6 @@
 ' ("DELETE * FROM", [name] parameters) is handed on to the SQLite file. Columns carry Jet's type
 ' names as their declared types (TEXT(n), LONGTEXT, LONG, DOUBLE, YESNO); the DAO index X of
 ' table T is the SQLite index T_X.
-Imports System
-Imports System.Collections.Generic
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 

@@ -2,9 +2,6 @@
 ' when it opens and writes each Update and Delete straight to the SQLite file. A table-type
 ' recordset holds the whole table in the order of its Index, and Seek looks up that index's
 ' columns; a query's recordset takes changes when it reads "SELECT * FROM" one table, as a dynaset.
-Imports System
-Imports System.Collections.Generic
-Imports System.Linq
 Imports System.Text.RegularExpressions
 
 Namespace DAO

@@ -1,7 +1,6 @@
 ' Stands in for IWshRuntimeLibrary (Windows Script Host's shell object, not available on Linux).
 ' Only the members JalleLor.Dortatro's Utility.ShortCut calls: Save writes the shortcut as a
 ' freedesktop .desktop file (a ".lnk" name becomes ".desktop").
-Imports System
 Imports System.IO
 Imports System.Text
 

@@ -1,8 +1,6 @@
 ' Stands in for Microsoft.Office.Interop.Outlook (Outlook's COM interop, not available on Linux).
 ' Only the members JalleLor.Dortatro's IO.Outlook calls: Display writes the draft as an .eml file
 ' (subject and attachments) in the drafts folder and hands it to the desktop's mail program.
-Imports System
-Imports System.Collections.Generic
 Imports System.IO
 Imports System.Net.Mail
 

@@ -4,11 +4,8 @@
 ' block, placed by an INSERT at the section's X, Y, scale and rotation, and the section's variables
 ' follow the INSERT as 999 comment lines ([Label]=value text). A master that can't be read is
 ' named on the error stream and left out; the exit code is then 2.
-Imports System
-Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
-Imports System.Linq
 Imports System.Text
 
 Module Synthesis

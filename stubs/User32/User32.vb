@@ -5,9 +5,7 @@
 ' public redraw switch; like the Windows flag, repeated calls don't nest). The scroll messages move
 ' the text box's own scroll bars, which Mono's TextBoxBase keeps in its hscroll and vscroll fields,
 ' in pixels; EM_LINESCROLL counts one line as the font height and scrolls vertically only.
-Imports System.Drawing
 Imports System.Reflection
-Imports System.Windows.Forms
 
 Friend Module User32
 

@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Reflection
-Imports System.Windows.Forms
 Imports JalleLor.Dortatro.Printing
 
 ''' <summary>The report designer control and its field editor, and the numeric text box.</summary>

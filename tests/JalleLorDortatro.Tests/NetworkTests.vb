@@ -1,8 +1,6 @@
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
-Imports System.Diagnostics
-Imports System.Threading.Tasks
 
 ''' <summary>
 ''' The network jobs against servers started here on 127.0.0.1: Debian's python3 http.server,

@@ -1,4 +1,3 @@
-Imports System.Drawing
 Imports JalleLor.Dortatro.Printing
 Imports JalleLor.Dortatro.Printing.SubClass
 

@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Threading
 Imports JalleLor.Dortatro.Printing
 

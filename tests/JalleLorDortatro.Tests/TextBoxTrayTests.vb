@@ -1,6 +1,3 @@
-Imports System.Drawing
-Imports System.Windows.Forms
-
 ''' <summary>SyntaxTextBox (through the User32 stand-in) and the tray icon; they need an X display.</summary>
 Public Class TextBoxTrayTests
 

@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' Runs an action on the form thread and answers the modal windows it opens: each, as it comes
 ''' up, goes to the next answer, which reads it and closes it. Every answer must have had its

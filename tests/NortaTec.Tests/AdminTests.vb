@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' The Admin and Test menus (hidden unless shown) change what the next RUN checks or takes.
 ''' Disable Refprop and the PRINOVIO debug log are read by no run of this program (only 002's

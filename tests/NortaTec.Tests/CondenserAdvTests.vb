@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' The CX Coil (advanced) through BravaTo's condenser, on the coil the database ships: 60 x 89 in.,
 ''' 2 rows of 3/8 in. tubes, 12 FPI, R-22 condensing at 120 F from 160 F gas in 10,000 scfm of

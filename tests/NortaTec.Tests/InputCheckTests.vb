@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' The checks the runs rest on: a field left out of range is corrected and reported, a changed
 ''' input clears the last results, and each field takes only the keys it allows.

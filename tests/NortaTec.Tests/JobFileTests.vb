@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' What the user does on the job forms, whose lists and buttons act when the mouse button is
 ''' released.

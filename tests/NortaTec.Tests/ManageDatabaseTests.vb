@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 Friend Module DatabaseForms
     ''' <summary>
     ''' Tools > Manage Database: the button on its tab, with the windows it opens answered in turn.

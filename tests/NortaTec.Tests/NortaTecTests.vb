@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' Runs every form action on one thread: the forms and My.Forms' default instances belong to the
 ''' thread that made them.

@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' What a print leaves: cups-pdf writes each job of the default "PDF" queue to ~/PDF (set up by
 ''' tests/setup.sh). Other jobs may print there meanwhile, so a report is known by a text of its own.

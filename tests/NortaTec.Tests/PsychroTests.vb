@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' File > Psychrometric Chart after a run: the state points of the process chosen, worked out by
 ''' MelneNia and drawn on the chart (points red, process lines blue).

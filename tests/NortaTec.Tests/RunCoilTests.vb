@@ -1,7 +1,3 @@
-Imports System.Windows.Forms
-Imports NortaTec
-Imports NortaTec.Coil_Global
-
 ''' <summary>
 ''' What a user does on the coil form: RUN, a field typed and left, a key pressed. The message
 ''' boxes each raises are named by caption and answered OK (ModalAnswers).
