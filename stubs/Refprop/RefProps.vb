@@ -4,7 +4,7 @@
 ' capacities linear in T, Peneloux volume shift fitted to the liquid density at 25 °C, bubble and
 ' dew points and two-phase flashes for the blends, Chung et al. (1988) vapour viscosity and thermal
 ' conductivity, saturated-liquid viscosity (Andrade) and conductivity (linear) through each
-' component's values at 0 and 40 °C, mixed by mole fractions. Reference state IIR: h = 200 kJ/kg, s = 1 kJ/(kg K) for saturated liquid at 0 °C.
+' component's values at 0 and 40 °C, mixed by mole fractions. Reference state IIR: h = 200 kJ/kg for saturated liquid at 0 °C.
 ' Public face in English units: °F, psia, Btu/lb, Btu/(lb °F), lb/ft³, lb/(ft h), Btu/(h ft °F).
 ' Link this file into a project with <Compile Include="..\..\stubs\Refprop\RefProps.vb" />.
 Option Strict On
@@ -54,7 +54,6 @@ Friend NotInheritable Class RefFluid
     Public Z() As Double
     Public M As Double          ' g/mol
     Public HOffset As Double    ' J/mol
-    Public SOffset As Double    ' J/(mol K)
     Public ReadOnly Property IsPure As Boolean
         Get
             Return Comp.Length = 1
@@ -67,18 +66,14 @@ Friend NotInheritable Class RefFluid
     End Property
 End Class
 
-''' <summary>A thermodynamic state in English units. Q is the mass vapour fraction inside the dome,
-''' -1 for subcooled or compressed liquid and 2 for superheated vapour. Cp, Cv, Visc and Cond belong
-''' to single-phase states (saturated liquid at Q = 0, saturated vapour at Q = 1) and are 0 inside.</summary>
+''' <summary>A thermodynamic state in English units. Cp, Visc and Cond belong to single-phase states
+''' (saturated liquid at quality 0, saturated vapour at quality 1) and are 0 inside the dome.</summary>
 Friend NotInheritable Class RefState
     Public T As Double      ' °F
     Public P As Double      ' psia
-    Public Q As Double
     Public H As Double      ' Btu/lb
-    Public S As Double      ' Btu/(lb °F)
     Public D As Double      ' lb/ft³
     Public Cp As Double     ' Btu/(lb °F)
-    Public Cv As Double
     Public Visc As Double   ' lb/(ft h)
     Public Cond As Double   ' Btu/(h ft °F)
 End Class
@@ -94,7 +89,6 @@ Friend Module RefProps
     Private Const PasToLbFtH As Double = 2419.088311
     Private Const WmKToBtuHFtF As Double = 0.577789317
     Private Const T0 As Double = 298.15
-    Private Const P0 As Double = 101325.0
     Private Const PhaseLiquid As Integer = 0
     Private Const PhaseVapour As Integer = 1
 
@@ -142,11 +136,6 @@ Friend Module RefProps
         Return k
     End Function
 
-    ''' <summary>True when the name is a fluid this core knows.</summary>
-    Public Function IsKnownFluid(name As String) As Boolean
-        Return BlendRecipe(FluidKey(name)) IsNot Nothing
-    End Function
-
     ''' <summary>The fluid for a name; throws ArgumentException for a fluid the core does not know.</summary>
     Public Function GetFluid(name As String) As RefFluid
         Dim key As String = FluidKey(name)
@@ -169,15 +158,13 @@ Friend Module RefProps
                 f.Z(i) /= moles
                 f.M += f.Z(i) * f.Comp(i).M
             Next
-            ' IIR reference: saturated (bubble) liquid at 0 °C has h = 200 kJ/kg, s = 1 kJ/(kg K).
+            ' IIR reference: saturated (bubble) liquid at 0 °C has h = 200 kJ/kg.
             Dim tRef As Double = 273.15
             Dim y() As Double = Nothing
             Dim pRef As Double = BubbleP(f, tRef, y)
             Dim zl As Double
             Dim hRaw As Double = IdealH(f, f.Z, tRef) + ResidualH(f, f.Z, tRef, pRef, PhaseLiquid, zl)
-            Dim sRaw As Double = IdealS(f, f.Z, tRef, pRef) + ResidualS(f, f.Z, tRef, pRef, PhaseLiquid)
             f.HOffset = 200.0 * f.M - hRaw
-            f.SOffset = 1.0 * f.M - sRaw
             Fluids.Add(key, f)
             Return f
         End SyncLock
@@ -277,16 +264,6 @@ Friend Module RefProps
         Return R * t * (z - 1) + (t * dadT - a) / (2 * Sqrt2 * b) * lg
     End Function
 
-    Private Function ResidualS(f As RefFluid, x() As Double, t As Double, p As Double, phase As Integer) As Double
-        Dim a, b, dadT As Double
-        MixAB(f, x, t, a, b, dadT, Nothing)
-        Dim aa As Double = a * p / (R * t) ^ 2
-        Dim bb As Double = b * p / (R * t)
-        Dim z As Double = ZRoot(aa, bb, phase)
-        Dim lg As Double = System.Math.Log((z + (1 + Sqrt2) * bb) / (z + (1 - Sqrt2) * bb))
-        Return R * System.Math.Log(z - bb) + dadT / (2 * Sqrt2 * b) * lg
-    End Function
-
     Private Function IdealH(f As RefFluid, x() As Double, t As Double) As Double
         Dim h As Double = 0
         For i As Integer = 0 To f.N - 1
@@ -294,16 +271,6 @@ Friend Module RefProps
             h += x(i) * (c.Cp0A * (t - T0) + c.Cp0B / 2 * (t * t - T0 * T0))
         Next
         Return h
-    End Function
-
-    Private Function IdealS(f As RefFluid, x() As Double, t As Double, p As Double) As Double
-        Dim s As Double = -R * System.Math.Log(p / P0)
-        For i As Integer = 0 To f.N - 1
-            Dim c As RefComponent = f.Comp(i)
-            s += x(i) * (c.Cp0A * System.Math.Log(t / T0) + c.Cp0B * (t - T0))
-            If x(i) > 0 Then s -= R * x(i) * System.Math.Log(x(i))
-        Next
-        Return s
     End Function
 
     Private Function IdealCp(f As RefFluid, x() As Double, t As Double) As Double
@@ -562,25 +529,21 @@ Friend Module RefProps
     End Function
 
     ''' <summary>Single-phase state of composition x at T (K), P (Pa) on the given root.</summary>
-    Private Function PhaseState(f As RefFluid, x() As Double, t As Double, p As Double, phase As Integer, q As Double) As RefState
+    Private Function PhaseState(f As RefFluid, x() As Double, t As Double, p As Double, phase As Integer) As RefState
         Dim z As Double
         Dim hm As Double = IdealH(f, x, t) + ResidualH(f, x, t, p, phase, z) + f.HOffset
-        Dim sm As Double = IdealS(f, x, t, p) + ResidualS(f, x, t, p, phase) + f.SOffset
         Dim mm As Double = MolarMass(f, x)
         Dim v As Double = MolarVolume(f, x, t, p, z)
-        ' cp and cv by differences along the same root
+        ' cp by differences along the same root
         Dim dt As Double = 0.01
         Dim zp, zmn As Double
         Dim hp As Double = IdealH(f, x, t + dt) + ResidualH(f, x, t + dt, p, phase, zp)
         Dim hmn As Double = IdealH(f, x, t - dt) + ResidualH(f, x, t - dt, p, phase, zmn)
         Dim cp As Double = (hp - hmn) / (2 * dt)
-        Dim cv As Double = ResidualCv(f, x, t, v + ShiftOf(f, x)) + IdealCp(f, x, t) - R
-        Dim st As New RefState With {.T = KtoF(t), .P = p / PsiaToPa, .Q = q}
+        Dim st As New RefState With {.T = KtoF(t), .P = p / PsiaToPa}
         st.H = hm / mm * 1000.0 * JkgToBtulb
-        st.S = sm / mm * 1000.0 * JkgKToBtulbF
         st.D = mm / 1000.0 / v * KgM3ToLbFt3
         st.Cp = cp / mm * 1000.0 * JkgKToBtulbF
-        st.Cv = cv / mm * 1000.0 * JkgKToBtulbF
         Dim mu As Double, lam As Double
         If phase = PhaseLiquid Then
             LiquidTransport(f, x, t, mu, lam)
@@ -592,39 +555,20 @@ Friend Module RefProps
         Return st
     End Function
 
-    Private Function ShiftOf(f As RefFluid, x() As Double) As Double
-        Dim c As Double = 0
-        For i As Integer = 0 To f.N - 1
-            c += x(i) * f.Comp(i).Shift
-        Next
-        Return c
-    End Function
-
-    ''' <summary>Residual cv = T ∫ (∂²P/∂T²)_v dv from v to ∞ for PR: T a''/(2√2 b) ln(...).</summary>
-    Private Function ResidualCv(f As RefFluid, x() As Double, t As Double, vEos As Double) As Double
-        Dim a1, b, d1, a2, d2 As Double
-        Dim h As Double = 0.01
-        MixAB(f, x, t + h, a1, b, d1, Nothing)
-        MixAB(f, x, t - h, a2, b, d2, Nothing)
-        Dim d2a As Double = (d1 - d2) / (2 * h)
-        Dim lg As Double = System.Math.Log((vEos + (1 + Sqrt2) * b) / (vEos + (1 - Sqrt2) * b))
-        Return t * d2a / (2 * Sqrt2 * b) * lg
-    End Function
-
     ''' <summary>Two-phase state of the blend at T (K), P (Pa).</summary>
     Private Function TwoPhaseState(f As RefFluid, t As Double, p As Double) As RefState
         Dim beta As Double, x() As Double = Nothing, y() As Double = Nothing
         Flash(f, t, p, beta, x, y)
-        Dim sl As RefState = PhaseState(f, x, t, p, PhaseLiquid, 0)
-        Dim sv As RefState = PhaseState(f, y, t, p, PhaseVapour, 1)
+        Dim sl As RefState = PhaseState(f, x, t, p, PhaseLiquid)
+        Dim sv As RefState = PhaseState(f, y, t, p, PhaseVapour)
         Dim mv As Double = beta * MolarMass(f, y)
         Dim q As Double = mv / (mv + (1 - beta) * MolarMass(f, x))
         Return Blend(sl, sv, q)
     End Function
 
     Private Function Blend(sl As RefState, sv As RefState, q As Double) As RefState
-        Return New RefState With {.T = sl.T, .P = sl.P, .Q = q,
-            .H = sl.H + q * (sv.H - sl.H), .S = sl.S + q * (sv.S - sl.S),
+        Return New RefState With {.T = sl.T, .P = sl.P,
+            .H = sl.H + q * (sv.H - sl.H),
             .D = 1.0 / ((1 - q) / sl.D + q / sv.D)}
     End Function
 
@@ -636,13 +580,13 @@ Friend Module RefProps
         Dim w() As Double = Nothing
         If q <= 0 Then
             Dim p As Double = BubbleP(f, t, w)
-            Return PhaseState(f, f.Z, t, p, PhaseLiquid, 0)
+            Return PhaseState(f, f.Z, t, p, PhaseLiquid)
         ElseIf q >= 1 Then
             Dim p As Double = DewP(f, t, w)
-            Return PhaseState(f, f.Z, t, p, PhaseVapour, 1)
+            Return PhaseState(f, f.Z, t, p, PhaseVapour)
         ElseIf f.IsPure Then
             Dim p As Double = BubbleP(f, t, w)
-            Return Blend(PhaseState(f, f.Z, t, p, PhaseLiquid, 0), PhaseState(f, f.Z, t, p, PhaseVapour, 1), q)
+            Return Blend(PhaseState(f, f.Z, t, p, PhaseLiquid), PhaseState(f, f.Z, t, p, PhaseVapour), q)
         Else
             Return TwoPhaseState(f, t, SatPressureSI(f, t, q))
         End If
@@ -653,12 +597,12 @@ Friend Module RefProps
         Dim f As RefFluid = GetFluid(fluid)
         Dim p As Double = pPsia * PsiaToPa
         If q <= 0 Then
-            Return PhaseState(f, f.Z, SatTemperatureSI(f, p, 0), p, PhaseLiquid, 0)
+            Return PhaseState(f, f.Z, SatTemperatureSI(f, p, 0), p, PhaseLiquid)
         ElseIf q >= 1 Then
-            Return PhaseState(f, f.Z, SatTemperatureSI(f, p, 1), p, PhaseVapour, 1)
+            Return PhaseState(f, f.Z, SatTemperatureSI(f, p, 1), p, PhaseVapour)
         ElseIf f.IsPure Then
             Dim t As Double = SatTemperatureSI(f, p, 0)
-            Return Blend(PhaseState(f, f.Z, t, p, PhaseLiquid, 0), PhaseState(f, f.Z, t, p, PhaseVapour, 1), q)
+            Return Blend(PhaseState(f, f.Z, t, p, PhaseLiquid), PhaseState(f, f.Z, t, p, PhaseVapour), q)
         Else
             Dim tb As Double = SatTemperatureSI(f, p, 0), td As Double = SatTemperatureSI(f, p, 1)
             For it As Integer = 1 To 60
@@ -675,10 +619,10 @@ Friend Module RefProps
     Public Function StateTP(fluid As String, tF As Double, pPsia As Double) As RefState
         Dim f As RefFluid = GetFluid(fluid)
         Dim t As Double = FtoK(tF), p As Double = pPsia * PsiaToPa
-        If t >= CriticalT(f) Then Return PhaseState(f, f.Z, t, p, PhaseVapour, 2)
+        If t >= CriticalT(f) Then Return PhaseState(f, f.Z, t, p, PhaseVapour)
         Dim w() As Double = Nothing
-        If p >= BubbleP(f, t, w) Then Return PhaseState(f, f.Z, t, p, PhaseLiquid, -1)
-        If f.IsPure OrElse p <= DewP(f, t, w) Then Return PhaseState(f, f.Z, t, p, PhaseVapour, 2)
+        If p >= BubbleP(f, t, w) Then Return PhaseState(f, f.Z, t, p, PhaseLiquid)
+        If f.IsPure OrElse p <= DewP(f, t, w) Then Return PhaseState(f, f.Z, t, p, PhaseVapour)
         Return TwoPhaseState(f, t, p)
     End Function
 
@@ -688,10 +632,10 @@ Friend Module RefProps
         Dim p As Double = pPsia * PsiaToPa
         Dim tb As Double = SatTemperatureSI(f, p, 0)
         Dim td As Double = If(f.IsPure, tb, SatTemperatureSI(f, p, 1))
-        Dim sl As RefState = PhaseState(f, f.Z, tb, p, PhaseLiquid, 0)
-        Dim sv As RefState = PhaseState(f, f.Z, td, p, PhaseVapour, 1)
-        If hBtu <= sl.H Then Return SinglePhaseH(f, p, hBtu, tb, sl, PhaseLiquid, -1)
-        If hBtu >= sv.H Then Return SinglePhaseH(f, p, hBtu, td, sv, PhaseVapour, 2)
+        Dim sl As RefState = PhaseState(f, f.Z, tb, p, PhaseLiquid)
+        Dim sv As RefState = PhaseState(f, f.Z, td, p, PhaseVapour)
+        If hBtu <= sl.H Then Return SinglePhaseH(f, p, hBtu, tb, sl, PhaseLiquid)
+        If hBtu >= sv.H Then Return SinglePhaseH(f, p, hBtu, td, sv, PhaseVapour)
         If f.IsPure Then Return Blend(sl, sv, (hBtu - sl.H) / (sv.H - sl.H))
         ' blend inside the dome: regula falsi (Illinois) on T between bubble and dew
         Dim ta As Double = tb, fa As Double = sl.H - hBtu
@@ -717,14 +661,14 @@ Friend Module RefProps
         Return st
     End Function
 
-    Private Function SinglePhaseH(f As RefFluid, p As Double, hBtu As Double, tSat As Double, sat As RefState, phase As Integer, q As Double) As RefState
+    Private Function SinglePhaseH(f As RefFluid, p As Double, hBtu As Double, tSat As Double, sat As RefState, phase As Integer) As RefState
         Dim t As Double = tSat
         Dim st As RefState = sat
         For it As Integer = 1 To 50
             Dim dT As Double = (hBtu - st.H) / st.Cp / 1.8
             t += dT
             If phase = PhaseVapour Then t = System.Math.Max(t, tSat) Else t = System.Math.Min(t, tSat)
-            st = PhaseState(f, f.Z, t, p, phase, q)
+            st = PhaseState(f, f.Z, t, p, phase)
             If System.Math.Abs(st.H - hBtu) < 0.00001 Then Exit For
         Next
         Return st
@@ -773,11 +717,6 @@ Friend Module RefProps
             tt = System.Math.Max(tt, f.Comp(i).Ttrip)
         Next
         Return KtoF(tt)
-    End Function
-
-    ''' <summary>Molar mass, lb/lbmol.</summary>
-    Public Function MolarMass(fluid As String) As Double
-        Return GetFluid(fluid).M
     End Function
 
     ' ---------------------------------------------------------------- transport
