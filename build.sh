@@ -4,7 +4,6 @@
 #        ./build.sh build      build only
 set -euo pipefail
 cd "$(dirname "$0")"
-export MONO_ENV_OPTIONS="${MONO_ENV_OPTIONS:-}"
 
 # Parts in build order (a part joins as soon as it compiles).
 PARTS=(
