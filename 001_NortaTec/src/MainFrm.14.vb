@@ -13,44 +13,26 @@ Partial Friend Class MainFrm
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub cbCasing_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCasing.SelectedIndexChanged
-        If bolLoadflag Then ResetDefaults((cbMode.Text))
-    End Sub
-
-    Private Sub cbCasing_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCasing.Enter
+    Private Sub cbCasing_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCasing.Enter, cbCircuting.Enter, cbConnections.Enter, OptLWT.Enter, OptGPM.Enter
         DisableDesiredControls()
     End Sub
 
-    Private Sub cbCasing_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbCasing.KeyPress
-        ' Typing is blocked; the casing can only be picked from the list.
+    ''' <summary>
+    ''' A changed input: the last results no longer hold.
+    ''' </summary>
+    Private Sub cbCasing_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCasing.SelectedIndexChanged, cbCircuting.SelectedIndexChanged, cbTubeSurface.SelectedIndexChanged, txElevation.TextChanged
+        If bolLoadflag Then ResetDefaults((cbMode.Text))
+    End Sub
+
+    Private Sub cbCasing_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbCasing.KeyPress, cbCircuting.KeyPress, cbRows.KeyPress, cbTubeDia.KeyPress, cbTubeSurface.KeyPress
+        ' Typing is blocked; these lists can only be picked from.
         eventArgs.KeyChar = Chr(0)
         eventArgs.Handled = True
     End Sub
 
-    Private Sub cbCasing_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCasing.Leave
-        If Not cbCasing.Items.Contains(Trim(cbCasing.Text)) Then cbCasing.Text = CStr(cbCasing.Items(0))
-    End Sub
-
-    Private Sub cbCircuting_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCircuting.SelectedIndexChanged
-        If bolLoadflag Then ResetDefaults((cbMode.Text))
-    End Sub
-
-    Private Sub cbCircuting_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCircuting.Enter
-        DisableDesiredControls()
-    End Sub
-
-    Private Sub cbCircuting_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbCircuting.KeyPress
-        ' Typing is blocked; the circuiting can only be picked from the list.
-        eventArgs.KeyChar = Chr(0)
-        eventArgs.Handled = True
-    End Sub
-
-    Private Sub cbCircuting_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCircuting.Leave
-        If Not cbCircuting.Items.Contains(Trim(cbCircuting.Text)) Then cbCircuting.Text = CStr(cbCircuting.Items(0))
-    End Sub
-
-    Private Sub cbConnections_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbConnections.Enter
-        DisableDesiredControls()
+    Private Sub cbCasing_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbCasing.Leave, cbCircuting.Leave, cbRows.Leave, cbTubeDia.Leave
+        Dim list As ComboBox = eventSender
+        If Not list.Items.Contains(Trim(list.Text)) Then list.Text = CStr(list.Items(0))
     End Sub
 
     ''' <summary>
@@ -72,48 +54,14 @@ Partial Friend Class MainFrm
         iniRows = Val(cbRows.Text)
     End Sub
 
-    Private Sub cbRows_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbRows.KeyPress
-        ' Typing is blocked; the rows can only be picked from the list.
-        eventArgs.KeyChar = Chr(0)
-        eventArgs.Handled = True
-    End Sub
-
-    Private Sub cbRows_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbRows.Leave
-        If Not cbRows.Items.Contains(Trim(cbRows.Text)) Then cbRows.Text = CStr(cbRows.Items(0))
-    End Sub
-
     Private Sub cbTubeDia_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTubeDia.Enter
         DisableDesiredControls()
         iniTubeDia = Trim(cbTubeDia.Text)
     End Sub
 
-    Private Sub cbTubeDia_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbTubeDia.KeyPress
-        ' Typing is blocked; the tube size can only be picked from the list.
-        eventArgs.KeyChar = Chr(0)
-        eventArgs.Handled = True
-    End Sub
-
-    Private Sub cbTubeDia_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTubeDia.Leave
-        If Not cbTubeDia.Items.Contains(Trim(cbTubeDia.Text)) Then cbTubeDia.Text = CStr(cbTubeDia.Items(0))
-    End Sub
-
-    Private Sub cbTubeSurface_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTubeSurface.SelectedIndexChanged
-        If bolLoadflag Then ResetDefaults((cbMode.Text))
-    End Sub
-
     Private Sub cbTubeSurface_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cbTubeSurface.Enter
         DisableDesiredControls()
         strTubeSurface = Trim(cbTubeSurface.Text)
-    End Sub
-
-    Private Sub cbTubeSurface_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles cbTubeSurface.KeyPress
-        ' Typing is blocked; the tube surface can only be picked from the list.
-        eventArgs.KeyChar = Chr(0)
-        eventArgs.Handled = True
-    End Sub
-
-    Private Sub OptLWT_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptLWT.Enter, OptGPM.Enter
-        DisableDesiredControls()
     End Sub
 
     ''' <summary>
@@ -129,7 +77,7 @@ Partial Friend Class MainFrm
         iniEDB = Val(txEDB.Text)
     End Sub
 
-    Private Sub txEDB_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txEDB.KeyPress
+    Private Sub txEDB_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txEDB.KeyPress, txInputCFM.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         NumbersOnly(Me.ActiveControl, KeyAscii)
         eventArgs.KeyChar = Chr(KeyAscii)
@@ -146,17 +94,6 @@ Partial Friend Class MainFrm
         DisableDesiredControls()
         lblStatus.Text = "Limits for Elevation: 0 to 15000 ft"
         iniElevation = Val(txElevation.Text)
-    End Sub
-
-    Private Sub txElevation_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txElevation.TextChanged
-        If bolLoadflag Then ResetDefaults((cbMode.Text))
-    End Sub
-
-    Private Sub txInputCFM_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txInputCFM.KeyPress
-        Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        NumbersOnly(Me.ActiveControl, KeyAscii)
-        eventArgs.KeyChar = Chr(KeyAscii)
-        If KeyAscii = 0 Then eventArgs.Handled = True
     End Sub
 
     ''' <summary>
