@@ -5,32 +5,19 @@
 ''' </summary>
 Public Class AdminAndTestMenuJobs
 
-    Private Shared ReadOnly OutsideAhri As Action(Of Form) = Reply("OUTSIDE SCOPE OF AHRI", DialogResult.OK)
-
-    Private Shared Sub RunCoil(ParamArray answers() As Action(Of Form))
-        Answer(Sub() Main.btnRunCoil.PerformClick(), answers)
-    End Sub
-
-    ''' <summary>The user types text into a box and moves on to the next one.</summary>
-    Private Shared Sub Type(box As Func(Of MainFrm, Control), text As String, nextBox As Func(Of MainFrm, Control), ParamArray answers() As Action(Of Form))
-        Answer(Sub()
-                   Main.ActiveControl = box(Main)
-                   box(Main).Text = text
-                   Main.ActiveControl = nextBox(Main)
-               End Sub, answers)
-    End Sub
+    Private Const OutsideAhri As String = "OUTSIDE SCOPE OF AHRI"
 
     <Fact>
     Public Sub DisableAhriWarningsSilencesTheNextRunsAhriMessage()
         StartFresh()
         ' The default DX coil lies outside AHRI 410's scope.
         Run(Sub() Main.cboCoilType.SelectedIndex = 2)
-        RunCoil(OutsideAhri)
+        PressRun(OutsideAhri)
         Answer(Sub() Main.DisableAHRIToolStripMenuItem.PerformClick())
-        RunCoil()
+        PressRun()
         Run(Sub() Assert.Equal("Coil is NOT certified by AHRI", Main.ARINotice.Text))
         Answer(Sub() Main.DisableAHRIToolStripMenuItem.PerformClick())
-        RunCoil(OutsideAhri)
+        PressRun(OutsideAhri)
         Run(Sub() Main.Close())
     End Sub
 
@@ -38,10 +25,10 @@ Public Class AdminAndTestMenuJobs
     Public Sub DisableProgramLimitsLetsTheNextRunOfferMoreCircuits()
         StartFresh()
         Run(Sub() Main.cboCoilType.SelectedIndex = 2)
-        RunCoil(OutsideAhri)
+        PressRun(OutsideAhri)
         Run(Sub() Assert.Equal(1, Main.dgvCircuitGrid.Rows.Count))
         Answer(Sub() Main.DisableProgramLimitsToolStripMenuItem.PerformClick())
-        RunCoil(OutsideAhri)
+        PressRun(OutsideAhri)
         ' Without the limits on refrigerant pressure drop and circuit load, more circuitings pass.
         Run(Sub()
                 Assert.Equal(5, Main.dgvCircuitGrid.Rows.Count)
@@ -52,18 +39,18 @@ Public Class AdminAndTestMenuJobs
     <Fact>
     Public Sub DisableConnectionLimitsLeavesTheNextRunToPickItsCircuit()
         StartFresh()
-        RunCoil()
+        PressRun()
         Dim own As Single
         Run(Sub()
                 own = ACD.SER
                 ' As picking the grid's first circuiting does: 2, which AHRI 410 does not cover.
                 DesiredSER = Main.dgvCircuitGrid.Rows(0).Cells(0).Value
             End Sub)
-        RunCoil(OutsideAhri)
+        PressRun(OutsideAhri)
         Run(Sub() Assert.Equal(2.0F, ACD.SER))
         Answer(Sub() Main.mnuDisableConnLimits.PerformClick())
         Run(Sub() Assert.Equal({0.0F, 0.0F}, {ACD.SER, CSng(DesiredSER)}))
-        RunCoil()
+        PressRun()
         Run(Sub()
                 Assert.NotEqual(2.0F, own)
                 Assert.Equal(own, ACD.SER)
@@ -75,13 +62,13 @@ Public Class AdminAndTestMenuJobs
     ''' A fin dimension typed beyond its limit is cut back with a warning; after the menu item the
     ''' same entry stands, and the next run takes it.
     ''' </summary>
-    Private Shared Sub BeyondTheLimit(box As Func(Of MainFrm, Control), nextBox As Func(Of MainFrm, Control), entry As String, limit As String, warning As String,
+    Private Shared Sub BeyondTheLimit(box As String, nextBox As String, entry As String, limit As String, warning As String,
                                       item As Func(Of MainFrm, ToolStripMenuItem), ranWith As Func(Of Single))
-        Type(box, entry, nextBox, Reply(warning, DialogResult.OK))
-        Run(Sub() Assert.Equal(limit, box(Main).Text))
+        Typing(box, entry, nextBox, warning)
+        Run(Sub() Assert.Equal(limit, Field(box).Text))
         Answer(Sub() item(Main).PerformClick())
-        Type(box, entry, nextBox)
-        RunCoil(OutsideAhri)
+        Typing(box, entry, nextBox)
+        PressRun(OutsideAhri)
         Run(Sub()
                 Assert.Equal(CSng(entry), ranWith())
                 Main.Close()
@@ -92,7 +79,7 @@ Public Class AdminAndTestMenuJobs
     Public Sub IncreaseFinHeightLetsTheNextRunTakeATallerCoil()
         StartFresh()
         ' A 5/8 in. tube coil is at most 72 in. high.
-        BeyondTheLimit(Function(m) m.txFinH, Function(m) m.txFinL, "90", "72", "FH WARNING", Function(m) m.IncreaseFinHeightToolStripMenuItem, Function() ACD.CH)
+        BeyondTheLimit("txFinH", "txFinL", "90", "72", "FH WARNING", Function(m) m.IncreaseFinHeightToolStripMenuItem, Function() ACD.CH)
     End Sub
 
     <Fact>
@@ -100,7 +87,7 @@ Public Class AdminAndTestMenuJobs
         StartFresh()
         ' A 1/2 in. tube water coil is at most 216 in. long.
         Run(Sub() Main.cbTubeDia.Text = "1/2")
-        BeyondTheLimit(Function(m) m.txFinL, Function(m) m.txFinH, "230", "216", "FL WARNING", Function(m) m.IncreaseFinLengthToolStripMenuItem, Function() ACD.CL)
+        BeyondTheLimit("txFinL", "txFinH", "230", "216", "FL WARNING", Function(m) m.IncreaseFinLengthToolStripMenuItem, Function() ACD.CL)
     End Sub
 
 End Class

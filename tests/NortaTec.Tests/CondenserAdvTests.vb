@@ -135,7 +135,7 @@ Public Class CondenserAdvJobs
                 Main.adv_cbMode.Text = mode
                 Main.adv_cbNumCircuits.Text = "10"
                 Main.adv_txTotalBTU.Text = "150,000"
-                Main.Controls.Find(control, True)(0).Text = value
+                Field(control).Text = value
                 Main.btnAdvRun.PerformClick()
 
                 Assert.Contains(message, Main.txtNotes.Text)

@@ -15,13 +15,18 @@ Friend Module JobForms
         Release(list)
     End Sub
 
-    ''' <summary>Runs the coil on the form under a job name and tag and saves it (File > Save).</summary>
-    Sub SaveCoil(job As String, tag As String, Optional answers As Action(Of Form)() = Nothing)
+    ''' <summary>Runs the coil on the form under a job name and tag.</summary>
+    Sub RunAs(job As String, tag As String)
         Run(Sub()
                 Main.txJobName.Text = job
                 Main.cbCoilTag.Text = tag
             End Sub)
-        Answer(Sub() Main.btnRunCoil.PerformClick())
+        PressRun()
+    End Sub
+
+    ''' <summary>Runs the coil on the form under a job name and tag and saves it (File > Save).</summary>
+    Sub SaveCoil(job As String, tag As String, Optional answers As Action(Of Form)() = Nothing)
+        RunAs(job, tag)
         Answer(Sub() Main.mnuSave.PerformClick(), If(answers, {}))
     End Sub
 

@@ -36,11 +36,7 @@ Friend Module Printed
     ''' <summary>Runs the coil on the form under a job name and tag, then File > Print (a print, or a
     ''' place in the batch).</summary>
     Sub PrintCoil(job As String, tag As String)
-        Run(Sub()
-                Main.txJobName.Text = job
-                Main.cbCoilTag.Text = tag
-            End Sub)
-        Answer(Sub() Main.btnRunCoil.PerformClick())
+        RunAs(job, tag)
         Answer(Sub() Main.mnuPrint.PerformClick(), PrintOK)
     End Sub
 
@@ -92,11 +88,7 @@ Public Class PrintJobs
     Public Sub PrintsTheCoilOnTheFormWithItsResults()
         StartFresh()
         Dim job As String = NewJob("Print")
-        Run(Sub()
-                Main.txJobName.Text = job
-                Main.cbCoilTag.Text = "AHU-1"
-            End Sub)
-        Answer(Sub() Main.btnRunCoil.PerformClick())
+        RunAs(job, "AHU-1")
         Run(Sub() Assert.True(Main.tsbPrint.Enabled))
         Answer(Sub() Main.tsbPrint.PerformClick(), PrintOK)
         Dim text As String = Pdf(job)
