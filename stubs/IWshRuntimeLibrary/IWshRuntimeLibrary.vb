@@ -13,7 +13,6 @@ Namespace IWshRuntimeLibrary
         Property WorkingDirectory As String
         Property IconLocation As String
         Property Arguments As String
-        ReadOnly Property FullName As String
         Sub Save()
     End Interface
 
@@ -39,12 +38,6 @@ Namespace IWshRuntimeLibrary
         Public Property WorkingDirectory As String = "" Implements IWshShortcut.WorkingDirectory
         Public Property IconLocation As String = "" Implements IWshShortcut.IconLocation
         Public Property Arguments As String = "" Implements IWshShortcut.Arguments
-
-        Public ReadOnly Property FullName As String Implements IWshShortcut.FullName
-            Get
-                Return mFullName
-            End Get
-        End Property
 
         ''' <summary>Writes the .desktop entry; "file, index" icon locations keep the file part.</summary>
         Public Sub Save() Implements IWshShortcut.Save

@@ -16,7 +16,7 @@ Namespace Microsoft.Office.Interop.Outlook
 
     Public Class Application
         ''' <summary>Where drafts are written: $OUTLOOK_DRAFTS, else ~/Drafts.</summary>
-        Public Shared Property DraftsPath As String = If(Environment.GetEnvironmentVariable("OUTLOOK_DRAFTS"),
+        Friend Shared ReadOnly DraftsPath As String = If(Environment.GetEnvironmentVariable("OUTLOOK_DRAFTS"),
             Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "Drafts"))
 
         Public Function GetNamespace(Type As String) As [NameSpace]
@@ -37,12 +37,11 @@ Namespace Microsoft.Office.Interop.Outlook
         End Sub
 
         Public Function GetDefaultFolder(Folder As OlDefaultFolders) As MAPIFolder
-            Return New MAPIFolder With {.FolderPath = Application.DraftsPath}
+            Return New MAPIFolder()
         End Function
     End Class
 
     Public Class MAPIFolder
-        Public Property FolderPath As String
     End Class
 
     Public Class Attachments
@@ -58,12 +57,11 @@ Namespace Microsoft.Office.Interop.Outlook
     Public Class MailItem
         Public Property Subject As String = ""
         Public ReadOnly Property Attachments As New Attachments()
-        ''' <summary>The .eml file the last Display wrote.</summary>
-        Public Property FileName As String
 
         ''' <summary>Writes the draft (no recipient) as an .eml file and opens it with xdg-open when there is one.</summary>
         Public Sub Display(Optional Modal As Object = Nothing)
             Directory.CreateDirectory(Application.DraftsPath)
+            Dim FileName As String = Nothing
             Using Msg As New MailMessage()
                 Msg.From = New MailAddress(Environment.UserName & "@localhost")
                 Msg.Subject = Subject
