@@ -4,8 +4,8 @@
 ''' </summary>
 Public Class IniTests
 
-    Private Shared Function TempIni(ByVal Text As String, Optional ByVal Folder As String = Nothing) As String
-        Dim FileName As String = If(Folder Is Nothing, Path.GetTempFileName(), Path.Combine(Folder, "Test.ini"))
+    Private Shared Function TempIni(ByVal Text As String) As String
+        Dim FileName As String = Path.GetTempFileName()
         File.WriteAllText(FileName, Text.Replace("|", vbCrLf))
         Return FileName
     End Function

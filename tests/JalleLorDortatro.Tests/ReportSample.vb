@@ -53,8 +53,8 @@ Friend Module ReportSample
     End Function
 
     ''' <summary>Writes Text to a new temporary file and loads it as a Report.</summary>
-    Friend Function Load(Text As String, Optional Extension As String = ".rpt") As Report
-        Dim p = Path.Combine(Path.GetTempPath(), "jalle_" & Guid.NewGuid().ToString("N") & Extension)
+    Friend Function Load(Text As String) As Report
+        Dim p = Path.Combine(Path.GetTempPath(), "jalle_" & Guid.NewGuid().ToString("N") & ".rpt")
         File.WriteAllText(p, Text)
         Try
             Return New Report(p)

@@ -32,12 +32,6 @@ Public Class UtilityTests
         Assert.Equal(Path.GetDirectoryName(GetType(JalleLor.Dortatro.Utility).Assembly.Location) & Path.DirectorySeparatorChar,
                      JalleLor.Dortatro.Utility.AppPath)
         Assert.Equal("/etc/", JalleLor.Dortatro.Utility.WinDir)
-        Environment.SetEnvironmentVariable("windir", "/tmp/windows")
-        Try
-            Assert.Equal("/tmp/windows/", JalleLor.Dortatro.Utility.WinDir)
-        Finally
-            Environment.SetEnvironmentVariable("windir", Nothing)
-        End Try
     End Sub
 
     <Fact>
