@@ -14,30 +14,14 @@ Public Class clsNISTFluid
     Private Shared ReadOnly FluidFiles() As String = {"R12.FLD", "R22.FLD", "R32.FLD", "R134A.FLD", "R407C.MIX", "R410A.MIX", "R454B.MIX", "R513A.MIX", "R1234YF.FLD", "R1234ZEE.FLD"}
     Private Shared ReadOnly FluidNumbers() As Integer = {12, 22, 32, 134, 407, 410, 454, 513, 1234, 1235}
 
-    Private mFilePath As String = ""
     Private mFluidNumber As Integer
     Private mFluidName As String = ""
     Private mErrorNumber As Integer
-    Private mUseNist As Boolean = True
     Private mWater As New clsBrine
 
-    Public Property FilePath() As String
-        Get
-            Return mFilePath
-        End Get
-        Set(value As String)
-            mFilePath = value
-        End Set
-    End Property
+    Public Property FilePath As String = ""
 
-    Public Property UseNist() As Boolean
-        Get
-            Return mUseNist
-        End Get
-        Set(value As Boolean)
-            mUseNist = value
-        End Set
-    End Property
+    Public Property UseNist As Boolean = True
 
     Public ReadOnly Property ErrorNumber() As Integer
         Get
