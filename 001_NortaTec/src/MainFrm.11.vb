@@ -17,6 +17,8 @@ Partial Friend Class MainFrm
         Dim info As New ApplicationServices.AssemblyInfo(GetType(MainFrm).Assembly)
         Try
             SetCoilSelectionBuild(info.CompanyName)
+            ' The Help menu's update items ask the updater of this build; the start-up makes no check.
+            updater = New Updater(CType(CoilSelectionBuild, Updater.UpdateCompany))
             LoadUserSettings(Coil_Global.CompanyName)
             ACD.Initialize()
 

@@ -415,8 +415,6 @@ Partial Friend Class MainFrm
 	End Sub
 	
 	Private Sub CheckForUpdateToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckForUpdateToolStripMenuItem.Click
-		' The start-up makes no check, so the first Help item to need the updater makes it.
-		If updater Is Nothing Then updater = New Updater(CType(CoilSelectionBuild, Updater.UpdateCompany))
 		Try
 			If updater.IsVersionBehind(My.Application.Info.Version.ToString, "") Then
 				'Latest version is noted. Does the user want to update?
@@ -437,7 +435,6 @@ Partial Friend Class MainFrm
 	End Sub
 	
 	Private Sub DownloadPageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownloadPageToolStripMenuItem.Click
-		If updater Is Nothing Then updater = New Updater(CType(CoilSelectionBuild, Updater.UpdateCompany))
 		OpenDownloadPage("Would you like to open the download page for the latest Coil Selection version available?")
 	End Sub
 	
