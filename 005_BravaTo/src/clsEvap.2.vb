@@ -19,9 +19,6 @@ Partial Public Class clsEvap
             AddError(iErr, strError)
         End If
 
-        mdblFA = mdblFinHeight * mdblFinLength / 144.0#
-        CalcAirFlows(mdblCFM, mstrCFMT, mdblFA, mdblEDB, mdblALTD, mdblSCFM, mdblFVStd, mdblACFM, mdblFVOp)
-
         ' Selection searches the rows itself; 3 rows stand in for the surface lookup.
         intRows = mlngRows
         If intRows = 0 And mstrExecutionMode = "S" Then intRows = 3
