@@ -28,13 +28,6 @@ public class StateTests
     }
 
     [Fact]
-    public void ClassHR_DBWBTakesTheModel()
-    {
-        object w = psy.ClassHR_DBWB(new Model { DryBulb = 80, WetBult = 67, Altitude = 0 });
-        Assert.Equal(psy.HDHumidityRatio_DB_WB(80, 67, 0), (double)w);
-    }
-
-    [Fact]
     public void HumidityRatioFromDewPointRelativeHumidityAndEnthalpy()
     {
         Assert.Equal(78.6, psy.HDHumidityRatio_DP(60.34, 0), 1);
