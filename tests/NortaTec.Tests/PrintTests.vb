@@ -69,10 +69,14 @@ Friend Module Printed
         Assert.False(batch.PrintProgress.Visible)
     End Sub
 
-    ''' <summary>The pages of a printed PDF's text.</summary>
-    Function Pages(text As String) As String()
-        Return text.Split(ChrW(12)).Where(Function(page) page.Trim <> "").ToArray
-    End Function
+    ''' <summary>The job's printed PDF: a page for each tag, in the order given.</summary>
+    Sub AssertPrinted(job As String, ParamArray tags As String())
+        Dim printed As String() = Pdf(job).Split(ChrW(12)).Where(Function(page) page.Trim <> "").ToArray
+        Assert.Equal(tags.Length, printed.Length)
+        For i As Integer = 0 To tags.Length - 1
+            Assert.Contains(tags(i), printed(i))
+        Next
+    End Sub
 
     ''' <summary>The print dialog's answer: its OK, on the printer it offers.</summary>
     ReadOnly Property PrintOK As Action(Of Form)
@@ -100,31 +104,6 @@ Public Class PrintJobs
     End Sub
 
     <Fact>
-    Public Sub QueuesCoilsAndPrintsTheBatch()
-        StartFresh()
-        Dim job As String = NewJob("Batch")
-        Queue(job, "AHU-6", "AHU-7")
-        Answer(Sub() Main.mnuPrintBatch.PerformClick(),
-               Sub(form As Form)
-                   Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
-                   Assert.Equal("Batch Printing", batch.Text)
-                   Release(batch.InsertAllTags)
-                   Assert.Equal(2, batch.SortTagList.Items.Count)
-                   PrintTheList(batch)
-                   Release(batch.Return_Renamed)
-               End Sub,
-               PrintOK)
-        Dim printed As String() = Pages(Pdf(job))
-        Assert.Equal(2, printed.Length)
-        Assert.Contains("AHU-6", printed(0))
-        Assert.Contains("AHU-7", printed(1))
-        Run(Sub()
-                Assert.False(bolBatchPrinting)
-                Main.Close()
-            End Sub)
-    End Sub
-
-    <Fact>
     Public Sub PrintsASavedJob()
         StartFresh()
         Dim job As String = NewJob("Saved")
@@ -142,14 +121,12 @@ Public Class PrintJobs
                    Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
                    Assert.Equal("Print Saved Job", batch.Text)
                    Release(batch.InsertAllTags)
+                   Assert.Equal(2, batch.SortTagList.Items.Count)
                    PrintTheList(batch)
                    Release(batch.Return_Renamed)
                End Sub,
                PrintOK)
-        Dim printed As String() = Pages(Pdf(job))
-        Assert.Equal(2, printed.Length)
-        Assert.Contains("AHU-8", printed(0))
-        Assert.Contains("AHU-9", printed(1))
+        AssertPrinted(job, "AHU-8", "AHU-9")
         Run(Sub()
                 Assert.False(bolPrintSavedJob)
                 Assert.False(bolBatchPrinting)
@@ -185,17 +162,18 @@ Public Class PrintJobs
     End Sub
 
     ''' <summary>
-    ''' Of the queued coils, the print list's, in its order: here the third, then the first; the
-    ''' order numbers are cleared for the next batch.
+    ''' File > Print Batch prints, of the queued coils, the print list's, in its order: here the
+    ''' third, then the first; the order numbers are cleared for the next batch.
     ''' </summary>
     <Fact>
-    Public Sub BatchPrintsTheListsCoilsInItsOrder()
+    Public Sub QueuesCoilsAndPrintsTheBatchInTheListsOrder()
         StartFresh()
-        Dim job As String = NewJob("Order")
+        Dim job As String = NewJob("Batch")
         Queue(job, "AHU-11", "AHU-12", "AHU-13")
         Answer(Sub() Main.mnuPrintBatch.PerformClick(),
                Sub(form As Form)
                    Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
+                   Assert.Equal("Batch Printing", batch.Text)
                    Pick(batch.TagList, "AHU-13")
                    Release(batch.InsertTag)
                    Pick(batch.TagList, "AHU-11")
@@ -206,11 +184,11 @@ Public Class PrintJobs
                    Release(batch.Return_Renamed)
                End Sub,
                PrintOK)
-        Dim printed As String() = Pages(Pdf(job))
-        Assert.Equal(2, printed.Length)
-        Assert.Contains("AHU-13", printed(0))
-        Assert.Contains("AHU-11", printed(1))
-        Run(Sub() Main.Close())
+        AssertPrinted(job, "AHU-13", "AHU-11")
+        Run(Sub()
+                Assert.False(bolBatchPrinting)
+                Main.Close()
+            End Sub)
     End Sub
 
     ''' <summary>
