@@ -57,6 +57,7 @@ Module Coil_Global
                 ' returns False the same way.
                 Throw New Exception
             End If
+            Return True
         Catch ex As Exception
             Return False
         End Try
