@@ -1,6 +1,7 @@
 ''' <summary>
 ''' clsFluid as CoilEngine drives it: a 24 x 48 in., 5/8 in. coil at 4000 scfm of 80/67 F air and
-''' 20 gpm; FluidType 0 water (clsBrine), -1 water through clsNISTFluid, 1 ethylene glycol.
+''' 20 gpm; FluidType 0 water (clsBrine), -1 water through clsNISTFluid, 1 ethylene and 2 propylene
+''' glycol.
 ''' </summary>
 Public Class FluidTests
 
@@ -22,6 +23,7 @@ Public Class FluidTests
     <InlineData(0, 0, 45.0, 1.0)>
     <InlineData(-1, 0, 45.0, 1.0)>
     <InlineData(1, 30, 20.0, 0.91)>
+    <InlineData(2, 30, 20.0, 0.94)>
     Public Sub Rate_GivesCapacityLeavingAirAndLeavingFluid(ByVal FluidType As Integer, ByVal PctGlycol As Integer, ByVal EFT As Double, ByVal HeatPerLbF As Double)
         Dim c = NewFluid("R", FluidType, PctGlycol, EFT)
         Assert.Equal(0, c.Execute())
@@ -35,9 +37,12 @@ Public Class FluidTests
         Assert.InRange(c.OutFluidPD(1), 1, 10)
     End Sub
 
-    <Fact>
-    Public Sub Selection_FindsTheSmallestCoilForTheTarget()
-        Dim c = NewFluid("S", 0, 0, 45)
+    <Theory>
+    <InlineData(0, 0)>
+    <InlineData(1, 30)>
+    <InlineData(2, 30)>
+    Public Sub Selection_FindsTheSmallestCoilForTheTarget(ByVal FluidType As Integer, ByVal PctGlycol As Integer)
+        Dim c = NewFluid("S", FluidType, PctGlycol, 45)
         c.Rows = 0 : c.FPI = 0 : c.Circuits = 0
         c.TargetCapacity = 90000
         Assert.Equal(0, c.Execute())
