@@ -3,7 +3,7 @@
 set -u
 if command -v cupsd >/dev/null 2>&1; then
   pgrep -x cupsd >/dev/null || cupsd
-  for i in $(seq 1 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+  for i in $(seq 1 20); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.5; done
   lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null \
     || lpadmin -p PDF -E -v cups-pdf:/ -m everywhere 2>/dev/null || true
   lpadmin -d PDF 2>/dev/null || true
