@@ -51,7 +51,7 @@ Partial Module Coil_IOValidation
 			strFocusFieldName = "CFM"
 			DisplayErrorMessage(strMsgtxt, strMsgTitle)
 			CoilControl = SetFocusToCoilControl()
-			CoilControl.Focus()
+			MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 			CoilControl = Nothing
 		End If
 
@@ -164,7 +164,7 @@ Partial Module Coil_IOValidation
 
 			strFocusFieldName = "CFM"
 			CoilControl = SetFocusToCoilControl()
-			CoilControl.Focus()
+			MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 			CoilControl = Nothing
 		End If
 
@@ -316,7 +316,7 @@ Partial Module Coil_IOValidation
 				DisplayErrorMessage(strMsgtxt, strMsgTitle)
 
 				CoilControl = SetFocusToCoilControl()
-				CoilControl.Focus()
+				MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 				CoilControl = Nothing
 
 			End If
@@ -427,7 +427,7 @@ Partial Module Coil_IOValidation
 				DisplayErrorMessage(strMsgtxt, strMsgTitle)
 
 				CoilControl = SetFocusToCoilControl()
-				CoilControl.Focus()
+				MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 				CoilControl = Nothing
 			End If
 		End If
@@ -503,7 +503,7 @@ Partial Module Coil_IOValidation
 			DisplayErrorMessage(strMsgtxt, strMsgTitle)
 
 			CoilControl = SetFocusToCoilControl()
-			CoilControl.Focus()
+			MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 			CoilControl = Nothing
 		End If
 
@@ -574,7 +574,7 @@ Partial Module Coil_IOValidation
 			DisplayErrorMessage(strMsgtxt, strMsgTitle)
 
 			CoilControl = SetFocusToCoilControl()
-			CoilControl.Focus()
+			MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 			CoilControl = Nothing
 		End If
 
@@ -627,7 +627,7 @@ Partial Module Coil_IOValidation
 			strFocusFieldName = "LDB"
 			DisplayErrorMessage(strMsgtxt, strMsgTitle)
 			CoilControl = SetFocusToCoilControl()
-			CoilControl.Focus()
+			MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 			CoilControl = Nothing
 		End If
 
@@ -695,7 +695,7 @@ Partial Module Coil_IOValidation
 			strFocusFieldName = "LWB"
 			DisplayErrorMessage(strMsgtxt, strMsgTitle)
 			CoilControl = SetFocusToCoilControl()
-			CoilControl.Focus()
+			MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
 			CoilControl = Nothing
 
 		End If

@@ -3,7 +3,8 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 ''' <summary>
 ''' Each check reads a MainFrm box, adjusts it to the rules, sets bolValidationError, warns once and
-''' focuses the field. Callers use the returned value and the flag.
+''' focuses the field once the caller's Leave has written the value back (from the message loop).
+''' Callers use the returned value and the flag.
 ''' </summary>
 Module Coil_IOValidation
 	
@@ -105,7 +106,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "EWT"
             intMsgRtn = DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -184,7 +185,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "LWT"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -217,7 +218,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "FLUID WT"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -250,7 +251,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "STEAMPRESSURE"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -280,7 +281,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "SUCT"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -310,7 +311,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "SHSC"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -346,7 +347,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "LIQT"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
     End Function
@@ -377,7 +378,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "CONDTEMP"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
         ' Stored in ACD whether or not it was clamped.
@@ -412,7 +413,7 @@ Module Coil_IOValidation
             Coil_Global.strFocusFieldName = "VAPORTEMP"
             Call DisplayErrorMessage(strMsgtxt, strMsgTitle)
             CoilControl = SetFocusToCoilControl()
-            CoilControl.Focus()
+            MainFrm.BeginInvoke(New MethodInvoker(AddressOf CoilControl.Focus))
             CoilControl = Nothing
         End If
 

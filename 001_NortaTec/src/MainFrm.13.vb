@@ -5,10 +5,11 @@ Partial Friend Class MainFrm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Runs the coil on the form: saves it, loads ACD from its record and calls the engine routine
-    ''' of the coil type.
+    ''' Runs the coil on the form: holds the airflow to the face velocity limits (whichever box
+    ''' changed it), saves it, loads ACD from its record and calls the engine routine of the coil type.
     ''' </summary>
     Public Sub RunCoils()
+        If strCoilType <> "CA" Then CheckFV()
         SaveData(rsTemp, Me)
         rsTemp.Seek("=", SeekValue)
         AssignToStructure(False)

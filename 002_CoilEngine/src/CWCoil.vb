@@ -198,7 +198,9 @@ Public Class CWCoil
 
  ''' <summary>
  ''' Fixed-point loop: the mean fluid temperature needs Cp, and Cp depends on that temperature. It
- ''' starts from Cp = 1 and stops once Cp changes by less than 0.005. sngTotalGlycolFlowRate must
+ ''' starts from Cp = 1 and stops once Cp changes by less than 0.005, or once the mean passes EDB
+ ''' (a capacity the flow cannot carry, which the caller then finds too high; past the Cp curves'
+ ''' range the loop has no fixed point). sngTotalGlycolFlowRate must
  ''' be set before the call. For example, 120000 Btu/h with a flow rate of 12000 and Cp 1 puts the
  ''' mean 5 °F above EWT.
  ''' </summary>
@@ -209,7 +211,7 @@ Public Class CWCoil
    CpSecondGuess = CpFirstGuess
    dblMeanGT = sngEWT + (qtValue / (2 * sngTotalGlycolFlowRate * CpSecondGuess))
    CpFirstGuess = GlycolSpecificHeat(dblMeanGT)
-  Loop Until Math.Abs(CpSecondGuess - CpFirstGuess) < 0.005
+  Loop Until Math.Abs(CpSecondGuess - CpFirstGuess) < 0.005 Or dblMeanGT > sngEDB
  End Sub
 
  ''' <summary>

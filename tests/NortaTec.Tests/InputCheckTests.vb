@@ -45,6 +45,41 @@ Public Class InputChecks
     End Sub
 
     <Fact>
+    Public Sub EmptiedFieldsAreCorrectedAndRun()
+        StartFresh()
+        ' An emptied EWT goes to the lowest a water coil takes; the other fields keep theirs.
+        Typing("txEWT", "", "txEDB", "EWT WARNING")
+        Run(Sub() Assert.Equal({"32", "80", "67"}, {Main.txEWT.Text, Main.txEDB.Text, Main.txEWB.Text}))
+        PressRun("OUTSIDE SCOPE OF AHRI")
+        Run(Sub() Assert.True(Number(Main.txTotalBTU) > 0))
+
+        ' An emptied EDB goes to 50 F, and the wet bulb is then held to it, not read against nothing.
+        Typing("txEWT", "45", "txEDB")
+        Typing("txEDB", "", "txEWB", "EDB WARNING", "EWB WARNING")
+        Run(Sub() Assert.Equal({"50", "50"}, {Main.txEDB.Text, Main.txEWB.Text}))
+        Typing("txEnteringLWTGPM", "48", "txEDB")
+        PressRun("OUTSIDE SCOPE OF AHRI")
+        Run(Sub()
+                Assert.InRange(Number(Main.txLDB), 45, 50)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RunHoldsTheAirflowToTheFaceVelocityAShortFinGives()
+        StartFresh()
+        ' 24 x 6 in is 1 sq ft: 4000 cfm would be 4000 fpm, so RUN first takes the airflow to 1600.
+        Typing("txFinL", "6", "txEDB")
+        PressRun("FACE VELOCITY WARNING", "OUTSIDE SCOPE OF AHRI")
+        Run(Sub()
+                Assert.Equal(1599, Number(Main.txInputCFM))
+                ' The water's 10 F rise carries the coil's heat: 500 x gpm x 10.
+                Assert.InRange(Number(Main.txTotalBTU) / (5000 * Number(Main.txLeavingLWTGPM)), 0.98, 1.02)
+                Main.Close()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub KeysAndListEntriesAreFilteredAsEachFieldAllows()
         StartFresh()
         Run(Sub()

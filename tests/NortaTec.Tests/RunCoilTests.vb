@@ -11,12 +11,14 @@ Friend Module CoilForm
         Return captions.Select(Function(caption) Reply(caption, DialogResult.OK)).ToArray()
     End Function
 
-    ''' <summary>The user moves into a field, types and moves on to the next one.</summary>
+    ''' <summary>The user moves into a field, types and moves on to the next one (and on to where
+    ''' a check sends the focus back from the message loop).</summary>
     Sub Typing(box As String, text As String, nextBox As String, ParamArray captions As String())
         Answer(Sub()
                    Main.ActiveControl = Field(box)
                    Field(box).Text = text
                    Main.ActiveControl = Field(nextBox)
+                   Application.DoEvents()
                End Sub, Replies(captions))
     End Sub
 
