@@ -90,9 +90,9 @@ Module GlobalSubs
 
     ''' <summary>
     ''' One step of the fixed-point iteration x = xcalc, accelerated by Wegstein's method from the
-    ''' previous pair (p1 = last x, p2 = last xcalc) and relaxed to at least damp. When xcalc is
-    ''' within tol (relative) of x, x is set to xcalc, which callers test for. n counts the calls;
-    ''' a negative n restarts the acceleration.
+    ''' previous pair (p1 = last x, p2 = last xcalc) and relaxed to at least damp; with no previous
+    ''' pair the step is 1 - damp. Only when xcalc is within tol (relative) of x is x set to xcalc,
+    ''' which callers test for. n counts the calls; a negative n restarts the acceleration.
     ''' </summary>
     Public Sub Converge(ByRef x As Double, ByRef xcalc As Double, ByRef p1 As Double, ByRef p2 As Double, ByRef n As Integer, ByVal tol As Double, ByVal damp As Double)
         Dim w As Double, q As Double, xnew As Double
@@ -106,7 +106,7 @@ Module GlobalSubs
             x = xcalc
             Exit Sub
         End If
-        w = 1.0
+        w = 1.0 - damp
         If n > 1 And x <> p1 Then
             q = (xcalc - p2) / (x - p1)
             If q <> 1.0 Then w = 1.0 / (1.0 - q)

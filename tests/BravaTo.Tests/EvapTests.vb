@@ -27,6 +27,7 @@ Public Class EvapTests
         Assert.InRange(Q, 130000, 220000)
         Assert.InRange(LDB, 52, 62)
         Assert.InRange(c.OutLWB(0), 50, LDB)
+        Assert.InRange(AirSideHeat(5000, LDB, c.OutLWB(0)) / Q, 0.97, 1.03)
         ' Sensible heat agrees with the air temperature drop (1.08 Btu/h per scfm F).
         Assert.InRange(QS / (1.08 * 5000 * (80 - LDB)), 0.95, 1.05)
         Assert.InRange(QS, 0.6 * Q, Q)

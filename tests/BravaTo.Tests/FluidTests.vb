@@ -31,9 +31,10 @@ Public Class FluidTests
         Assert.InRange(Q, 80000, 130000)
         Assert.InRange(LDB, 55, 66)
         Assert.InRange(c.OutLWB(1), 52, LDB)
+        Assert.InRange(AirSideHeat(4000, LDB, c.OutLWB(1)) / Q, 0.97, 1.03)
         Assert.InRange(c.OutQSCoil(1) / (1.08 * 4000 * (80 - LDB)), 0.95, 1.05)
         ' The fluid takes up the coil load: gpm x 8.33 lb/gal x 60 x specific gravity-weighted cp.
-        Assert.InRange((c.OutLFT(1) - EFT) * 500 * 20 * HeatPerLbF / Q, 0.9, 1.1)
+        Assert.InRange((c.OutLFT(1) - EFT) * 500 * 20 * HeatPerLbF / Q, 0.97, 1.03)
         Assert.InRange(c.OutFluidPD(1), 1, 10)
     End Sub
 

@@ -41,7 +41,10 @@ Public Class PrinovioTests
         Assert.Equal(10, c.OutFPI)
         Assert.Equal(20.0, c.OutGPM, 3)
         Assert.InRange(c.OutFluidVelocity, 2.5, 3.0)
-        Assert.InRange(c.OutQT, c.GetQT * 0.95, c.GetQT * 1.05)
+        ' About 108,700 Btu/h: the water's 500 x gpm x rise gives 108,300, the air's enthalpy drop
+        ' to the leaving 59.8/58.3 F 110,000.
+        Assert.InRange(c.OutQT, 105500.0, 112000.0)
+        Assert.InRange(500 * c.OutGPM * (c.OutLWT - 45) / c.OutQT, 0.97, 1.03)
         Assert.InRange(c.OutLWT, 55.0, 59.0)
         Assert.InRange(c.OutTCollar, 45.0, 80.0)
         Assert.Equal("(1) 1-1/4""", c.OutSupplyConn)
