@@ -98,7 +98,7 @@ Module GlobalSubs
         Dim w As Double, q As Double, xnew As Double
         If n < 0 Then
             n = -n
-            p1 = 0
+            p1 = x
             p2 = 0
         End If
         n = n + 1

@@ -37,6 +37,16 @@ Public Class EvapTests
     End Sub
 
     <Fact>
+    Public Sub HeaderTemperatureLoss_StepsUpTheHeaderAndRatesAgain()
+        ' Six rows lose more than the allowed suction temperature in the first header, so the
+        ' rating runs again from the first estimate with the next size up.
+        Dim c = NewEvap("R")
+        c.Rows = 6
+        Assert.Equal(0, c.Execute())
+        Assert.InRange(AirSideHeat(5000, c.OutLDB(0), c.OutLWB(0)) / c.OutQcoil(0), 0.97, 1.03)
+    End Sub
+
+    <Fact>
     Public Sub SplitCircuits_RatesEachSplitAndSumsThem()
         Dim c = NewEvap("C")
         c.CircuitSplit(1) = "U04"
