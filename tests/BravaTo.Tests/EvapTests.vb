@@ -27,12 +27,23 @@ Public Class EvapTests
         Assert.InRange(Q, 130000, 220000)
         Assert.InRange(LDB, 52, 62)
         Assert.InRange(c.OutLWB(0), 50, LDB)
+        Assert.InRange(AirSideHeat(5000, LDB, c.OutLWB(0)) / Q, 0.97, 1.03)
         ' Sensible heat agrees with the air temperature drop (1.08 Btu/h per scfm F).
         Assert.InRange(QS / (1.08 * 5000 * (80 - LDB)), 0.95, 1.05)
         Assert.InRange(QS, 0.6 * Q, Q)
         Assert.InRange(c.OutAPD(0), 0.5, 1.5)
         Assert.InRange(c.OutDelPrCoil(0), 0.2, 10)
         Assert.True(c.IsAHRI410Certified, OutErrorsText(c))
+    End Sub
+
+    <Fact>
+    Public Sub HeaderTemperatureLoss_StepsUpTheHeaderAndRatesAgain()
+        ' Six rows lose more than the allowed suction temperature in the first header, so the
+        ' rating runs again from the first estimate with the next size up.
+        Dim c = NewEvap("R")
+        c.Rows = 6
+        Assert.Equal(0, c.Execute())
+        Assert.InRange(AirSideHeat(5000, c.OutLDB(0), c.OutLWB(0)) / c.OutQcoil(0), 0.97, 1.03)
     End Sub
 
     <Fact>
