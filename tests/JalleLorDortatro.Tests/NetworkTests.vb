@@ -44,7 +44,8 @@ Public Class NetworkTests
     <Fact>
     Public Sub FTPLogsInListsDownloadsAndUploads()
         Dim Root As String = TempFolder(), Local As String = TempFolder()
-        File.WriteAllText(Path.Combine(Root, "remote.txt"), "hello ftp")
+        Dim Remote() As Byte = Enumerable.Range(0, 20000).Select(Function(I) CByte(I Mod 251)).ToArray()
+        File.WriteAllBytes(Path.Combine(Root, "remote.bin"), Remote)
         File.WriteAllText(Path.Combine(Local, "upload.txt"), "sent by ftp")
         Dim Port As Integer = FreePort()
         Dim Server As Process = StartServer("-m pyftpdlib -i 127.0.0.1 -p " & Port & " -d " & Root & " -u coil -P secret -w", Port)
@@ -61,14 +62,13 @@ Public Class NetworkTests
 
             Ftp.Connect()
             Assert.True(LoggedIn.WaitOne(10000), "no login")
-            Ftp.BinaryMode = True
             Ftp.GetFileList()
             Assert.True(Listed.WaitOne(10000), "no file list")
-            Assert.Contains(Names, Function(N) N.Trim().EndsWith(" remote.txt"))
+            Assert.Contains(Names, Function(N) N.Trim().EndsWith(" remote.bin"))
 
-            Ftp.DownloadFile("remote.txt", Path.Combine(Local, "copy.txt"))
+            Ftp.DownloadFile("remote.bin", Path.Combine(Local, "copy.bin"))
             Assert.True(Done.WaitOne(10000), "no download")
-            Assert.Equal("hello ftp", File.ReadAllText(Path.Combine(Local, "copy.txt")))
+            Assert.Equal(Remote, File.ReadAllBytes(Path.Combine(Local, "copy.bin")))
 
             Ftp.UploadFile(Path.Combine(Local, "upload.txt"))
             Assert.True(Done.WaitOne(10000), "no upload")

@@ -194,8 +194,8 @@ Public Class FTP
 
         'Get the current size of the file
         mSize = 0
-        GetFileSize(sFileName)
         SetBinaryMode(True)
+        GetFileSize(sFileName)
 
         'Create the local file if doesn't exist or set it's stream
         If sLocalFileName.Equals("") Then sLocalFileName = sFileName
