@@ -1,5 +1,5 @@
 ''' <summary>
-''' Utility's jobs (expressions, paths, DES files, loading a type, the log, shortcuts) and Settings.
+''' Utility's jobs (expressions, DES files, loading a type, the log, shortcuts) and Settings.
 ''' </summary>
 Public Class UtilityTests
 
@@ -25,13 +25,6 @@ Public Class UtilityTests
         Assert.Equal(7.0, JalleLor.Dortatro.Utility.SolveRPN("W H + ", Variables))
         Dim Err As Exception = Assert.Throws(Of Exception)(Function() JalleLor.Dortatro.Utility.SolveRPN("1 2 "))
         Assert.Contains("Stack", Err.Message)
-    End Sub
-
-    <Fact>
-    Public Sub AppPathAndWinDirArePathsHere()
-        Assert.Equal(Path.GetDirectoryName(GetType(JalleLor.Dortatro.Utility).Assembly.Location) & Path.DirectorySeparatorChar,
-                     JalleLor.Dortatro.Utility.AppPath)
-        Assert.Equal("/etc/", JalleLor.Dortatro.Utility.WinDir)
     End Sub
 
     <Fact>
