@@ -39,15 +39,18 @@ Public Class ReportTests
         rpt.DataSet = ds
         rpt.Printer = "PDF"
         Assert.Equal("PDF", rpt.Printer)
+        ' A long note (41 words, the first this run's own) in a CanGrow field prints whole.
+        Dim Note = "run" & (Guid.NewGuid().GetHashCode() And Integer.MaxValue) & String.Concat(Enumerable.Range(1, 40).Select(Function(i) " word" & i))
         Dim subReport = ReportSample.Load(ReportSample.Script(
             {"REPORT", "VERSION~1.0"},
             {"PAGE", "TOPMARGIN~50", "BOTTOMMARGIN~50", "HEADER~30", "BODY~800", "FOOTER~30"},
             {"GROUP", "TOP~80", "DETAIL~25", "TABLE~Header", "FIELD~Title"},
-            {"STRING", "TEXT~Notes on {Header!Title.#}", "LEFT~50", "TOP~80", "WIDTH~500", "HEIGHT~25"}))
+            {"STRING", "TEXT~Notes on {Header!Title.#}: " & Note, "WORDWRAP~True", "LEFT~50", "TOP~80", "WIDTH~300", "HEIGHT~25"}))
+        subReport.PageBody.Groups(0).Header.Fields(0).CanGrow = True
         subReport.DataSet = ds
         rpt.AddSubReport(subReport, True, False, False)
 
-        Dim text = PrintToPdf(rpt)
+        Dim text = PrintToPdf(rpt, Note.Split(" "c)(0))
 
         Assert.Contains("Stock of Depot North", text)
         Assert.Contains("Inventory list", text)
@@ -60,7 +63,7 @@ Public Class ReportTests
         Assert.DoesNotContain("large lot Hex bolt", text)
         Assert.Contains("Page 1 of 2", text)
         Assert.Contains("Closing remark", text)
-        Assert.Contains("Notes on Stock of Depot North", text)
+        Assert.Contains("Notes on Stock of Depot North: " & Note, System.Text.RegularExpressions.Regex.Replace(text, "\s+", " "))
         Assert.Equal(2, text.Split(ChrW(12)).Count(Function(s) s.Trim() <> "" AndAlso Not s.Contains("x-ppi")))
         ' The logo comes from the Header row's PNG bytes (a DynamicImage field).
         Assert.Matches("\n\s+1\s+0\s+image\s+20\s+8\s", text)
@@ -91,25 +94,19 @@ Public Class ReportTests
 
     ''' <summary>
     ''' Prints and returns the text of the PDF that cups-pdf writes (Out ${HOME}/PDF, set by
-    ''' tests/setup.sh); pages are separated by form feeds.
+    ''' tests/setup.sh) that holds Mark (others print there too); pages are separated by form feeds.
     ''' </summary>
-    Private Function PrintToPdf(rpt As Report) As String
+    Private Function PrintToPdf(rpt As Report, Mark As String) As String
         Dim dir = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim before As New HashSet(Of String)(If(Directory.Exists(dir), Directory.GetFiles(dir, "*.pdf"), {}))
         rpt.Print()
         Dim until = Date.Now.AddSeconds(60)
         Dim pdf As String = Nothing
         While pdf Is Nothing AndAlso Date.Now < until
             Thread.Sleep(500)
-            If Directory.Exists(dir) Then pdf = Directory.GetFiles(dir, "*.pdf").FirstOrDefault(Function(f) Not before.Contains(f))
+            If Directory.Exists(dir) Then pdf = Directory.GetFiles(dir, "*.pdf").FirstOrDefault(Function(f) Run("pdftotext", """" & f & """ -").Contains(Mark))
         End While
-        Assert.True(pdf IsNot Nothing, "no PDF appeared in " & dir)
-        Dim text As String = ""
-        For i = 1 To 20
-            Thread.Sleep(500)
-            text = Run("pdftotext", "-layout """ & pdf & """ -")
-            If text.Trim() <> "" Then Exit For
-        Next
+        Assert.True(pdf IsNot Nothing, "no PDF with " & Mark & " appeared in " & dir)
+        Dim text As String = Run("pdftotext", "-layout """ & pdf & """ -")
         ' The list of the PDF's images follows the text.
         text &= Run("pdfimages", "-list """ & pdf & """")
         If Environment.GetEnvironmentVariable("KEEP_PDF") Is Nothing Then File.Delete(pdf)

@@ -586,8 +586,8 @@ Public Class PrintPage
                 End If
                 ' The background is filled inside the same transform, so it turns with the text.
                 e.Graphics.FillRectangle(New SolidBrush(Field.BackColor), DisplayArea)
-                ' With a PointScale the text area is scaled to where libgdiplus puts text, and the
-                ' clip is set in the page unit instead of by DrawString.
+                ' With a PointScale the text area and its font are scaled to libgdiplus's text
+                ' units, and the clip is set in the page unit instead of by DrawString.
                 Dim S As Single = PrinterProperties.PointScale
                 Dim Format As StringFormat = Field.StringFormat
                 If S <> 1 Then
@@ -595,7 +595,7 @@ Public Class PrintPage
                     Format.FormatFlags = Format.FormatFlags Or StringFormatFlags.NoClip
                     e.Graphics.SetClip(DisplayArea)
                 End If
-                e.Graphics.DrawString(Field.GetFinalText, Field.Font, New SolidBrush(Field.ForeColor), New RectangleF(DisplayArea.X * S, DisplayArea.Y * S, DisplayArea.Width * S, DisplayArea.Height * S), Format)
+                e.Graphics.DrawString(Field.GetFinalText, New System.Drawing.Font(Field.Font.FontFamily, Field.Font.Size * S, Field.Font.Style, Field.Font.Unit), New SolidBrush(Field.ForeColor), New RectangleF(DisplayArea.X * S, DisplayArea.Y * S, DisplayArea.Width * S, DisplayArea.Height * S), Format)
                 If S <> 1 Then e.Graphics.ResetClip()
 
                 ' The undo appends the inverse steps in reverse order, which restores the

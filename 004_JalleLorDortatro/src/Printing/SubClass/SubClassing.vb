@@ -246,8 +246,10 @@ Namespace Printing.SubClass
             End Set
         End Property
         ''' <summary>
-        ''' Mono's libgdiplus places printed text and images in points whatever the page unit, while
-        ''' lines and boxes follow it (hundredths of an inch); text and image areas are scaled by this.
+        ''' Mono's libgdiplus places printed text and images in points whatever the page unit, and
+        ''' sizes fonts for the screen's 96 dpi (8 pt text 10.67 points high), while lines and boxes
+        ''' follow the page unit (hundredths of an inch). Text areas, their fonts and image areas are
+        ''' scaled by this, so text prints as it measures on the layout canvas (a pixel a hundredth).
         ''' </summary>
         Public Shared Property PointScale As Single = 1
         ''' <summary>
