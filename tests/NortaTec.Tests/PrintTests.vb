@@ -40,9 +40,10 @@ Friend Module Printed
         Answer(Sub() Main.mnuPrint.PerformClick(), PrintOK)
     End Sub
 
-    ''' <summary>A job name that no other print carries.</summary>
+    ''' <summary>A job name that no other print carries; digits, as the "ff" of a hex name prints as a
+    ''' ligature that pdftotext does not read back.</summary>
     Function NewJob(kind As String) As String
-        Return kind & " " & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Return kind & " " & (Guid.NewGuid.GetHashCode And Integer.MaxValue)
     End Function
 
     ''' <summary>With Tools > Batch Printing checked, File > Print of each tag's run queues it.</summary>
