@@ -224,6 +224,7 @@ Module Coil_Condenser
         ACD.TTH = clsCX.GetQT
         ACD.TSH = ACD.TTH
         MainFrm.txTotalBTU.Text = String.Format("{0:###,##0}", ACD.TTH)
+        MainFrm.txSensBTU.Text = String.Format("{0:###,##0}", ACD.TSH)
 
         ACD.LDB = clsCX.GetLDB
         MainFrm.txLDB.Text = String.Format("{0:0.0}", ACD.LDB)

@@ -49,8 +49,10 @@ Partial Class MainFrm
                             ToolStripComboBoxPRINOVIODataFiles.Items.Item(2) = Path.GetFileName(dlgFolderChooseFolder.SelectedPath)
                         End If
 
-                        ' Re-raises this event, but index 2 does not reopen the dialog.
-                        ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 2
+                        ' Set from the message loop once this change has ended (on Mono a change
+                        ' made inside it raises entry 0's again). Re-raises this event, but index 2
+                        ' does not reopen the dialog.
+                        BeginInvoke(New MethodInvoker(Sub() ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 2))
                     End If
                 End If
             End If
@@ -78,10 +80,12 @@ Partial Class MainFrm
 
     ''' <summary>
     ''' Recalculates for the clicked circuit row. The CoilsRan check at the top makes this handler
-    ''' ignore selection changes raised while RunCoils refills the grid.
+    ''' ignore selection changes raised while RunCoils refills the grid, and the Visible check those
+    ''' of a hidden grid's rows, which no longer stand for the coil (on Mono clearing them deselects
+    ''' each row in turn).
     ''' </summary>
     Private Sub dgvCircuitGrid_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvCircuitGrid.SelectionChanged
-        If CoilsRan Then
+        If CoilsRan And dgvCircuitGrid.Visible Then
             If dgvCircuitGrid.SelectedRows.Count > 0 Then
                 Dim rowSelected As Integer = dgvCircuitGrid.SelectedRows(0).Index
                 Cursor.Current = System.Windows.Forms.Cursors.AppStarting

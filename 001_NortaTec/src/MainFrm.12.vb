@@ -13,7 +13,15 @@ Partial Friend Class MainFrm
         Dim isWater As Boolean = (strCoilType = "CW" Or strCoilType = "HW" Or strCoilType = "BC")
         Dim isRefrigerant As Boolean = (strCoilType = "DX" Or strCoilType = "CX")
 
+        ' The list and tab show the coil in use (after Open and Delete Jobs too); startupDone is held
+        ' off so the list's change handler does not save and reset the coil.
+        Dim started As Boolean = startupDone
+        startupDone = False
+        cboCoilType.SelectedIndex = SeekValue - 1
+        startupDone = started
+        HideAdvancedTab()
         If strCoilType = "CA" Then
+            ShowAdvancedTab()
             AdvLoadControls(adv_cbMode.Text, rsTemp)
             Exit Sub
         End If
@@ -32,7 +40,7 @@ Partial Friend Class MainFrm
 
         cbFluid.Items.Clear()
         If isRefrigerant Then
-            cbFluid.Items.AddRange(New Object() {"R-410A", "R-22", "R-407C", "R-134A", "R-454B", "R-32"})
+            cbFluid.Items.AddRange(New Object() {"R-410A", "R-22", "R-407C", "R-134A"})
         ElseIf strCoilType = "ST" Then
             cbFluid.Items.Add("Steam")
         Else
@@ -106,6 +114,9 @@ Partial Friend Class MainFrm
         Dim showWB As Boolean = (strCoilType = "CW" Or strCoilType = "DX")
         lbEWB.Visible = showWB : txEWB.Visible = showWB : lbEWBUnits.Visible = showWB
         lbLWB.Visible = showWB : txLWB.Visible = showWB : lbLWBUnits.Visible = showWB
+        ' Only a hot water selection hides the total (cbMode_SelectedIndexChanged).
+        Dim showTotal As Boolean = Not (strCoilType = "HW" And UCase(cbMode.Text) = "SELECTION")
+        lbTotalBTU.Visible = showTotal : txTotalBTU.Visible = showTotal : lbTotalBTUUnits.Visible = showTotal
 
         lbFluid.Visible = (strCoilType <> "ST") : cbFluid.Visible = (strCoilType <> "ST")
         lbFluidWeight.Visible = False : txFluidWeight.Visible = False : lbFluidWeightUnits.Visible = False
@@ -128,7 +139,7 @@ Partial Friend Class MainFrm
             Case "DX"
                 lbSuctTemp.Text = "Suction Temp" : lbSHVapTemp.Text = "Superheat"
                 lbFluidVel.Text = "Circuits" : lbFluidVelUnits.Text = ""
-                lbLeavingLWTGPM.Text = "Circuit Load" : lbLeavingLWTGPMUnits.Text = "Btu/Hr"
+                lbLeavingLWTGPM.Text = "Circuit Load" : lbLeavingLWTGPMUnits.Text = "tons"
             Case "CX"
                 lbSuctTemp.Text = "Cond. Temp" : lbSHVapTemp.Text = "Vapor Temp"
                 lbFluidVel.Text = "Circuits" : lbFluidVelUnits.Text = ""

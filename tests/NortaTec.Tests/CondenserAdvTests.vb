@@ -178,11 +178,14 @@ Public Class CondenserAdvJobs
         StartFresh()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "nortatec-bravato-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
-        Run(Sub()
-                Main.xmlSettings.Update("CustomPRINOVIODataFolder", folder)
-                Main.ToolStripComboBoxPRINOVIODataFiles.Items.Add(Path.GetFileName(folder))
-                Main.ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 2
-            End Sub)
+        ' The list's first entry opens the folder dialog; the folder chosen there is entry 2.
+        Answer(Sub() Main.ToolStripComboBoxPRINOVIODataFiles.SelectedIndex = 0,
+               Sub(box As Form)
+                   Dim dialog As FolderBrowserDialog = box.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)
+                   dialog.SelectedPath = folder
+                   CType(GetType(FolderBrowserDialog).GetField("okButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialog), Button).PerformClick()
+               End Sub)
+        Run(Sub() Assert.Equal({"2", folder}, {CStr(Main.ToolStripComboBoxPRINOVIODataFiles.SelectedIndex), Main.xmlSettings.Retrieve("CustomPRINOVIODataFolder")}))
         ' No library there: a message, and the coil waits for one.
         Answer(Sub() Main.cboCoilType.SelectedIndex = 6, Reply(PRINOVIODesc, DialogResult.OK))
 

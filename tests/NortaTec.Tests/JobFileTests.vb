@@ -44,7 +44,9 @@ Friend Module JobForms
     ''' <summary>The saved coils of a job, by tag, as the database holds them (on the form thread).</summary>
     Function Saved(job As String) As Dictionary(Of String, Double)
         Dim coils As New Dictionary(Of String, Double)
-        Dim rs As DAO.Recordset = Coildb.OpenRecordset("SELECT * FROM CoilJobs WHERE JobName = '" & job & "'")
+        Dim query As DAO.QueryDef = Coildb.CreateQueryDef("", "SELECT * FROM CoilJobs WHERE JobName = [pJobName]")
+        query.Parameters("pJobName").Value = job
+        Dim rs As DAO.Recordset = query.OpenRecordset()
         Do Until rs.EOF
             coils.Add(rs.Fields("ID").Value, rs.Fields("EDB").Value)
             rs.MoveNext()
@@ -77,8 +79,12 @@ Public Class JobFileJobs
         Run(Sub() Main.txEDB.Text = "76")
         SaveCoil("Open job", "AHU-2")
         Answer(Sub() Main.tsbNew.PerformClick())
-        Run(Sub() Assert.Equal("default", Main.txJobName.Text))
+        Run(Sub()
+                Assert.Equal("default", Main.txJobName.Text)
+                Main.cboCoilType.SelectedIndex = 2
+            End Sub)
 
+        ' The chilled water coil opens over the DX coil shown, and the list says so.
         Answer(Sub() Main.tsbOpen.PerformClick(),
                Sub(form As Form)
                    Dim open As FileOpen_Renamed = Assert.IsType(Of FileOpen_Renamed)(form)
@@ -90,6 +96,8 @@ Public Class JobFileJobs
                 Assert.False(Main.txJobName.Enabled)
                 Assert.Equal("AHU-2", Main.cbCoilTag.Text)
                 Assert.Equal("76", Main.txEDB.Text)
+                Assert.Equal({"CW", "CW Coil"}, {strCoilType, Main.cboCoilType.Text})
+                Assert.True(Main.txEWT.Visible AndAlso Not Main.txSuctTemp.Visible)
                 Main.Close()
             End Sub)
     End Sub
@@ -120,6 +128,7 @@ Public Class JobFileJobs
         StartFresh()
         SaveCoil("Delete job", "AHU-4")
         SaveCoil("Delete job", "AHU-5")
+        Run(Sub() Main.cboCoilType.SelectedIndex = 1)
         Answer(Sub() Main.DeleteJobsToolStripMenuItem.PerformClick(),
                Sub(form As Form)
                    Dim files As JobTagDelete = Assert.IsType(Of JobTagDelete)(form)
@@ -136,8 +145,10 @@ Public Class JobFileJobs
                End Sub,
                Reply("Remove Individual Coil?", DialogResult.Yes),
                Reply("Remove Entire Job?", DialogResult.Yes))
+        ' The coil in use is then the default chilled water coil, as the list shows.
         Run(Sub()
                 Assert.Empty(Saved("Delete job"))
+                Assert.Equal({"CW", "CW Coil"}, {strCoilType, Main.cboCoilType.Text})
                 Main.Close()
             End Sub)
     End Sub

@@ -123,10 +123,44 @@ Public Class RunCoilJobs
                 ' Circuits and tons per circuit sit in the fluid boxes.
                 Assert.Equal(ACD.Cir, Number(Main.txFluidVel))
                 Assert.Equal(ACD.TTH / 12000 / ACD.QT / ACD.Cir, Number(Main.txLeavingLWTGPM), 2)
+                Assert.Equal("tons", Main.lbLeavingLWTGPMUnits.Text)
             End Sub)
         Duty("txTotalBTU", "100000", "txLDB", "58", "txLWB", "56")
         PressRun("OUTSIDE SCOPE OF AHRI")
         AssertSelected(Function() Number(Main.txTotalBTU) >= 100000)
+    End Sub
+
+    <Fact>
+    Public Sub EachListedRefrigerantRates()
+        StartFresh()
+        For Each coil As Integer In {2, 5}
+            Dim fluids As List(Of String) = Nothing
+            Run(Sub()
+                    Main.cboCoilType.SelectedIndex = coil
+                    fluids = Main.cbFluid.Items.Cast(Of String).ToList()
+                End Sub)
+            For Each fluid As String In fluids
+                Run(Sub() Main.cbFluid.Text = fluid)
+                PressRun(If(coil = 2, {"OUTSIDE SCOPE OF AHRI"}, {}))
+                Run(Sub() Assert.True(Number(Main.txTotalBTU) > 0, fluid))
+            Next
+        Next
+        Run(Sub() Main.Close())
+    End Sub
+
+    <Fact>
+    Public Sub AHotWaterSelectionHidesTheTotalForItselfOnly()
+        StartFresh()
+        Run(Sub() Main.cboCoilType.SelectedIndex = 1)
+        Duty("txLDB", "90", "txFluidPD", "15")
+        Run(Sub() Assert.False(Main.txTotalBTU.Visible))
+        PressRun()
+        Run(Sub() Main.cboCoilType.SelectedIndex = 0)
+        PressRun()
+        Run(Sub()
+                Assert.True(Main.txTotalBTU.Visible AndAlso Number(Main.txTotalBTU) > 0)
+                Main.Close()
+            End Sub)
     End Sub
 
     <Fact>
@@ -172,16 +206,13 @@ Public Class RunCoilJobs
     <Fact>
     Public Sub CondenserCoil()
         StartFresh()
-        Run(Sub()
-                Main.cboCoilType.SelectedIndex = 5
-                Main.cbTubeDia.Text = "1/2"
-                Main.txFinH.Text = "36"
-                Main.cbRows.Text = "3"
-                Main.txInputCFM.Text = "8,000"
-            End Sub)
+        Run(Sub() Main.cboCoilType.SelectedIndex = 5)
         PressRun()
         Run(Sub()
-                AssertRated("4CX - ")
+                AssertRated("5CX - ")
+                ' All the heat goes to the air as sensible heat: 1.08 x scfm x its rise.
+                Assert.Equal(Main.txTotalBTU.Text, Main.txSensBTU.Text)
+                Assert.InRange(Number(Main.txTotalBTU) / (1.08 * Number(Main.txInputCFM) * (Number(Main.txLDB) - Number(Main.txEDB))), 0.98, 1.02)
                 ' The bubble point sits below the condensing temperature.
                 Assert.InRange(Number(Main.txLeavingLWTGPM), 100, Number(Main.txSuctTemp))
             End Sub)
