@@ -590,12 +590,14 @@ Public Class PrintPage
                 ' units, and the clip is set in the page unit instead of by DrawString.
                 Dim S As Single = PrinterProperties.PointScale
                 Dim Format As StringFormat = Field.StringFormat
+                Dim TextFont As System.Drawing.Font = Field.Font
                 If S <> 1 Then
                     Format = CType(Field.StringFormat.Clone(), StringFormat)
                     Format.FormatFlags = Format.FormatFlags Or StringFormatFlags.NoClip
+                    TextFont = New System.Drawing.Font(Field.Font.FontFamily, Field.Font.Size * S, Field.Font.Style, Field.Font.Unit)
                     e.Graphics.SetClip(DisplayArea)
                 End If
-                e.Graphics.DrawString(Field.GetFinalText, New System.Drawing.Font(Field.Font.FontFamily, Field.Font.Size * S, Field.Font.Style, Field.Font.Unit), New SolidBrush(Field.ForeColor), New RectangleF(DisplayArea.X * S, DisplayArea.Y * S, DisplayArea.Width * S, DisplayArea.Height * S), Format)
+                e.Graphics.DrawString(Field.GetFinalText, TextFont, New SolidBrush(Field.ForeColor), New RectangleF(DisplayArea.X * S, DisplayArea.Y * S, DisplayArea.Width * S, DisplayArea.Height * S), Format)
                 If S <> 1 Then e.Graphics.ResetClip()
 
                 ' The undo appends the inverse steps in reverse order, which restores the
