@@ -92,15 +92,13 @@ Module GlobalSubs
     ''' One step of the fixed-point iteration x = xcalc, accelerated by Wegstein's method from the
     ''' previous pair (p1 = last x, p2 = last xcalc) and relaxed to at least damp; with no previous
     ''' pair the step is 1 - damp. Only when xcalc is within tol (relative) of x is x set to xcalc,
-    ''' which callers test for. n counts the calls; a negative n restarts the acceleration.
+    ''' which callers test for. n counts the calls; a negative n (the caller's regime changed) only
+    ''' turns the count positive again: the pair is kept, as the secant across the change is still
+    ''' the slope there, where a relaxed step would swing round an answer on a falling xcalc.
     ''' </summary>
     Public Sub Converge(ByRef x As Double, ByRef xcalc As Double, ByRef p1 As Double, ByRef p2 As Double, ByRef n As Integer, ByVal tol As Double, ByVal damp As Double)
         Dim w As Double, q As Double, xnew As Double
-        If n < 0 Then
-            n = -n
-            p1 = x
-            p2 = 0
-        End If
+        If n < 0 Then n = -n
         n = n + 1
         If Math.Abs(xcalc - x) <= tol * Math.Max(Math.Abs(x), Math.Abs(xcalc)) Then
             x = xcalc

@@ -36,12 +36,15 @@ Public Class EvapTests
         Assert.True(c.IsAHRI410Certified, OutErrorsText(c))
     End Sub
 
-    <Fact>
-    Public Sub HeaderTemperatureLoss_StepsUpTheHeaderAndRatesAgain()
+    <Theory>
+    <InlineData(6)>
+    <InlineData(8)>
+    Public Sub HeaderTemperatureLoss_StepsUpTheHeaderAndRatesAgain(ByVal Rows As Integer)
         ' Six rows lose more than the allowed suction temperature in the first header, so the
-        ' rating runs again from the first estimate with the next size up.
+        ' rating runs again from the first estimate with the next size up. Eight rows also rate
+        ' where the surface turns from wet/dry to all wet, changing regime on every pass.
         Dim c = NewEvap("R")
-        c.Rows = 6
+        c.Rows = Rows
         Assert.Equal(0, c.Execute())
         Assert.InRange(AirSideHeat(5000, c.OutLDB(0), c.OutLWB(0)) / c.OutQcoil(0), 0.97, 1.03)
     End Sub
