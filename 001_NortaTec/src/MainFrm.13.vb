@@ -58,7 +58,7 @@ Partial Friend Class MainFrm
         ' change: then the rows stay as they are and only their values are renewed.
         Dim same As Boolean = (dgvCircuitGrid.Rows.Count = count AndAlso dgvCircuitGrid.Columns.Count = headers.Length)
         For n As Integer = 1 To count
-            same = same AndAlso dgvCircuitGrid.Columns(2).HeaderText = headers(2) AndAlso CSng(dgvCircuitGrid.Rows(n - 1).Cells(0).Value) = Serp(n, 1)
+            same = same AndAlso CSng(dgvCircuitGrid.Rows(n - 1).Cells(0).Value) = Serp(n, 1)
         Next n
         If Not same Then
             dgvCircuitGrid.Rows.Clear()
