@@ -362,18 +362,18 @@ Public Class FTP
             ' the command port sets it back to True.
             mCommandReady = False 'We are sending a command
 
-            mCommunicationSocket.Send(mCommand.Item(1))
+            ' Collection indexes start at 1, so item 1 is the oldest queued command. It is removed
+            ' before it is sent: its reply, read on the socket's thread, sends the next one.
+            Dim sCommand As String = mCommand.Item(1)
+            mCommand.Remove(1)
+            mCommunicationSocket.Send(sCommand)
 
             'RaiseEvent
-            If mCommand.Item(1).Substring(0, 4) = "PASS" Then 'No show password logs :)
+            If sCommand.Substring(0, 4) = "PASS" Then 'No show password logs :)
                 RaiseEvent Command_Sent("PASS ********" & vbLf)
             Else
-                RaiseEvent Command_Sent(mCommand.Item(1))
+                RaiseEvent Command_Sent(sCommand)
             End If
-
-            ' Collection indexes start at 1, so item 1 is the oldest queued command. It is removed
-            ' only after it has been sent.
-            mCommand.Remove(1)
         End If
     End Sub
     Private Sub mCommunicationSocket_Closed(ByVal sReason As String) Handles mCommunicationSocket.Closed
