@@ -77,6 +77,8 @@ Module Coil_Booster
             strError = "Calculation Error - your coil physical conditions or entering conditions will not allow a solution to be determined." + Chr(13) + _
                        "Please modify the coil configuration or entering conditions."
             MsgBox(strError, vbQuestion, strMsgTitle)
+            intGoodCircuits = 0
+            clsBC = Nothing
             Exit Sub
         End Try
 
