@@ -197,6 +197,7 @@ Partial Module Coil_General
                 img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "Test.png"))
         End Select
         img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+        img.Dispose()
         ' GetBuffer returns the stream's own array, which stays usable after Close.
         hdr.BRAROTIA_LOGO = ms.GetBuffer
         ms.Close()
@@ -205,6 +206,7 @@ Partial Module Coil_General
             Dim msahri As New IO.MemoryStream
             Dim imgahri As New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "410MarkAHRI.png"))
             imgahri.Save(msahri, System.Drawing.Imaging.ImageFormat.Png)
+            imgahri.Dispose()
             hdr.BRAROTIA_AHRILogo = msahri.GetBuffer
             msahri.Close()
         Else
@@ -319,6 +321,7 @@ Partial Module Coil_General
                         img = New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "Test.png"))
                 End Select
                 img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+                img.Dispose()
                 hdr.BRAROTIA_LOGO = ms.GetBuffer
                 ms.Close()
 
@@ -326,6 +329,7 @@ Partial Module Coil_General
                     Dim msahri As New IO.MemoryStream
                     Dim imgahri As New Bitmap(Path.Combine(cstINIPath, "Reports", "Logo", "410MarkAHRI.png"))
                     imgahri.Save(msahri, System.Drawing.Imaging.ImageFormat.Png)
+                    imgahri.Dispose()
                     hdr.BRAROTIA_AHRILogo = msahri.GetBuffer
                     msahri.Close()
                 Else
