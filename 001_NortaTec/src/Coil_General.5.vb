@@ -394,11 +394,14 @@ Partial Module Coil_General
                     ACD.Note(2) = "Certified in accordance with the AHRI Forced-Circulation Air-Cooling and Air-Heating Coils Certification Program which is based on AHRI Standard 410 within the Range of Standard Rating Conditions listed in Table 1 of the Standard.  Certified units may be found in the AHRI Directory at www.ahridirectory.org."
                 End If
                 ' This is a separate If, not an ElseIf, so it is tested after the AHRI check. It
-                ' rebuilds the text from the raw field, not from ACD.Note(2). The print branch
-                ' expands only the AHRI and dehumidifying markers; pressure drop and A2L markers
-                ' print as stored.
+                ' rebuilds the text from the raw field, not from ACD.Note(2). The pressure drop
+                ' and A2L markers are expanded the same way as in the edit branch.
                 If ACD.Note(2).Trim.Contains("Dehumidifying coils with f") Then
                     ACD.Note(2) = Replace(PrintBatchTb.Fields("Note2").Value.ToString.Trim, "Dehumidifying coils with f", "Dehumidifying coils with fins taller than 60"" may experience moisture carryover.")
+                ElseIf ACD.Note(2).Trim.Contains("Refrigerant Pressure Drop") Then
+                    ACD.Note(2) = Replace(PrintBatchTb.Fields("Note2").Value.ToString.Trim, "Refrigerant Pressure Drop", "Refrigerant Pressure Drop of " & CStr(ACD.DP) & " psi is outside the range of 2-8 psi recommended for application.  Consult Factory to change selection to meet criteria.")
+                ElseIf ACD.Note(2).Trim.Contains("Coils marked for use with") Then
+                    ACD.Note(2) = Replace(PrintBatchTb.Fields("Note2").Value.ToString.Trim, "Coils marked for use with", "Coils marked for use with A2L refrigerants are provided only as like for like replacement parts in equipment designed for use with A2L refrigerants. See coil IOM for additional details.")
                 End If
                 ACD.Note(3) = PrintBatchTb.Fields("Note3").Value
                 ACD.Note(4) = PrintBatchTb.Fields("Note4").Value
