@@ -408,16 +408,14 @@ Partial Module Coil_IOValidation
 
                 End Select
 
-                ' A note is copied only when the field already holds text and ACD's note is not
-                ' blank. Otherwise the field gets "-". On a record whose Note1 is empty, the first
-                ' save writes "-" and only the next save copies ACD.Note(1).
-                If Not (String.IsNullOrEmpty(rs.Fields("Note1").Value)) AndAlso Trim(ACD.Note(1)) <> String.Empty Then
+                ' A note is copied only when ACD's note is not blank. Otherwise the field gets "-".
+                If Trim(ACD.Note(1)) <> String.Empty Then
                     rs.Fields("Note1").Value = Trim(ACD.Note(1))
                 Else
                     rs.Fields("Note1").Value = "-"
                 End If
 
-                If Not (String.IsNullOrEmpty(rs.Fields("Note2").Value)) AndAlso Trim(ACD.Note(2)) <> String.Empty Then
+                If Trim(ACD.Note(2)) <> String.Empty Then
                     ' Note2 alone is cut to its first 57 characters, so a 70-character note keeps
                     ' characters 1 to 57. The other notes are stored at full length.
                     If Trim(ACD.Note(2)).Length <= 57 Then
@@ -429,31 +427,31 @@ Partial Module Coil_IOValidation
                     rs.Fields("Note2").Value = "-"
                 End If
 
-                If Not (String.IsNullOrEmpty(rs.Fields("Note3").Value)) AndAlso Trim(ACD.Note(3)) <> String.Empty Then
+                If Trim(ACD.Note(3)) <> String.Empty Then
                     rs.Fields("Note3").Value = Trim(ACD.Note(3))
                 Else
                     rs.Fields("Note3").Value = "-"
                 End If
 
-                If Not (String.IsNullOrEmpty(rs.Fields("Note4").Value)) AndAlso Trim(ACD.Note(4)) <> String.Empty Then
+                If Trim(ACD.Note(4)) <> String.Empty Then
                     rs.Fields("Note4").Value = Trim(ACD.Note(4))
                 Else
                     rs.Fields("Note4").Value = "-"
                 End If
 
-                If Not (String.IsNullOrEmpty(rs.Fields("Note5").Value)) AndAlso Trim(ACD.Note(5)) <> String.Empty Then
+                If Trim(ACD.Note(5)) <> String.Empty Then
                     rs.Fields("Note5").Value = Trim(ACD.Note(5))
                 Else
                     rs.Fields("Note5").Value = "-"
                 End If
 
-                If Not (String.IsNullOrEmpty(rs.Fields("Note6").Value)) AndAlso Trim(ACD.Note(6)) <> String.Empty Then
+                If Trim(ACD.Note(6)) <> String.Empty Then
                     rs.Fields("Note6").Value = Trim(ACD.Note(6))
                 Else
                     rs.Fields("Note6").Value = "-"
                 End If
 
-                If Not (String.IsNullOrEmpty(rs.Fields("Note7").Value)) AndAlso Trim(ACD.Note(7)) <> String.Empty Then
+                If Trim(ACD.Note(7)) <> String.Empty Then
                     rs.Fields("Note7").Value = Trim(ACD.Note(7))
                 Else
                     rs.Fields("Note7").Value = "-"
