@@ -22,35 +22,38 @@ Partial Module Coil_IOValidation
                 Dim rs As Recordset
                 rs = Coildb.OpenRecordset("CoilJobs")
 
-                ' Seek needs a table-type recordset with an active index; the values follow
-                ' MultiKey's order, job name then tag.
-                rs.Index = "MultiKey"
-                rs.Seek("=", strJobName, strCoilTag)
+                Try
+                    ' Seek needs a table-type recordset with an active index; the values follow
+                    ' MultiKey's order, job name then tag.
+                    rs.Index = "MultiKey"
+                    rs.Seek("=", strJobName, strCoilTag)
 
 
-                If Not rs.NoMatch Then
-                    strMsgTitle = "Overwrite Existing File?"
-                    strMsgtxt = VB.UCase(VB.Trim(MainFrm.txJobName.Text)) & " with tag " & VB.Trim(MainFrm.cbCoilTag.Text) & " already exist!  Do you wish to overwrite?"
-                    intMsgRtn = MsgBox(strMsgtxt, MsgBoxStyle.YesNo, strMsgTitle)
-                    Select Case intMsgRtn
-                        Case MsgBoxResult.Yes   'Answer the yes option by allowing program to continue.
-                            ' Edit must come before SaveData so the field writes replace the found
-                            ' row rather than failing.
-                            rs.Edit()
-                        Case MsgBoxResult.No    'Answer the no option by exiting the file routine
-                            ' Answering No returns before Update, so the stored row is unchanged.
-                            Exit Sub
-                    End Select
-                    SaveData(rs, main)
-                Else
-                    rs.AddNew()
-                    ' A new tag is added to the list so it can be picked again without retyping.
-                    MainFrm.cbCoilTag.Items.Add(MainFrm.cbCoilTag.Text)
-                    SaveData(rs, main)
-                End If
-                ' Commits either the AddNew or the Edit.
-                rs.Update()
-                rs.Close()
+                    If Not rs.NoMatch Then
+                        strMsgTitle = "Overwrite Existing File?"
+                        strMsgtxt = VB.UCase(VB.Trim(MainFrm.txJobName.Text)) & " with tag " & VB.Trim(MainFrm.cbCoilTag.Text) & " already exist!  Do you wish to overwrite?"
+                        intMsgRtn = MsgBox(strMsgtxt, MsgBoxStyle.YesNo, strMsgTitle)
+                        Select Case intMsgRtn
+                            Case MsgBoxResult.Yes   'Answer the yes option by allowing program to continue.
+                                ' Edit must come before SaveData so the field writes replace the found
+                                ' row rather than failing.
+                                rs.Edit()
+                            Case MsgBoxResult.No    'Answer the no option by exiting the file routine
+                                ' Answering No returns before Update, so the stored row is unchanged.
+                                Exit Sub
+                        End Select
+                        SaveData(rs, main)
+                    Else
+                        rs.AddNew()
+                        ' A new tag is added to the list so it can be picked again without retyping.
+                        MainFrm.cbCoilTag.Items.Add(MainFrm.cbCoilTag.Text)
+                        SaveData(rs, main)
+                    End If
+                    ' Commits either the AddNew or the Edit.
+                    rs.Update()
+                Finally
+                    rs.Close()
+                End Try
             Else
                 strMsgtxt = "Please enter a valid job name and coil tag before attempting to save the coil run."
                 strMsgTitle = "FILE SAVE ERROR!"
@@ -60,8 +63,8 @@ Partial Module Coil_IOValidation
             Dim ErrObject As DAO.Error
             Dim strErrors As String
 
-            ' Shows one box per entry in the DAO engine's Errors collection; if it is empty, no
-            ' box appears.
+            ' Shows one box per entry in the DAO engine's Errors collection; if it is empty, the
+            ' exception's own message is shown instead.
             For Each ErrObject In DAODatabase.DAODBEngine_definst.Errors
                 With ErrObject
                     strErrors = "Error #" & .Number & vbCr
@@ -72,6 +75,9 @@ Partial Module Coil_IOValidation
                     MsgBox(strErrors, MsgBoxStyle.Critical, strMsgTitle)
                 End With
             Next
+            If DAODatabase.DAODBEngine_definst.Errors.Count = 0 Then
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "FILE SAVE ERROR!")
+            End If
         End Try
     End Sub
 
@@ -95,16 +101,19 @@ Partial Module Coil_IOValidation
                 strSQL = "SELECT * FROM PrintBatch WHERE JobName = '" & VB.Replace(strJobName, "'", "''") & "' AND ID = '" & VB.Replace(strCoilTag, "'", "''") & "'"
                 rs = Coildb.OpenRecordset(strSQL)
 
-                ' An existing batch row is replaced without asking.
-                If rs.EOF Then
-                    rs.AddNew()
-                Else
-                    rs.Edit()
-                End If
+                Try
+                    ' An existing batch row is replaced without asking.
+                    If rs.EOF Then
+                        rs.AddNew()
+                    Else
+                        rs.Edit()
+                    End If
 
-                SaveData(rs, main)
-                rs.Update()
-                rs.Close()
+                    SaveData(rs, main)
+                    rs.Update()
+                Finally
+                    rs.Close()
+                End Try
             Else
                 If DisplayMessage = True Then
                     strMsgtxt = "Please enter a valid job name and coil tag before attempting to save for batch printing."
@@ -125,6 +134,9 @@ Partial Module Coil_IOValidation
                     MsgBox(strErrors, MsgBoxStyle.Critical, strMsgTitle)
                 End With
             Next
+            If DAODatabase.DAODBEngine_definst.Errors.Count = 0 Then
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "FILE PRINT ERROR!")
+            End If
         End Try
     End Sub
 
