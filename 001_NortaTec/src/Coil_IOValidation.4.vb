@@ -156,7 +156,7 @@ Partial Module Coil_IOValidation
 
 		strMinMax = VB.Trim(Str(minVal)) & " to " & VB.Trim(Str(maxVal))
 		If bolValidationError Then
-			MainFrm.txInputCFM.Text = String.Format("{0:###,##0}", Round(CFM).ToString())
+			MainFrm.txInputCFM.Text = String.Format("{0:###,##0}", Round(CFM))
 			strMsgTitle = "FACE VELOCITY WARNING"
 			strMsgtxt = "Face velocity (FV) is outside of program limitations of " & strMinMax & "." & vbCr & "CFM has been automatically adjusted."
 			strFocusFieldName = "FV"
@@ -547,8 +547,7 @@ Partial Module Coil_IOValidation
 		End If
 
 
-		' The max is set only for CW and DX. Other types compare against the maxVal left over from
-		' an earlier check.
+		' The max is set and checked only for CW and DX. Other types skip this check.
 		Select Case strCoilType
 			Case "CW"
 				maxVal = 100
@@ -558,7 +557,7 @@ Partial Module Coil_IOValidation
 		strMinMax = VB.Trim(Str(maxVal))
 		' If both the EDB rule and this max apply, this message replaces the EDB one, so only one
 		' message is shown.
-		If EWB > maxVal Then
+		If (strCoilType = "CW" Or strCoilType = "DX") And EWB > maxVal Then
 			If bolProgramLimits Then
 				bolValidationError = True
 				EWB = maxVal
@@ -650,12 +649,11 @@ Partial Module Coil_IOValidation
 		Dim LWB As Single, EWB As Single, LDB As Single, Elevation As Single, SADP As Single
 		Dim tempLWB As Single
 
-		' CDbl raises an exception on empty or non-numeric text, where Val would return 0. The EWB
-		' field must hold a number too.
-		tempLWB = Val(Str(CDbl(MainFrm.txLWB.Text)))
+		' CDbl raises an exception on empty or non-numeric text, so such text is read as 0.
+		tempLWB = If(IsNumeric(MainFrm.txLWB.Text), Val(Str(CDbl(MainFrm.txLWB.Text))), 0)
 
 		LWB = tempLWB
-		EWB = Val(Str(CDbl(MainFrm.txEWB.Text)))
+		EWB = If(IsNumeric(MainFrm.txEWB.Text), Val(Str(CDbl(MainFrm.txEWB.Text))), 0)
 		LDB = Val(CStr(MainFrm.txLDB.Text))
 		Elevation = Val(CStr(MainFrm.txElevation.Text))
 		' This returns before the psychrometric DLL is loaded when EWB is not positive.
