@@ -31,7 +31,9 @@ Partial Module Coil_IOValidation
         If KeyAscii = 32 Then GoTo Done
         'Look for a decimal point already present in the entry
         Pos = CShort(InStr(1, T.Text, "."))
-        If Pos > 0 And InStr(Pos + 1, T.Text, ".") > 0 Then
+        If Pos > 0 And KeyAscii = Asc(".") And InStr(1, T.SelectedText, ".") = 0 Then
+            KeyAscii = 0
+            Exit Sub
         End If
 
         'This is the main check of the valid number values
