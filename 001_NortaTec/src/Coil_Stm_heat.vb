@@ -74,6 +74,7 @@ Module Coil_Stm_heat
                         intMsgRtn = MsgBox(strMsgtxt, vbExclamation, strMsgTitle)
                         MainFrm.ARINotice.Text = ""
                         clsST = Nothing
+                        bolHighTavg = False
                         Exit Sub
                     End If
                 End If
@@ -110,6 +111,8 @@ Module Coil_Stm_heat
                 strError = "Calculation Error - your coil physical conditions or entering conditions will not allow a solution to be determined." & vbCr _
                            & "Please modify the coil configuration or entering conditions."
                 MsgBox(strError, vbQuestion, strMsgTitle)
+                intGoodCircuits = 0
+                bolHighTavg = False
             End Try
         Loop While bolHighTavg
     End Sub
