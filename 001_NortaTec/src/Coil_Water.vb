@@ -22,7 +22,7 @@ Module Coil_Water
         Dim tmpErr As String
         tmpErr = Err.Description
         ' Any runtime error from the engine or the form updates lands at L2 with one generic
-        ' message. The error text is kept in tmpErr but not shown.
+        ' message. The error text is kept in tmpErr and shown after it.
         On Error GoTo L2
 
         ' Only CW and HW create an engine; any other type leaves clsWC as it was.
@@ -123,8 +123,10 @@ Module Coil_Water
 
 L2:
         tmpErr = Err.Description
+        intGoodCircuits = 0
+        ResetDefaults(MainFrm.cbMode.Text)
         strMsgTitle = "Calculation Error"
-        strError = "Calculation Error - your coil physical conditions or entering conditions will not allow a solution to be determined." & vbCr & "Please modify the coil configuration or entering conditions."
+        strError = "Calculation Error - your coil physical conditions or entering conditions will not allow a solution to be determined." & vbCr & "Please modify the coil configuration or entering conditions." & vbCr & tmpErr
         MsgBox(strError, vbDefaultButton1 + vbQuestion, strMsgTitle)
 
 End Sub
