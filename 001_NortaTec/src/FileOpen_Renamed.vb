@@ -21,10 +21,10 @@ Friend Class FileOpen_Renamed
 
             strSelectedJob = ""
             JobList.Items.Clear()
-            ' An empty CoilJobs table makes MoveFirst raise, so the Catch message shows and
-            ' TagList stays visible.
+            ' An empty CoilJobs table skips MoveFirst, so the loop does not run and the
+            ' recordset is still closed.
             rsJobSel = Coildb.OpenRecordset("SELECT DISTINCT JobName FROM CoilJobs")
-            rsJobSel.MoveFirst()
+            If Not rsJobSel.EOF Then rsJobSel.MoveFirst()
             While rsJobSel.EOF = False
                 ' The leading space lets a null or blank JobName reduce to a single space, and
                 ' such rows are skipped.
