@@ -37,8 +37,11 @@ Public Class FormManageDatabase
                     ' The backup runs after Close and before the overwrite, so the previous
                     ' database survives in its dated folder.
                     CreateBackup()
-                    MainFrm.CopyDatabase(OpenFileDialogImportDatabase.FileName, strDataPath + databaseName + databaseExtension, True)
-                    MessageBox.Show("The database was imported successfully. The program will now restart.", "Database Import Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    If MainFrm.CopyDatabase(OpenFileDialogImportDatabase.FileName, strDataPath + databaseName + databaseExtension, True) Then
+                        MessageBox.Show("The database was imported successfully. The program will now restart.", "Database Import Success", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    Else
+                        MessageBox.Show("There was a problem importing the database. The program will now restart.", "Database Import Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End If
                     Application.Restart()
                 End If
             End If
