@@ -21,6 +21,15 @@ Friend Class JobTagDelete
         Return Replace(Trim(value), "'", "''")
     End Function
 
+    Private Sub CloseQuietly(ByRef rs As DAO.Recordset)
+        If rs Is Nothing Then Exit Sub
+        Try
+            rs.Close()
+        Catch
+        End Try
+        rs = Nothing
+    End Sub
+
     Public Sub DeleteJobOrCoil()
 
         If Len(Trim(strSelectedJob)) = 0 Then
@@ -55,6 +64,8 @@ Friend Class JobTagDelete
                         strMsgtxt = "The last coil or job cannot be deleted!"
                         strMsgTitle = ""
                         intMsgRtn = MsgBox(strMsgtxt, CShort(MsgBoxStyle.Exclamation), strMsgTitle)
+                        rsCoilTag.Close()
+                        rsCoilTag = Nothing
                         Exit Sub
                     End If
                     rsCoilTag.Close()
@@ -83,6 +94,7 @@ Friend Class JobTagDelete
                         Loop
                         rsCoilTag.Close()
                     Else
+                        rsCoilTag.Close()
                         ' Refresh Job combo box to remove any job which no longer has any defined tags
                         JobList.Items.Clear()
                         rsJobSel = coildb.OpenRecordset("SELECT DISTINCT JobName FROM CoilJobs")
@@ -133,13 +145,15 @@ Friend Class JobTagDelete
                         intMsgRtn = MsgBox(strMsgtxt, CShort(MsgBoxStyle.Exclamation), strMsgTitle)
                         Exit Sub
                     End If
-                    ' As a table-type recordset, RecordCount is the exact row count of the whole
-                    ' table, not just of the selected job.
-                    rsJobSel = coildb.OpenRecordset("CoilJobs", DAO.RecordsetTypeEnum.dbOpenTable)
-                    If rsJobSel.RecordCount <= 1 Then
+                    ' Opens only the rows of other jobs. When there are none, the selected job is
+                    ' the last one left in the table.
+                    rsJobSel = coildb.OpenRecordset("SELECT * FROM CoilJobs WHERE JobName <> '" & SqlText(strSelectedJob) & "'")
+                    If rsJobSel.RecordCount = 0 Then
                         strMsgtxt = "The last coil or job cannot be deleted!"
                         strMsgTitle = ""
                         intMsgRtn = MsgBox(strMsgtxt, CShort(MsgBoxStyle.Exclamation), strMsgTitle)
+                        rsJobSel.Close()
+                        rsJobSel = Nothing
                         Exit Sub
                     End If
                     rsJobSel.Close()
@@ -184,6 +198,7 @@ Friend Class JobTagDelete
     Public Sub PrintJobOrCoil()
         Dim bolPrintCancel As Boolean
         Dim TempFields As Object
+        Dim bolFlagForced As Boolean
 
         Try
 
@@ -264,6 +279,7 @@ Friend Class JobTagDelete
                     End If
 
                     bolBatchPrinting = True
+                    bolFlagForced = True
                     rsJobSel.MoveLast()
                     rsJobSel.MoveFirst()
                     ' Empties the batch table so it holds only the rows of the job being printed.
@@ -306,8 +322,12 @@ Friend Class JobTagDelete
                 TagList.Items.Clear()
             End If
         Catch ex As Exception
-            ' Any error in either print path ends here with one generic message.
-            MessageBox.Show("Print error", "There was a problem with this print operation", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            ' Any error in either print path ends here with one message.
+            If bolFlagForced Then bolBatchPrinting = bolPrintCancel
+            CloseQuietly(PrintBatchTb)
+            CloseQuietly(rsCoilTag)
+            CloseQuietly(rsJobSel)
+            MessageBox.Show("There was a problem with this print operation" & vbCrLf & ex.Message, "Print error", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
 
@@ -337,7 +357,7 @@ Friend Class JobTagDelete
 
 
         rsJobSel = coildb.OpenRecordset("SELECT DISTINCT JobName FROM CoilJobs")
-        rsJobSel.MoveFirst()
+        If Not rsJobSel.EOF Then rsJobSel.MoveFirst()
         Do While Not rsJobSel.EOF
             strTemp = " " & rsJobSel.Fields("JobName").Value
             If strTemp <> " " Then JobList.Items.Add(rsJobSel.Fields("JobName").Value)
