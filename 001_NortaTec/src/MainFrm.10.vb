@@ -259,12 +259,13 @@ Partial Class MainFrm
 #Region "Text Formatting Functions"
 
     ''' <summary>
-    ''' Shows face velocity without decimals, e.g. 512.3 becomes "512". The text must parse as a
-    ''' number, since CSng raises an exception on empty or non-numeric text. The reformatted text
-    ''' parses back to the same string, so the nested change stops there.
+    ''' Shows face velocity without decimals, e.g. 512.3 becomes "512". Empty or non-numeric text
+    ''' is left as it is. The reformatted text parses back to the same string, so the nested
+    ''' change stops there.
     ''' </summary>
     Private Sub txFaceVel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txFaceVel.TextChanged
         Dim strFV As Single
+        If Not IsNumeric(txFaceVel.Text) Then Exit Sub
         strFV = CSng(txFaceVel.Text)
         txFaceVel.Text = strFV.ToString("N0")
     End Sub
@@ -274,6 +275,7 @@ Partial Class MainFrm
     ''' </summary>
     Private Sub txFluidVel_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txFluidVel.TextChanged
         Dim strFV As Single
+        If Not IsNumeric(txFluidVel.Text) Then Exit Sub
         strFV = CSng(txFluidVel.Text)
         txFluidVel.Text = strFV.ToString("F1")
     End Sub
