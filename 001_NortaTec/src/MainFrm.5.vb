@@ -321,6 +321,7 @@ Partial Friend Class MainFrm
 
 				' BC coils always use 0.008 fins, and the box is locked.
 				Case "BC"
+					cbFinThickness.Items.Clear()
 					cbFinThickness.Items.Add("0.008")
 					cbFinThickness.Text = "0.008"
 					cbFinThickness.Enabled = False
@@ -419,6 +420,7 @@ Partial Friend Class MainFrm
 
 			Case "BC"
 
+				cbFinThickness.Items.Clear()
 				cbFinThickness.Items.Add("0.008")
 				cbFinThickness.Text = "0.008"
 				cbFinThickness.Enabled = False
