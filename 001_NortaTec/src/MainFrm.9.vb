@@ -22,7 +22,7 @@ Partial Friend Class MainFrm
 		Call ResetDefaults((cbMode.Text))
 		' The quantity is clamped to 1..20, so an empty or non-numeric entry becomes 1 and "25"
 		' becomes 20.
-		NewQuantity = Val(txQuantity.Text)
+		NewQuantity = Max(Min(Val(txQuantity.Text), 20), 0)
 		If NewQuantity <= 0 Then
 			NewQuantity = 1
 		End If
@@ -76,7 +76,7 @@ Partial Friend Class MainFrm
 			' typed.
 			If UCase(cbMode.Text) = "SELECTION" Then
 				If Val(txSensBTU.Text) < 0 Then txSensBTU.Text = "0"
-				txSensBTU.Text = String.Format("{0:###,##0}", txSensBTU.Text)
+				txSensBTU.Text = String.Format("{0:###,##0}", CDbl(txSensBTU.Text))
 			End If
 		End If
 	End Sub
@@ -179,7 +179,7 @@ Partial Friend Class MainFrm
 		If IsNumeric(txTotalBTU.Text) Then
 			If UCase(cbMode.Text) = "SELECTION" Then
 				If Val(txTotalBTU.Text) < 0 Then txTotalBTU.Text = "0"
-				txTotalBTU.Text = String.Format("{0:###,##0}", txTotalBTU.Text)
+				txTotalBTU.Text = String.Format("{0:###,##0}", CDbl(txTotalBTU.Text))
 			End If
 		End If
 	End Sub
