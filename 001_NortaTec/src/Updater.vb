@@ -28,6 +28,7 @@ Public Class Updater
     Public isUpdateNeeded As Boolean
 
     Private companyToUpdate As UpdateCompany
+    Private lastVersionError As Exception
 
 
     Public Sub New() 'Default is Dortatro
@@ -56,6 +57,7 @@ Public Class Updater
             xmlDoc.Load(path)
             Return xmlDoc.LastChild.Attributes.GetNamedItem("Version").Value
         Catch ex As Exception
+            lastVersionError = ex
             Return ""
         End Try
     End Function
@@ -96,8 +98,12 @@ Public Class Updater
 
         downloadedFilePath = folderPath + Path.GetFileName(fileToDownload)
         Dim downloader As New WebClient
-        downloader.DownloadFile(fileToDownload, downloadedFilePath)
-        downloader = Nothing
+        Try
+            downloader.DownloadFile(fileToDownload, downloadedFilePath)
+        Finally
+            downloader.Dispose()
+            downloader = Nothing
+        End Try
         Process.Start(downloadedFilePath)
     End Sub
 
@@ -128,6 +134,7 @@ Public Class Updater
     'Determines if the version is behind the latest version, returns true if so and false if it matches or is ahead
     Public Function IsVersionBehind(thisVersionString As String, Optional thatVersionString As String = "") As Boolean
 
+        lastVersionError = Nothing
         If String.IsNullOrEmpty(thatVersionString) Then thatVersionString = GetLatestVersion()
 
         If IsVersionValid(thisVersionString) AndAlso IsVersionValid(thatVersionString) Then
@@ -137,7 +144,7 @@ Public Class Updater
 
             Return Me.isUpdateNeeded
         Else
-            Throw New Exception
+            Throw New Exception("The version could not be determined.", lastVersionError)
         End If
     End Function
 
