@@ -42,9 +42,11 @@ Public Class XMLSetting
     'Load settings from file _settingsPath
     Function Load(Optional dataPath As String = "") As Boolean
         Try
+            If Not String.IsNullOrEmpty(dataPath) Then settingPath = dataPath
             If Directory.Exists(settingPath) AndAlso (File.Exists(settingPath & SettingsFileName)) Then
                 Dim setting As UserSetting = Deserialize(Of UserSetting)(File.ReadAllText(settingPath & SettingsFileName))
                 With _item
+                    .Clear()
                     .Add("Installed", CStr(IIf(setting.Installed IsNot Nothing, setting.Installed, "")))
                     .Add("LastVersionRan", CStr(IIf(setting.LastVersionRan IsNot Nothing, setting.LastVersionRan, "")))
                     .Add("PrinterName", CStr(IIf(setting.PrinterName IsNot Nothing, setting.PrinterName, "")))
