@@ -230,13 +230,13 @@ Public Class BCCoil
     Private Sub SetSCFM()
 
         'Convert ACFM to SCFM if bolCalcSCFM = true
-        sngCFM = sngCFM / intNumberOfBanks
+        Dim sngBankCFM As Single = sngCFM / intNumberOfBanks
         If bolCalcSCFM = True Then
             ' Scales actual flow to standard flow by the ratio of standard to actual specific
             ' volume. At 70 °F and 14.696 psia the ratio is 1.
-            sngSCFM = sngCFM * (13.353531 / Volume(sngBP, sngEDB))
+            sngSCFM = sngBankCFM * (13.353531 / Volume(sngBP, sngEDB))
         Else
-            sngSCFM = sngCFM
+            sngSCFM = sngBankCFM
         End If
 
         sngWetPortion = 0
@@ -407,6 +407,7 @@ Public Class BCCoil
 
 
         dblRaD = clsRadRaw.RaD
+        bolConfigurationError = clsRadRaw.ConfigurationError
         If clsRadRaw.ConfigurationError Then
             strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
             bolConfigurationError = clsRadRaw.ConfigurationError
@@ -597,9 +598,9 @@ Public Class BCCoil
         'SCFM Is checked
         sngStdFaceVelocity = sngSCFM / sngFaceArea
         ' Standard face velocity (from SCFM) drives the coil correlations; the actual one (from
-        ' CFM) is checked against the AHRI range. Both are per bank, because SetSCFM has already
-        ' divided.
-        sngActFaceVelocity = sngCFM / sngFaceArea
+        ' CFM) is checked against the AHRI range. Both are per bank: SetSCFM divides for SCFM, and
+        ' CFM is divided by the bank count here.
+        sngActFaceVelocity = sngCFM / intNumberOfBanks / sngFaceArea
 
     End Sub
 
@@ -622,7 +623,7 @@ Public Class BCCoil
         If bolCalcSCFM = True Then
             sngSCFM2 = sngSCFM
         Else
-            sngSCFM2 = sngCFM
+            sngSCFM2 = sngCFM / intNumberOfBanks
         End If
 
         ' Copy the circuitings now. The first capacity call below runs CalculateConstantStuff,
@@ -822,6 +823,7 @@ Public Class BCCoil
     ''' </summary>
     Public Sub Rating()
         Dim bolSuccess As Boolean
+        bolSelectionError = False
 
         AssignToPhyClass()
         clsPhysConfig.SetPhysicalProperties()
@@ -966,6 +968,7 @@ Public Class BCCoil
         sngDesiredCircuitRatio = 0
 
         strSelectionNotice = ""
+        bolSelectionError = False
 
         If sngDesiredQs <= 0 And sngDesiredLDB <= 0 Then
             strSelectionNotice = "You must enter Total Sensible Heat (TSH)" & _
@@ -1107,8 +1110,8 @@ NewBank:
         ' the number of circuits or increasing the physical configuration
 
 
-        Select Case sngTubesidePD
-            ' A pressure drop of 0 or less uses the fixed limit of 5. Otherwise the desired
+        Select Case sngDesiredMaxPD
+            ' A desired maximum of 0 or less uses the fixed limit of 5. Otherwise the desired
             ' maximum gets a 5% allowance, so 10 becomes 10.53.
             Case Is <= 0
                 sngMaxPD = cstBCMaxPD
