@@ -1030,7 +1030,7 @@ nofix:
  ''' gives Btu/h; for example, 2000 CFM and a 10 Btu/lb drop give 90000.
  ''' </summary>
  Private Function CalcInitialTotalHeatGuess()
-  Dim TestEnth As Single, TestWB As Single, DBtest As Single, WBtest As Single
+  Dim TestEnth As Single, TestWB As Single, DBtest As Single, WBtest As Single, StdEnth As Single
   Dim i As Short
 
   ' With no desired leaving wet bulb, 40 °F is used for the leaving side.
@@ -1046,10 +1046,11 @@ nofix:
    End Select
    ' Exact Single equality; it holds only when BP was set to 29.921 in Hg.
    If sngBP = 14.696F Then
-    TestEnth = CSng(-15.59805 + 1.143421 * WBtest + -0.0143492 * WBtest ^ 2 + 0.0001164421 * WBtest ^ 3)
+    StdEnth = CSng(-15.59805 + 1.143421 * WBtest + -0.0143492 * WBtest ^ 2 + 0.0001164421 * WBtest ^ 3)
     If WBtest <= 55 Then
-     TestEnth = CSng(0.4892416 + 0.3294893 * WBtest - 0.0005841833 * WBtest ^ 2 + 0.00003859079 * WBtest ^ 3)
+     StdEnth = CSng(0.4892416 + 0.3294893 * WBtest - 0.0005841833 * WBtest ^ 2 + 0.00003859079 * WBtest ^ 3)
     End If
+    If i = 1 Then TestEnth = StdEnth Else TestWB = StdEnth
    Else
 
     'here we need a way to calculate enthalpy at sngBP and not just at standard pressuure
@@ -1319,7 +1320,6 @@ nofix:
      Next
 
      If bolFoundGoodCoil = True Then
-      sngEWB -= 1
       Exit Do
      Else
       sngEWB -= 1
@@ -1675,9 +1675,9 @@ nofix:
   Dim sngSCFMTemp As Single, sngMaxPD As Single
 
   If bolCalcSCFM = True Then sngSCFMTemp = sngSCFM Else sngSCFMTemp = sngCFM
-  ' With no computed pressure drop the limit is 23. Otherwise the desired limit gets 5 % slack:
+  ' With no desired limit entered the limit is 23. Otherwise the desired limit gets 5 % slack:
   ' 10 becomes 10.53.
-  If sngTubesidePD <= 0 Then
+  If sngDesiredMaxPD <= 0 Then
    sngMaxPD = 23
   Else
    sngMaxPD = sngDesiredMaxPD / 0.95
