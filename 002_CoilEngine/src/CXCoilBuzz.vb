@@ -474,7 +474,7 @@ Public Class CXCoilBuzz
                         If (dblRefrate <= 100) Then dblHeatTransCoeff_f = (98.8 * dblDesuperheat)
                         If (dblRefrate >= 1000) Then dblHeatTransCoeff_f = (520)
                     Case "1/2"
-                        dblHeatTransCoeff_f = ((156 * (dblRefrate / 100) - 7.8 * ((dblRefrate / 100) ^ 2)) * dblDesuperheat)
+                        dblHeatTransCoeff_f = ((156 * (dblRefrate / 100) - 7.6 * ((dblRefrate / 100) ^ 2)) * dblDesuperheat)
                         If (dblRefrate <= 80) Then dblHeatTransCoeff_f = (119.936 * dblDesuperheat)
                         If (dblRefrate >= 800) Then dblHeatTransCoeff_f = (761.6)
                     Case "3/8"
@@ -555,6 +555,7 @@ Public Class CXCoilBuzz
                 Exit Sub
             End If
             'Reget last loop area before going forward
+            bolTooMuchRPD = False
             sngAreaLastLoop = GetBuzzTotalExternalArea(sngFirstCap)
             ' The lowered capacity still gives more than 65 psi tubeside drop, so the rating is
             ' abandoned with zero capacity.
@@ -806,11 +807,12 @@ Public Class CXCoilBuzz
 
         'CHECK FOR VALID COIL CONFIGURATION
         dblRaD = clsRadRaw.RaD()
+        bolConfigurationError = False
 
         'CHECK FOR AN ERROR - is fatal for now
         If clsRadRaw.ConfigurationError Then
-            ' bolConfigurationError is only assigned here and is not cleared anywhere in this
-            ' class. Once raised, every later rating and selection exits early. dblRmD also keeps
+            ' bolConfigurationError is cleared above on each pass and set here. While raised, the
+            ' rating and selection exit early. dblRmD also keeps
             ' its previous value because the exit comes before it.
             strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription  'Get error message
             bolConfigurationError = clsRadRaw.ConfigurationError
@@ -1080,6 +1082,7 @@ Public Class CXCoilBuzz
 
         'Must set to zero always as global variable for rating
         sngDesiredCircuitRatio = 0
+        bolSelectionError = False
         'Reset selection note
         strSelectionNotice = ""
         'SYS ROW LOOKUP AND PARAMETER CALCULATION
@@ -1254,13 +1257,13 @@ Public Class CXCoilBuzz
                     'OBTAIN THE COIL PARAMETERS FOR NEXT FPI
                     If intCirCntr = 0 Then
                         bolCoilDoesDuty = False
-                        Exit Sub
+                    Else
+                        sngCircuitRatio = CType(sngSerp(intCirCntr, 1), Single)
+                        intNumberOfCircuits = CType(sngSerp(intCirCntr, 3), Short)  'Set number of circuits based on circ ratio
+                        bolChangedFlag = True
+                        GetQT()
+                        CoilAcceptanceTest()
                     End If
-                    sngCircuitRatio = CType(sngSerp(intCirCntr, 1), Single)
-                    intNumberOfCircuits = CType(sngSerp(intCirCntr, 3), Short)  'Set number of circuits based on circ ratio
-                    bolChangedFlag = True
-                    GetQT()
-                    CoilAcceptanceTest()
                     If bolCoilDoesDuty = False Then
                         '   If coil didn't work at next FPI, increase FPI & set parameters
                         intFPI = intFPI + 1
@@ -1275,6 +1278,7 @@ Public Class CXCoilBuzz
                         intGoodPhysicalCircuits = clsPhysConfig.GoodPhysicalCircuits
 
                         CalcGoodCircuits()                    '   GET # OF GOOD CIRCUITS FOR NEXT FPI
+                        intCirCntr = intGoodCircuits
                         sngCircuitRatio = CType(sngSerp(intCirCntr, 1), Single)
                         intNumberOfCircuits = CType(sngSerp(intCirCntr, 3), Short)  'Set number of circuits based on circ ratio
                         bolChangedFlag = True
@@ -1503,9 +1507,9 @@ Public Class CXCoilBuzz
 
             sngCircuitRatio = sngRawSerp(intLoopCntr, 1)
             intNumberOfCircuits = CType(sngRawSerp(intLoopCntr, 3), Short) 'Set number of circuits based on circ ratio
-            ' Load per circuit in tons (12,000 Btu/hr per ton) from the total across all banks.
-            ' Example: 360,000 Btu/hr over 12 circuits is 2.5 tons.
-            sngCIRLoad = sngQT / 12000 / intNumberOfCircuits
+            ' Load per circuit in tons (12,000 Btu/hr per ton) from the capacity of one bank.
+            ' Example: 360,000 Btu/hr per bank over 12 circuits is 2.5 tons.
+            sngCIRLoad = sngQT / intNumberOfBanks / 12000 / intNumberOfCircuits
 
             ' With program limits on, the scan stops at the first row above 15 psi. Rows under 1
             ' psi or under the minimum circuit load for the tube size are skipped without ending
@@ -1692,6 +1696,12 @@ Public Class CXCoilBuzz
                         sngCXCircuitPercent(intCntr) = 0
                     End If
                 Next intCntr
+                If intCircuitsLeft > 0 Then
+                    'Put the circuits left by rounding on the last connection
+                    sngSplitCircuits(4) = sngSplitCircuits(4) + intCircuitsLeft
+                    sngCXCircuitPercent(4) = sngSplitCircuits(4) / intNumberOfCircuits * 100
+                    intCircuitsLeft = 0
+                End If
 
                 For intCntr = 1 To 4
                     ' Table rows stop at the first connection with no circuits. Rows after it keep
