@@ -133,7 +133,7 @@ Public Class DXCoilBuzz
         strARICertMessage As String,
         strConfigurationErrorDescription As String
 
-    Private finSurfaceTemp As Single
+    Private finSurfaceTemp As Single = AriMinFinSurfaceTemp
 
     '3 letter acronym after cst = constant common to all coils. 
     '/next 3 letters donate a specific coil type if applicable.  
@@ -589,6 +589,7 @@ Public Class DXCoilBuzz
             strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
             bolConfigurationError = clsRadRaw.ConfigurationError
         Else
+            bolConfigurationError = False
             dblRmD = clsPhysConfig.GetRm(1 / dblRaD)
             clsNistRefProp = Nothing
         End If
@@ -1320,7 +1321,7 @@ Public Class DXCoilBuzz
             Loop
 
             'Forces coil reduction if we are out of Surface Area.
-            If counter = 100 Then sngMyInitialQt = CType(TryPlanB(sngMyInitialQt), Single)
+            If counter = 200 Then sngMyInitialQt = CType(TryPlanB(sngMyInitialQt), Single)
             sngCalcQt = sngMyInitialQt
             ' Per-bank results are scaled to the whole unit here, for example 52,500 × 2 banks =
             ' 105,000.
@@ -1440,8 +1441,9 @@ Public Class DXCoilBuzz
             End If
             sngCircuitRatio = sngPhysSerp(intCounter1, 1)
             intNumberOfCircuits = CType(sngPhysSerp(intCounter1, 3), Short)
-            ' Tons per circuit at 12,000 Btu/h per ton. For example, 120,000 / 12,000 / 10 = 1.0.
-            sngCIRLoad = sngQt / 12000.0F / intNumberOfCircuits
+            ' Tons per circuit in one bank at 12,000 Btu/h per ton. For example, 120,000 / 1 bank /
+            ' 12,000 / 10 = 1.0.
+            sngCIRLoad = sngQt / intNumberOfBanks / 12000.0F / intNumberOfCircuits
             sngMaxCirLoad = 15.0F
             ' Rows are scanned in table order. With program limits on, the first row over 15 psi
             ' ends the scan, so later rows are never rated.
@@ -1567,6 +1569,8 @@ Public Class DXCoilBuzz
                     Else
                         sngEWB = sngEWB - 1
                     End If
+                Else
+                    sngEWB = sngEWB - 1
                 End If
 
             Loop Until sngEWB <= 45
@@ -1684,6 +1688,7 @@ Public Class DXCoilBuzz
 
         sngDesiredCircuitRatio = 0.0F ' Reset circuit ratio. Want to make sure that the code gets a new circuit ratio for each selection round
         strSelectionNotice = "" ' Clear the selection notice
+        bolSelectionError = False
 
         If sngEWB <= 0 Then
             ' No cooling option was possible. This must be an all sensible coil.
@@ -1917,6 +1922,7 @@ Public Class DXCoilBuzz
         Dim sngPrevTotalCapacity As Single
 
         ' Used by SelectionTest to find the highest capacity circuit that still does the duty.
+        If intGoodCircuits <= 0 Then bolCoilDoesDuty = False : Exit Sub
         intMyCircuitNo = intGoodCircuits ' Get the current number of available circuits
         sngCircuitRatio = sngSerp(intMyCircuitNo, 1)
         intNumberOfCircuits = CType(sngSerp(intMyCircuitNo, 3), Short)
