@@ -149,7 +149,7 @@ Public Class FluidPD
             sngCF = GetBUZZHeaderAndConnectorPD()
 
                         If intGlycolPercentage = 0 Then
-                            sngTotal = (sngE * EquivCircLength() * TubeLossTemperatureCorrectionFactor()) + (sngCF * HeaderLossTemperatureCorrectionFactor())
+                            sngTotal = (sngE * EquivCircLength() * TubeLossTemperatureCorrectionFactor()) + sngCF
                         Else
                             sngTotal = ((sngE * EquivCircLength()) + sngCF)
                         End If
