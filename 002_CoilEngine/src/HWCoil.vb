@@ -288,9 +288,9 @@ Public Class HWCoil
 
             'Test for minimum glycol level
             If intGlycolPercentage < sngGlycolTemperature Then
-                ' The "%" format multiplies by 100, hence the /100 first: 31.124 / 100 prints as
-                ' "31.1%".
-                strReturnString = "Current entering fluid temperature requires a " & String.Format("{0:##.#}%", sngGlycolTemperature / 100) & " glycol mixture to prevent freezing."
+                ' The "%" follows the format item as a literal, so the value prints as is: 31.124
+                ' prints as "31.1%".
+                strReturnString = "Current entering fluid temperature requires a " & String.Format("{0:##.#}%", sngGlycolTemperature) & " glycol mixture to prevent freezing."
             End If
 
         ElseIf strCoilType = "HW" And sngEDB < AriMinTubeWallSurfaceTemp Then
@@ -311,7 +311,7 @@ Public Class HWCoil
             Else
                 'Test for minimum glycol level
                 If intGlycolPercentage < sngGlycolTemperature Then
-                    strReturnString = "A " & String.Format("{0:##.#}%", sngGlycolTemperature / 100) & " glycol mixture is required to protect coil if fluid flow is interrupted at the specified EDB."
+                    strReturnString = "A " & String.Format("{0:##.#}%", sngGlycolTemperature) & " glycol mixture is required to protect coil if fluid flow is interrupted at the specified EDB."
                 End If
             End If
         End If
@@ -1670,14 +1670,13 @@ NextRow:
     ''' <summary>
     ''' The duty fails when the LDB is below the desired value or the total Qt is under 97% of the
     ''' desired Qs (or of the initial heat guess). The pressure drop limit is the desired maximum /
-    ''' 0.95; example: 10 gives 10.53. A desired maximum of 0 makes any positive pressure drop too
-    ''' much.
+    ''' 0.95; example: 10 gives 10.53. A desired maximum of 0 or less uses a limit of 23.
     ''' </summary>
     Private Sub CoilAcceptanceTest()
 
         Dim sngMyMaxPD As Single
 
-        If sngTubesidePD <= 0.0! Then
+        If sngDesiredMaxPD <= 0.0! Then
             sngMyMaxPD = 23.0!
         Else
             sngMyMaxPD = CSng(sngDesiredMaxPD / 0.95)
@@ -2475,6 +2474,7 @@ NextRow:
     Public ReadOnly Property CircuitingInfo() As Single(,)
 
         Get
+            If sngSerp Is Nothing Then Return Nothing
             Return CType(sngSerp.Clone(), Single(,))
 
         End Get
