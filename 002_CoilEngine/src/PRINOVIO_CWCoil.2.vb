@@ -160,6 +160,9 @@ Partial Public Class PRINOVIO_CWCoil
 				loopCount += 1
 			Catch ex As Exception
 				Dim msg As String = ex.Message
+				' Fall back to the last guess whose area was evaluated.
+				qtNewGuess = temp
+				Exit Do
 
 			End Try
 		Loop
