@@ -564,7 +564,7 @@ Partial Public Class PRINOVIO_CWCoil
 
         ' Not > 0 also catches zero, negative and NaN, which get the limit of 23. Otherwise the
         ' desired maximum gains 5% headroom: 10 / 0.95 is about 10.53.
-        If Not sngTubesidePD > 0 Then
+        If Not sngDesiredMaxPD > 0 Then
             sngMaxPD = 23
         Else
             sngMaxPD = sngDesiredMaxPD / 0.95
