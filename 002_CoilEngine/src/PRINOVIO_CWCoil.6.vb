@@ -62,7 +62,7 @@ Partial Public Class PRINOVIO_CWCoil
 				Case 50 To 59
 					mLo = GlycolProp.LI(intGlycolPercentage, -36, -70)
 				Case 60
-					mLo = - 55
+					mLo = - 70
 			End Select
 		Else
 			Exit Sub
