@@ -817,8 +817,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
    Private Function TryPlanB(ByRef qtValue As Single) As Double
       'Resets qtValue to a different value that won't result in bolCAPTOOHIGH = True
       '**There is NO ERROR TRAPPING FOR THIS ROUTINE**
-      'Adds 10 until the area reaches the design area or bolCapTooHigh = True
-      'if bolCapTooHigh, steps back 10 and adds 1 until the same condition
+      'Adds 10 until the area reaches the design area or bolCapTooHigh or bolTooMuchRPD = True
+      'if either flag is set, steps back 10 and adds 1 until the same condition
       'then subtracts 1 until the area is below the design area
 
 
@@ -838,10 +838,11 @@ Partial Public Class PRINOVIO_DXCoilBuzz
       Do
          qtValue = qtValue + 10
          intCount = intCount + 1
+         bolTooMuchRPD = False
          myArea = GetTotalExternalArea(qtValue)
-      Loop Until myArea >= sngTotalExternalArea Or bolCapTooHigh = True
+      Loop Until myArea >= sngTotalExternalArea Or bolCapTooHigh = True Or bolTooMuchRPD = True
 
-      If bolCapTooHigh = True Then
+      If bolCapTooHigh = True Or bolTooMuchRPD = True Then
          qtValue = qtValue - 10
          intCount = 0
          'I don't get this..... -- Why subtract ten?
@@ -850,8 +851,15 @@ Partial Public Class PRINOVIO_DXCoilBuzz
          Do
             qtValue = qtValue + 1
             intCount = intCount + 1
+            bolTooMuchRPD = False
             myArea = GetTotalExternalArea(qtValue)
-         Loop Until myArea >= sngTotalExternalArea Or bolCapTooHigh = True
+         Loop Until myArea >= sngTotalExternalArea Or bolCapTooHigh = True Or bolTooMuchRPD = True
+
+         If bolCapTooHigh = True Or bolTooMuchRPD = True Then
+            qtValue = qtValue - 1
+            bolTooMuchRPD = False
+            myArea = GetTotalExternalArea(qtValue)
+         End If
       End If
 
       'Pull the area back to Planned Area (sngTotalExternalArea)
