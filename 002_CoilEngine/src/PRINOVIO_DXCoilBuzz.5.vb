@@ -145,6 +145,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
                         Else
                             sngEWB = sngEWB - 1.0!
                         End If
+                    Else
+                        sngEWB = sngEWB - 1.0!
                     End If
                 End If
             Loop Until sngEWB <= 45
@@ -265,15 +267,15 @@ Partial Public Class PRINOVIO_DXCoilBuzz
             Next
 
             If Not bolOptimum Then
-                sngCircuitRatio = sngSerp(intGoodCircuits, 1)
+                sngCircuitRatio = sngSerp(intGoodCircuits - 1, 1)
                 sngDesiredCircuitRatio = sngCircuitRatio
-                intNumberOfCircuits = CShort(sngSerp(intGoodCircuits, 3))
-                sngTubesidePD = sngSerp(intGoodCircuits, 6)
-                dblOutFluidPD = sngSerp(intGoodCircuits, 6)
+                intNumberOfCircuits = CShort(sngSerp(intGoodCircuits - 1, 3))
+                sngTubesidePD = sngSerp(intGoodCircuits - 1, 6)
+                dblOutFluidPD = sngSerp(intGoodCircuits - 1, 6)
                 ' Qt in Watts --> We must convert to Btu/hr by multiplying by 3.41214
-                sngCalcTotalQt = (sngSerp(intGoodCircuits, 5)) * intNumberOfBanks
+                sngCalcTotalQt = (sngSerp(intGoodCircuits - 1, 5)) * intNumberOfBanks
                 'Qs in Watts
-                sngCalcTotalQs = (sngSerp(intGoodCircuits, 8)) * intNumberOfBanks
+                sngCalcTotalQs = (sngSerp(intGoodCircuits - 1, 8)) * intNumberOfBanks
             End If
 
             bolChangedFlag = True
