@@ -33,7 +33,7 @@ Partial Public Class PRINOVIO_DXCoilBuzz
 		
 		' When prinovioDataPath is empty the concatenation adds nothing, so the engine uses the
 		' application base directory.
-		If Not String.IsNullOrEmpty(prinovioDataPath) Then
+		If Not String.IsNullOrEmpty(prinovioDataPath) AndAlso Not isDataPathRelative Then
 			coilPRINOVIO.DataFilePath = prinovioDataPath
 		Else
 			coilPRINOVIO.DataFilePath = AppDomain.CurrentDomain.BaseDirectory & prinovioDataPath
