@@ -19,8 +19,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
         'To circumvent this limitation, we begin modifying the Rows and FPI properties here in a kludgy
         'workaround so the core engine code runs correctly.  We begin with the current row number.
         Try
-            ' Row cap for the retry loop. It is compared against the row count PRINOVIO returns, not
-            ' against NumRows.
+            ' Row cap for the retry loop. It is compared against the row count being tried,
+            ' not against the row count PRINOVIO returns.
             Dim iCtr As Int32 = 12
             Dim strBravaToDllPath As String
             Dim strHDPsyDllPath As String
@@ -59,7 +59,7 @@ Partial Public Class PRINOVIO_DXCoilBuzz
             Dim coilDone As Boolean
 
             ' Each pass retries with one more row and FPI cleared. It stops when PRINOVIO returns
-            ' nonzero rows and FPI, or when it reports 12 or more rows. Any exception, including
+            ' nonzero rows and FPI, or when the row count tried reaches 12 or more. Any exception, including
             ' the bare one thrown at that cap, ends with bolConfigurationError set instead of
             ' propagating.
             Do Until coilDone
@@ -81,6 +81,9 @@ Partial Public Class PRINOVIO_DXCoilBuzz
                 WriteToDebugLog($"CalculateTKSDXCoilSelection() - PRINOVIO .Execute() result = {iStatus}", True)
 
                 'PRINOVIO has successfully isolated a single circuit.
+                ' OutRows is 0 when no coil is found, and intRows is the field behind NumRows, so the
+                ' row count tried is kept before it is overwritten.
+                Dim triedRows As Short = NumRows
                 intRows = prinovio.OutRows
                 intFPI = prinovio.OutFPI
 
@@ -90,9 +93,9 @@ Partial Public Class PRINOVIO_DXCoilBuzz
                     WriteToDebugLog($"CalculateTKSDXCoilSelection() - Row = {intRows}; FPI = {intFPI}", True)
                     coilDone = True
                 Else
-                    If intRows < iCtr Then
+                    If triedRows < iCtr Then
                         'Theres more rows to try... PRINOVIO erroniously excludes more rows based on max. fin thickness.
-                        NumRows += 1
+                        NumRows = CShort(triedRows + 1)
                         FPI = 0
                     Else
                         Throw New Exception
