@@ -499,6 +499,7 @@ Partial Public Class PRINOVIO_DXCoilBuzz
     Public WriteOnly Property Elevation() As Short
         Set(ByVal Value As Short)
             intElevation = Value
+            bolChangedFlag = True
 
         End Set
     End Property
