@@ -737,9 +737,9 @@ Partial Public Class PRINOVIO_HWCoil
             sngDesiredPD = sngCFM
         End If
 
-        ' With no tube-side drop yet, the limit defaults to 23. Otherwise 5% headroom is allowed
+        ' With no desired maximum drop, the limit defaults to 23. Otherwise 5% headroom is allowed
         ' over the desired maximum, e.g. 10 gives about 10.53.
-        If sngTubesidePD <= 0 Then
+        If sngDesiredMaxPD <= 0 Then
             sngMaxPD = 23
         Else
             sngMaxPD = sngDesiredMaxPD / 0.95
