@@ -227,7 +227,7 @@ Public Class PhysicalConfig
         ' Fin resistance is (1 - eta)/eta times dblMyRad. Eta 0.8 with dblMyRad 0.5 gives 0.125.
         rm2 = (1 - c2) / c2 * dblMyRad 'wd
         '* Rm reflecting critical tube radius effect
-        Rm_denom = sngSurfaceRatio * sngTubeOD * Log(sngTubeOD / sngTubeID) / (24 * sngKt)
+        Rm_denom = sngSurfaceRatio * sngTubeID * Log(sngTubeOD / sngTubeID) / (24 * sngKt)
 
         ' The result is typed Object because no return type is declared.
         GetRmd = rm2 + Rm_denom
@@ -534,7 +534,7 @@ Public Class PhysicalConfig
                 intDONE = False
 
                 If (intNos <= 2 And intTubesLeft = 0) Then
-                ElseIf intNos > 2 And (intTubesWide - intTubesLeft) <= 2 Then
+                ElseIf intNos > 2 And (intTubesWide - intTubesLeft) <= 2 And intTubesLeft <> 0 Then
                     If strCoilType = "CW" Then intNos = CType(intNos + 1, Short) 'converted to a cw if only 1
                     If strCoilType = "HW" Then intNos = CType(intNos + 1, Short)
                 ElseIf intNos > 2 And intTubesLeft <= 4 Then
