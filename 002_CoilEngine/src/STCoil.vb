@@ -178,7 +178,7 @@ Public Class STCoil
         ' The clamp writes back into sngPV1Gage, so SteamPressure then returns at most 250 psig
         ' and CheckSteamPressure never flags the high side once capacity has run.
         If sngPV1Gage > cstSTMARImaxSTMP Then sngPV1Gage = cstSTMARImaxSTMP
-        strSteamPressureNotice = "-"
+        If Not (sngPV1Gage = 5 And sngEDB <= AriMinTubeWallSurfaceTemp And bolProgramLimits) Then strSteamPressureNotice = "-"
         ' This only raises the pressure: below 5 psig with EDB at or below 32 F and program limits
         ' on, it becomes 5 psig.
         If sngPV1Gage < 5 And sngEDB <= AriMinTubeWallSurfaceTemp And bolProgramLimits Then
@@ -553,7 +553,7 @@ Public Class STCoil
 
             ' Only 5/8 coils get a second try with one more row, and only until the row count
             ' reaches 2. Each new row count starts again from the FPI the caller supplied.
-            If strTubeDia = "1-1/8" Or A2 = 2 Then
+            If strTubeDia = "1-1/8" Or A2 >= 2 Then
                 bolSelectionError = True
                 Exit Do
             End If
@@ -840,6 +840,7 @@ Public Class STCoil
         End Get
         Set(value As Single)
             sngPV1Gage = value
+            strSteamPressureNotice = "-"
             bolChangedFlag = True
         End Set
     End Property
