@@ -287,8 +287,8 @@ Public Class SyntaxTextBox
     Private Sub InsertIntelliSenseSelection()
         If IntelliSenseList.Visible Then
             Dim DotPosition As Integer = Text.LastIndexOf(".", SelectionStart)
-            Text = Text.Remove(DotPosition + 1, (SelectionStart + SelectionLength) - (DotPosition + 1)).Insert(DotPosition + 1 _
-                , IntelliSenseList.Text)
+            Me.Select(DotPosition + 1, (SelectionStart + SelectionLength) - (DotPosition + 1))
+            SelectedText = IntelliSenseList.Text
             SelectionStart = DotPosition + IntelliSenseList.Text.Length + 1
             IntelliSenseList.Visible = False
         End If
@@ -445,11 +445,11 @@ Public Class SyntaxTextBox
             'This gets a word left of the space
             Dim SpaceFromDotPosition As Integer = Text.LastIndexOf(" ", SelectionStart - 1, SelectionStart - DotPosition)
             If SpaceFromDotPosition = -1 And DotPosition > 0 Then
-                SpaceFromDotPosition = Text.LastIndexOf(" ", DotPosition, DotPosition - 1)
+                SpaceFromDotPosition = Text.LastIndexOf(" ", DotPosition, DotPosition + 1)
                 ' A line break nearer than the last space starts the word, so a word at the start
                 ' of a line does not reach back into the line above.
                 If Text.Substring(SpaceFromDotPosition + 1, DotPosition - SpaceFromDotPosition - 1).Contains(vbLf) Then _
-                    SpaceFromDotPosition = Text.LastIndexOf(vbLf, DotPosition, DotPosition - 1)
+                    SpaceFromDotPosition = Text.LastIndexOf(vbLf, DotPosition, DotPosition + 1)
                 Return Text.Substring(SpaceFromDotPosition + 1, SelectionStart - (SpaceFromDotPosition + 1)).ToUpper
             Else
                 Return Nothing
@@ -480,10 +480,15 @@ Public Class SyntaxTextBox
                 If finish > currentBottomLine Then
                     finish = currentBottomLine
                 End If
+                Dim oldBottomLine As Integer = mVisibleBottomLine
                 mVisibleTopLine = currentTopLine
                 mVisibleBottomLine = currentBottomLine
                 ' only color the updated lines
                 ColorVisibleLines(start, finish)
+                ' lines that also came into view below
+                If oldBottomLine < currentBottomLine Then
+                    ColorVisibleLines(oldBottomLine + 1, currentBottomLine)
+                End If
             ElseIf mVisibleBottomLine < currentBottomLine Then
                 ' scrolled down
                 start = (mVisibleBottomLine + 1)
@@ -552,6 +557,7 @@ Public Class SyntaxTextBox
     ''' because the character before the caret is read.
     ''' </summary>
     Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
+        MyBase.OnTextChanged(e)
         If mColorVisibleLines = False And Text.Length > 0 And SelectionStart > 0 Then
             ' A Static local in an instance method keeps one value per control instance between
             ' calls.
@@ -759,14 +765,17 @@ Public Class SyntaxTextBox
                 Dim TextToStart As String = Text.Substring(0, Start - 1)
                 Dim OpenLocation As Integer = -1
                 Dim IndexToStart As Integer = TextToStart.Length
-                For i = 0 To (NumOpen - (NumClose + 1))
-                    OpenLocation = TextToStart.LastIndexOf(CharOpen, IndexToStart - 1)
-                    If OpenLocation = -1 Then
-                        Exit For
-                    ElseIf i = (NumOpen - (NumClose + 1)) Then
-                        Exit For
-                    Else
-                        IndexToStart = TextToStart.LastIndexOf(CharOpen, IndexToStart - 1)
+                Dim Depth As Integer = 0
+                For i = IndexToStart - 1 To 0 Step -1
+                    Dim c As String = TextToStart.Substring(i, 1)
+                    If c = CharClose Then
+                        Depth += 1
+                    ElseIf c = CharOpen Then
+                        If Depth = 0 Then
+                            OpenLocation = i
+                            Exit For
+                        End If
+                        Depth -= 1
                     End If
                 Next i
                 'This searchs for the opener going backwards until it can find the first match
