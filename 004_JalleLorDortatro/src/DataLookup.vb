@@ -32,11 +32,14 @@ Public Class DataLookup
 
         ' If several rows come back the last one wins; with no rows the result stays
         ' DateTime.MinValue.
-        While dr.Read
-            tDate = dr.Item("start_date")
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                tDate = dr.Item("start_date")
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return tDate
     End Function
@@ -55,11 +58,14 @@ Public Class DataLookup
         mSQLServer.Query = "EXEC Brarotia_FindProductionDateSp @Number = '" & SqlText(Number) & "'"
         dr = mSQLServer.OpenReader
 
-        While dr.Read
-            tDate = dr.Item("start_date")
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                tDate = dr.Item("start_date")
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return tDate
     End Function
@@ -78,12 +84,15 @@ Public Class DataLookup
             ' Each LIKE '%' pattern matches any stored value that ends with the given text.
             mSQLServer.Query = "Select v.JobNumber From Brarotia_Unit_View v Where OrderNumber like '%" & SqlText(m.Groups(1).Value) & "' And Line Like '%" & SqlText(m.Groups(2).Value) & "'"
             dr = mSQLServer.OpenReader
-            While dr.Read
-                ' The last row read wins; no rows leaves the job number empty.
-                lsJobNumber = dr.Item("JobNumber")
-            End While
-            dr.Close()
-            mSQLServer.Close()
+            Try
+                While dr.Read
+                    ' The last row read wins; no rows leaves the job number empty.
+                    lsJobNumber = dr.Item("JobNumber")
+                End While
+            Finally
+                dr.Close()
+                mSQLServer.Close()
+            End Try
         End If
 
         Return lsJobNumber
@@ -104,11 +113,14 @@ Public Class DataLookup
         If m.Groups.Item(0).Value.Length > 0 Then
             mSQLServer.Query = "Select v.JobNumber From Brarotia_Unit_View v Where OrderNumber like '%" & SqlText(m.Groups(1).Value) & "' And Line Like '%" & SqlText(m.Groups(2).Value) & "'"
             dr = mSQLServer.OpenReader
-            While dr.Read
-                lsJobNumber = dr.Item("JobNumber")
-            End While
-            dr.Close()
-            mSQLServer.Close()
+            Try
+                While dr.Read
+                    lsJobNumber = dr.Item("JobNumber")
+                End While
+            Finally
+                dr.Close()
+                mSQLServer.Close()
+            End Try
         End If
 
         Return lsJobNumber
@@ -129,11 +141,14 @@ Public Class DataLookup
         mSQLServer.Query = "Select QuoteNumber From Quote Where SONumber = '" & SqlText(OrderNumber) & "'"
         dr = mSQLServer.OpenReader
 
-        While dr.Read
-            lsQuoteNumber = dr.Item("QuoteNumber")
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                lsQuoteNumber = dr.Item("QuoteNumber")
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return lsQuoteNumber
     End Function
@@ -157,11 +172,14 @@ Public Class DataLookup
         mSQLServer.Query = "Select QuoteNumber From Quote Where SONumber = '" & SqlText(OrderNumber) & "'"
         dr = mSQLServer.OpenReader
 
-        While dr.Read
-            lsQuoteNumber = dr.Item("QuoteNumber")
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                lsQuoteNumber = dr.Item("QuoteNumber")
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return lsQuoteNumber
     End Function
@@ -175,18 +193,21 @@ Public Class DataLookup
         ' an IndexOutOfRangeException is thrown. Anything after a second dash is not used.
         mSQLServer.Query = "SELECT * FROM [xUnitPath] where JobNum = '" & SqlText(OrderNumber.Split("-")(0)) & "' and SerialNum = '" & SqlText(OrderNumber.Split("-")(1)) & "'"
         dr = mSQLServer.OpenReader
-        While dr.Read
-            lsSubmittal = dr.Item("SubRevActive")
-            ' A single-character revision gets a leading zero: "3" becomes "S03", while "12"
-            ' becomes "S12".
-            If lsSubmittal.Length = 1 Then
-                lsSubmittal = "S0" & lsSubmittal
-            Else
-                lsSubmittal = "S" & lsSubmittal
-            End If
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                lsSubmittal = dr.Item("SubRevActive")
+                ' A single-character revision gets a leading zero: "3" becomes "S03", while "12"
+                ' becomes "S12".
+                If lsSubmittal.Length = 1 Then
+                    lsSubmittal = "S0" & lsSubmittal
+                Else
+                    lsSubmittal = "S" & lsSubmittal
+                End If
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return lsSubmittal
     End Function
@@ -203,16 +224,19 @@ Public Class DataLookup
 
         mSQLServer.Query = "SELECT * FROM [xUnitPath] where JobNum = '" & SqlText(OrderNumber.Split("-")(0)) & "' and SerialNum = '" & SqlText(OrderNumber.Split("-")(1)) & "'"
         dr = mSQLServer.OpenReader
-        While dr.Read
-            lsSubmittal = dr.Item("SubRevActive")
-            If lsSubmittal.Length = 1 Then
-                lsSubmittal = "S0" & lsSubmittal
-            Else
-                lsSubmittal = "S" & lsSubmittal
-            End If
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                lsSubmittal = dr.Item("SubRevActive")
+                If lsSubmittal.Length = 1 Then
+                    lsSubmittal = "S0" & lsSubmittal
+                Else
+                    lsSubmittal = "S" & lsSubmittal
+                End If
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return lsSubmittal
     End Function
@@ -224,18 +248,21 @@ Public Class DataLookup
         mSQLServer.ConnectionString = JalleLor.Dortatro.Settings.Instance.GetCurrentEnvironment.ERPConnectionString
         mSQLServer.Query = "SELECT * FROM [xUnitPath] where JobNum = '" & SqlText(OrderNumber.Split("-")(0)) & "' and SerialNum = '" & SqlText(OrderNumber.Split("-")(1)) & "'"
         dr = mSQLServer.OpenReader
-        While dr.Read
-            ' Trimmed before the length test so a padded value like "3 " still counts as one
-            ' character and becomes "R03".
-            lsRelease = dr.Item("RelRevActive").trim
-            If lsRelease.Length = 1 Then
-                lsRelease = "R0" & lsRelease
-            Else
-                lsRelease = "R" & lsRelease
-            End If
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                ' Trimmed before the length test so a padded value like "3 " still counts as one
+                ' character and becomes "R03".
+                lsRelease = dr.Item("RelRevActive").trim
+                If lsRelease.Length = 1 Then
+                    lsRelease = "R0" & lsRelease
+                Else
+                    lsRelease = "R" & lsRelease
+                End If
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return lsRelease.Trim
     End Function
@@ -254,16 +281,19 @@ Public Class DataLookup
 
         mSQLServer.Query = "SELECT * FROM [xUnitPath] where JobNum = '" & SqlText(OrderNumber.Split("-")(0)) & "' and SerialNum = '" & SqlText(OrderNumber.Split("-")(1)) & "'"
         dr = mSQLServer.OpenReader
-        While dr.Read
-            lsRelease = dr.Item("RelRevActive").trim
-            If lsRelease.Length = 1 Then
-                lsRelease = "R0" & lsRelease
-            Else
-                lsRelease = "R" & lsRelease
-            End If
-        End While
-        dr.Close()
-        mSQLServer.Close()
+        Try
+            While dr.Read
+                lsRelease = dr.Item("RelRevActive").trim
+                If lsRelease.Length = 1 Then
+                    lsRelease = "R0" & lsRelease
+                Else
+                    lsRelease = "R" & lsRelease
+                End If
+            End While
+        Finally
+            dr.Close()
+            mSQLServer.Close()
+        End Try
 
         Return lsRelease.Trim
     End Function
