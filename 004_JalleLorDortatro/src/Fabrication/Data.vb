@@ -65,18 +65,23 @@ Namespace Fabrication
         Public Function GetMDBData(ByVal SelectQuery As String) As DataTable
             MDBDataset = New DataSet
             MDBConnection.Open()
-            MDBAdapter = New OleDb.OleDbDataAdapter(SelectQuery, MDBConnection)
-            MDBAdapter.Fill(MDBDataset, "CNCParts")
-            MDBConnection.Close()
+            Try
+                MDBAdapter = New OleDb.OleDbDataAdapter(SelectQuery, MDBConnection)
+                MDBAdapter.Fill(MDBDataset, "CNCParts")
+            Finally
+                MDBConnection.Close()
+            End Try
             Return MDBParts
         End Function
         Public Function GetMDBData(ByVal SelectCommand As CommandString) As DataTable
             MDBDataset = New DataSet
             MDBConnection.Open()
-
-            MDBAdapter = New OleDb.OleDbDataAdapter(SelectCommand.Value, MDBConnection)
-            MDBAdapter.Fill(MDBDataset, "CNCParts")
-            MDBConnection.Close()
+            Try
+                MDBAdapter = New OleDb.OleDbDataAdapter(SelectCommand.Value, MDBConnection)
+                MDBAdapter.Fill(MDBDataset, "CNCParts")
+            Finally
+                MDBConnection.Close()
+            End Try
             Return MDBParts
         End Function
         Public Sub SaveMDB()
@@ -94,8 +99,10 @@ Namespace Fabrication
                         If Row(c).ToString.Length > 0 Then
                             If c.DataType Is GetType(String) Then
                                 mdbQuery &= "'" & Replace(Row(c).ToString, "'", "''") & "',"
+                            ElseIf c.DataType Is GetType(DateTime) Then
+                                mdbQuery &= "#" & CDate(Row(c)).ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#,"
                             Else
-                                mdbQuery &= Row(c) & ","
+                                mdbQuery &= Convert.ToString(Row(c), System.Globalization.CultureInfo.InvariantCulture) & ","
                             End If
                         End If
                     Next
@@ -141,10 +148,13 @@ Namespace Fabrication
         Public Function GetFabData(ByVal SelectQuery As String) As DataTable
             FabDataset = New DataSet
             FabConnection.Open()
-            FabAdapter = New SqlClient.SqlDataAdapter(SelectQuery, FabConnection)
-            cmdBuilder = New SqlClient.SqlCommandBuilder(FabAdapter)
-            FabAdapter.Fill(FabDataset, "CNCParts")
-            FabConnection.Close()
+            Try
+                FabAdapter = New SqlClient.SqlDataAdapter(SelectQuery, FabConnection)
+                cmdBuilder = New SqlClient.SqlCommandBuilder(FabAdapter)
+                FabAdapter.Fill(FabDataset, "CNCParts")
+            Finally
+                FabConnection.Close()
+            End Try
 
             'Set default values (if necessary)
             For Each c As DataColumn In FabParts.Columns
@@ -158,11 +168,14 @@ Namespace Fabrication
         Public Function GetFabData(ByVal SelectCommand As CommandString) As DataTable
             FabDataset = New DataSet
             FabConnection.Open()
-            FabAdapter = New SqlClient.SqlDataAdapter(SelectCommand.Value, FabConnection)
-            cmdBuilder = New SqlClient.SqlCommandBuilder(FabAdapter)
+            Try
+                FabAdapter = New SqlClient.SqlDataAdapter(SelectCommand.Value, FabConnection)
+                cmdBuilder = New SqlClient.SqlCommandBuilder(FabAdapter)
 
-            FabAdapter.Fill(FabDataset, "CNCParts")
-            FabConnection.Close()
+                FabAdapter.Fill(FabDataset, "CNCParts")
+            Finally
+                FabConnection.Close()
+            End Try
 
             'Set default values (if necessary)
             For Each c As DataColumn In FabParts.Columns
@@ -185,6 +198,8 @@ Namespace Fabrication
 
             Catch ex As Exception
                 MsgBox("Error uploading parts to SQL." & vbCrLf & ex.Message.ToString)
+            Finally
+                FabConnection.Close()
             End Try
         End Sub
         Public Sub FabExecute(ByVal Command As CommandString)
