@@ -12,7 +12,7 @@ Public Class SharedMemoryTests
             Writer.Write("second")
             Dim Text As String = Reader.ReadAllText()
             Assert.StartsWith("second" & vbNullChar & "longer message" & vbNullChar, Text)
-            Assert.Equal(65, Reader.ReadAllBytes().Length)
+            Assert.Equal(64, Reader.ReadAllBytes().Length)
         End Using
     End Sub
 

@@ -30,7 +30,7 @@ Public Class MemoryMappedFile
             ' signalled, so the first access does not block.
             mNotInUseEvent = System.Threading.EventWaitHandle.OpenExisting(Me.Name & "_NotInUseEvent", Security.AccessControl.EventWaitHandleRights.FullControl)
         Catch ex As Threading.WaitHandleCannotBeOpenedException
-            mNotInUseEvent = New System.Threading.EventWaitHandle(True, Threading.EventResetMode.ManualReset, Me.Name & "_NotInUseEvent")
+            mNotInUseEvent = New System.Threading.EventWaitHandle(True, Threading.EventResetMode.AutoReset, Me.Name & "_NotInUseEvent")
         End Try
 
         ' The first process to open the name fixes the capacity, and later ones open the existing
@@ -43,12 +43,15 @@ Public Class MemoryMappedFile
         ' WaitOne has no timeout, so this blocks until the other side calls Set.
         If mNotInUseEvent.WaitOne = True Then
             mNotInUseEvent.Reset()
-            Dim tCurrentBytes(CInt(mSize)) As Byte
-            Using mma As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = mMemoryMappedFile.CreateViewAccessor(0, mSize, System.IO.MemoryMappedFiles.MemoryMappedFileAccess.Read)
-                mma.ReadArray(Of Byte)(0, tCurrentBytes, 0, tCurrentBytes.Length)
-                tBytes = tCurrentBytes
-            End Using
-            mNotInUseEvent.Set()
+            Try
+                Dim tCurrentBytes(CInt(mSize) - 1) As Byte
+                Using mma As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = mMemoryMappedFile.CreateViewAccessor(0, mSize, System.IO.MemoryMappedFiles.MemoryMappedFileAccess.Read)
+                    mma.ReadArray(Of Byte)(0, tCurrentBytes, 0, tCurrentBytes.Length)
+                    tBytes = tCurrentBytes
+                End Using
+            Finally
+                mNotInUseEvent.Set()
+            End Try
         End If
         Return tBytes
     End Function
@@ -61,12 +64,15 @@ Public Class MemoryMappedFile
     Public Sub Write(ByVal Bytes() As Byte)
         If mNotInUseEvent.WaitOne = True Then
             mNotInUseEvent.Reset()
-            ' Only Bytes.Length bytes are overwritten, and older data past that point stays in
-            ' place.
-            Using mma As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = mMemoryMappedFile.CreateViewAccessor(0, Bytes.Length, System.IO.MemoryMappedFiles.MemoryMappedFileAccess.Write)
-                mma.WriteArray(Of Byte)(0, Bytes, 0, Bytes.Length)
-            End Using
-            mNotInUseEvent.Set()
+            Try
+                ' Only Bytes.Length bytes are overwritten, and older data past that point stays in
+                ' place.
+                Using mma As System.IO.MemoryMappedFiles.MemoryMappedViewAccessor = mMemoryMappedFile.CreateViewAccessor(0, Bytes.Length, System.IO.MemoryMappedFiles.MemoryMappedFileAccess.Write)
+                    mma.WriteArray(Of Byte)(0, Bytes, 0, Bytes.Length)
+                End Using
+            Finally
+                mNotInUseEvent.Set()
+            End Try
         End If
     End Sub
 
@@ -81,6 +87,10 @@ Public Class MemoryMappedFile
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing Then
+                mMemoryMappedFile.Dispose()
+                mNotInUseEvent.Close()
+            End If
         End If
         Me.disposedValue = True
     End Sub
