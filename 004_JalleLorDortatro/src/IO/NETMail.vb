@@ -30,11 +30,11 @@ Public Class NETMail
         ' Mono has no default (Windows) credentials to send; there the mail goes without them.
         If System.Environment.OSVersion.Platform = PlatformID.Win32NT Then netMailSender.UseDefaultCredentials = True
         Try
-            netMailSender.Send(mailing)
             ' Add a notification just to make sure it goes to default outlook
             If Not mailFrom = "sender@company.example" Then
                 mailing.DeliveryNotificationOptions = DeliveryNotificationOptions.OnFailure
             End If
+            netMailSender.Send(mailing)
         Catch ex As Exception
             MsgBox("Error sending email")
         End Try
