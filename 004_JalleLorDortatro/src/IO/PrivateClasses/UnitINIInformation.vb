@@ -14,9 +14,9 @@ Namespace IO.PrivateClasses
 
         Public Property CFM() As Integer
             Get
-                ' The default "N/A" is not numeric, so if the lookup falls back to it, the
-                ' conversion to Integer fails instead of giving 0.
-                Return mINI.Key("Unit_Info", "SupplyCFM", "N/A")
+                ' The default "0" is numeric, so if the lookup falls back to it, the
+                ' conversion to Integer gives 0.
+                Return mINI.Key("Unit_Info", "SupplyCFM", "0")
             End Get
             Set(ByVal Value As Integer)
                 mINI.Key("Unit_Info", "SupplyCFM", "N/A") = Value
@@ -25,7 +25,7 @@ Namespace IO.PrivateClasses
 
         Public Property FV() As Integer
             Get
-                Return mINI.Key("Unit_Info", "UnitFV", "N/A")
+                Return mINI.Key("Unit_Info", "UnitFV", "0")
             End Get
             Set(ByVal Value As Integer)
                 mINI.Key("Unit_Info", "UnitFV", "N/A") = Value
@@ -253,8 +253,8 @@ Namespace IO.PrivateClasses
 
         Public Property Elevation() As Double
             Get
-                ' As with CFM, falling back to "N/A" cannot convert to Double.
-                Return mINI.Key("Unit_Info", "Elevation", "N/A")
+                ' As with CFM, falling back to "0" converts to 0.
+                Return mINI.Key("Unit_Info", "Elevation", "0")
             End Get
             Set(ByVal Value As Double)
                 mINI.Key("Unit_Info", "Elevation", "N/A") = Value
@@ -458,8 +458,8 @@ Namespace IO.PrivateClasses
 
         Public Property NoOfPieces() As Integer
             Get
-                ' As with CFM, falling back to "N/A" cannot convert to Integer.
-                Return mINI.Key("Unit_Info", "NoOfPieces", "N/A")
+                ' As with CFM, falling back to "0" converts to 0.
+                Return mINI.Key("Unit_Info", "NoOfPieces", "0")
             End Get
             Set(ByVal Value As Integer)
                 mINI.Key("Unit_Info", "NoOfPieces", "N/A") = Value
