@@ -68,10 +68,10 @@ Public Class Socket
         ' Releases any previous socket before it is replaced.
         Close()
 
-        mSocket = New System.Net.Sockets.Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
         ' Only the first resolved address is used. A failure in GetHostEntry happens outside the
         ' Try, so it is not wrapped in the IOException below.
         Dim mRemoteEndpoint As New System.Net.IPEndPoint(System.Net.Dns.GetHostEntry(mRemoteHost).AddressList(0), mRemotePort)
+        mSocket = New System.Net.Sockets.Socket(mRemoteEndpoint.AddressFamily, SocketType.Stream, ProtocolType.Tcp)
 
         Try
             mSocket.Connect(mRemoteEndpoint)
@@ -197,9 +197,10 @@ Public Class Socket
     Private Sub mStream_Transfer_Complete(ByVal Stream As Stream, ByVal [Error] As Boolean, ByVal Message As String) Handles mStream.Transfer_Complete
 
         If [Error] Then
-            ' This is thrown on the worker thread that ran the transfer, not on the thread that
+            ' This is raised on the worker thread that ran the transfer, not on the thread that
             ' called Send or Read.
-            Throw New System.IO.IOException(Message)
+            Close()
+            RaiseEvent Closed(Message)
         Else
             RaiseEvent Transfer_Complete(Message)
         End If
