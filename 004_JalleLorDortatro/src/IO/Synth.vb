@@ -145,9 +145,10 @@ Public Class Synth
         Dim mProcess As New Process
         ' AppPath is joined directly, so it has to end in a path separator.
         mProcess.StartInfo.FileName = Utility.AppPath & "Synthesis.exe"
-        mProcess.StartInfo.Arguments = mSPCFile
+        mProcess.StartInfo.Arguments = ControlChars.Quote & mSPCFile & ControlChars.Quote
         mProcess.Start()
         mProcess.WaitForExit()
+        mProcess.Dispose()
 
         If ExtendedData IsNot Nothing AndAlso ExtendedData.Trim.Length > 0 Then
             mStreamWriter = New System.IO.StreamWriter(mOutputDxf, True)
