@@ -483,7 +483,7 @@ Namespace IO
                             ' again, so a value changed by a DXF script survives later passes.
                             ' Missing variables are still created.
                             For Each Line As String In Lines
-                                If Line.Trim.Length > 0 Then
+                                If Line.Trim.Length > 0 AndAlso Line.Split("'")(0).Contains("=") Then
                                     Line = ApplyForLoopVariables(Line.Split("'")(0))
 
                                     Dim Code As String = Line.Split("=")(0).Trim
@@ -639,7 +639,7 @@ Namespace IO
 
                             Dim Lines() As String = Output.Script.Replace("(", "( ").Replace(")", " )").Replace("( """, "(""").Replace(""" )", """)").Split(vbLf)
                             For Each Line As String In Lines
-                                If Line.Trim.Length > 0 Then
+                                If Line.Trim.Length > 0 AndAlso Line.Split("'")(0).Contains("=") Then
                                     Line = ApplyForLoopVariables(Line.Split("'")(0))
 
                                     Dim Code As String = Line.Split("=")(0).Trim
@@ -732,7 +732,7 @@ Namespace IO
 
                             Dim Lines() As String = Output.Script.Replace("(", "( ").Replace(")", " )").Replace("( """, "(""").Replace(""" )", """)").Split(vbLf)
                             For Each Line As String In Lines
-                                If Line.Trim.Length > 0 Then
+                                If Line.Trim.Length > 0 AndAlso Line.Split("'")(0).Contains("=") Then
                                     Line = ApplyForLoopVariables(Line.Split("'")(0))
 
                                     Dim Code As String = Line.Split("=")(0).Trim
@@ -882,16 +882,16 @@ Namespace IO
 
             If mForList(mForListIndex).Value <= mForList(mForListIndex).To Then
                 mForList(mForListIndex).Value += mForList(mForListIndex).Step
-                ' Every loop inside the one that stepped restarts from its From value.
-                For i As Integer = mForListIndex + 1 To mForList.Count - 1
-                    mForList(i).Value = mForList(i).From
-                Next i
                 If ExecAgain Then
                     ' Recomputes From, To and Step with the new outer values. This applies only to
                     ' loops written in Condition; loops taken from the output's condition keep the
                     ' bounds they were loaded with.
                     ResetForLoops(Component, Condition)
                 End If
+                ' Every loop inside the one that stepped restarts from its From value.
+                For i As Integer = mForListIndex + 1 To mForList.Count - 1
+                    mForList(i).Value = mForList(i).From
+                Next i
                 ' Control returns to the innermost loop for the next pass.
                 mForListIndex = mForList.Count - 1
             End If
@@ -965,7 +965,7 @@ Namespace IO
                                 tStr = Token.Substring(Token.IndexOf("]") + 3).Substring(Start, Length) & " "
                             Else
                                 Start = Val(Token.Replace(".SubString[", "").Replace("]", ""))
-                                tStr = Token.Substring(Token.IndexOf("]") + 1).Substring(Start) & " "
+                                tStr = Token.Substring(Token.IndexOf("]") + 3, Token.LastIndexOf(")") - Token.IndexOf("]") - 4).Substring(Start) & " "
                             End If
                             Token = tStr
                         ElseIf Token.StartsWith(".Date") Then
@@ -1193,7 +1193,7 @@ Namespace IO
                                                 End While
                                             End If
                                         Case Component.DataSource.DataSourceType.MDB
-                                            If Not DataSource.DataSet Is Nothing And DataSource.DataSet.Tables(0).Rows.Count > 0 Then
+                                            If Not DataSource.DataSet Is Nothing AndAlso DataSource.DataSet.Tables(0).Rows.Count > 0 Then
                                                 Try
                                                     ' An out-of-range row or column, or a cell that
                                                     ' can't convert to text such as DBNull, reads as
@@ -1220,7 +1220,7 @@ Namespace IO
                                     End Select
 
                                     'Append the remainder of the Code
-                                    If Code.Length >= 4 Then
+                                    If Code.Length >= 4 AndAlso Not (DataSource.Type = Component.DataSource.DataSourceType.INI Or DataSource.Type = Component.DataSource.DataSourceType.MDB) Then
                                         Dim Index As Integer = 3
                                         Data = "( " & Data & " )"
                                         While Not Index = Code.Length
