@@ -5,7 +5,9 @@ Namespace IO
             Try
                 ' The name gets "_event" appended, the same as in ListenForEventThread, so callers
                 ' of Set and ListenForEvent use the bare name.
-                Threading.EventWaitHandle.OpenExisting(EventName + "_event", Security.AccessControl.EventWaitHandleRights.FullControl).Set()
+                Using Handle As Threading.EventWaitHandle = Threading.EventWaitHandle.OpenExisting(EventName + "_event", Security.AccessControl.EventWaitHandleRights.FullControl)
+                    Handle.Set()
+                End Using
             Catch wai_ex As Threading.WaitHandleCannotBeOpenedException
                 'This wait handle doesn't exist, don't do anything.
             End Try
