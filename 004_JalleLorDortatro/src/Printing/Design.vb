@@ -248,9 +248,11 @@ Public Class Design
                 ' Text is measured only when DefaultSize.Height is 0. A measurement of 62.4 x 13.8
                 ' converts to 62 x 14, and the padding makes the field 72 x 18.
                 If DesignField.DefaultSize.Height = 0 Then
-                    Dim NewSize As SizeF = CreateGraphics.MeasureString(NewText, Font)
-                    TextWidth = NewSize.Width
-                    TextHeight = NewSize.Height
+                    Using g As Graphics = CreateGraphics()
+                        Dim NewSize As SizeF = g.MeasureString(NewText, Font)
+                        TextWidth = NewSize.Width
+                        TextHeight = NewSize.Height
+                    End Using
                 Else
                     TextHeight = DesignField.DefaultSize.Height
                     TextWidth = DesignField.DefaultSize.Width
@@ -431,6 +433,12 @@ Public Class Design
                 If top > DisplayedHeight - Report.BottomMargin - 20 Then
                     top = DisplayedHeight - Report.BottomMargin - 20
                 End If
+                For Each ctrl In Controls
+                    ctrl.Top -= Report.TopMargin - top
+                Next
+                For Each group In Report.PageBody.Groups
+                    group.Top -= Report.TopMargin - top
+                Next
                 Report.TopMargin = top
                 ' The control height is recomputed as the sum of all sections and both margins.
                 Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin
@@ -446,6 +454,9 @@ Public Class Design
                 End If
                 If bottom > DisplayedHeight - Report.TopMargin - 20 Then
                     bottom = DisplayedHeight - Report.TopMargin - 20
+                End If
+                If bottom > DisplayedHeight - Report.TopMargin - Report.ReportHeader.Size - Report.PageHeader.Size - Report.PageBody.Size - Report.PageFooter.Size Then
+                    bottom = DisplayedHeight - Report.TopMargin - Report.ReportHeader.Size - Report.PageHeader.Size - Report.PageBody.Size - Report.PageFooter.Size
                 End If
                 Report.BottomMargin = bottom
                 ' The report footer absorbs the difference, so the control height stays the same.
@@ -486,7 +497,6 @@ Public Class Design
                 For Each fld As DesignField In Controls
                     If fld.Top < (Report.TopMargin + Report.ReportHeader.Size) AndAlso new_height < fld.Top + fld.Height - Report.TopMargin Then new_height = fld.Top + fld.Height - Report.TopMargin
                 Next
-                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin ' should at least be minimum height
                 For Each ctrl In Controls
                     ' Everything below the section shifts by old minus new size. Going from 50 to
                     ' 70 gives Top -= -20, a move down of 20. The Size is assigned only after the
@@ -499,6 +509,7 @@ Public Class Design
                     group.Top -= Report.ReportHeader.Size - new_height
                 Next
                 Report.ReportHeader.Size = new_height
+                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin ' should at least be minimum height
                 Invalidate()
                 Changes = True
             Case [Enum].DesignMode.SizeHeader
@@ -508,7 +519,6 @@ Public Class Design
                 For Each fld As DesignField In Controls
                     If fld.Top < (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size) AndAlso new_height < fld.Top + fld.Height - Report.TopMargin - Report.ReportHeader.Size Then new_height = fld.Top + fld.Height - Report.TopMargin - Report.ReportHeader.Size
                 Next
-                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin ' should at least be minimum height
                 For Each ctrl In Controls
                     If ctrl.Top >= Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size Then ' Correction to fields not in this section
                         ctrl.Top -= Report.PageHeader.Size - new_height
@@ -518,6 +528,7 @@ Public Class Design
                     group.Top -= Report.PageHeader.Size - new_height
                 Next
                 Report.PageHeader.Size = new_height
+                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin ' should at least be minimum height
                 Invalidate()
                 Changes = True
 
@@ -528,19 +539,18 @@ Public Class Design
                 For Each fld As DesignField In Controls
                     If fld.Top < (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size) AndAlso new_height < fld.Top + fld.Height - (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size) Then new_height = fld.Top + fld.Height - (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size)
                 Next
-                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin ' should at least be minimum height
+                ' The body cannot be shrunk above the bottom of its lowest group.
+                For Each group In Report.PageBody.Groups
+                    If Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + new_height < group.Top + group.Size Then new_height = group.Top + group.Size - Report.TopMargin - Report.ReportHeader.Size - Report.PageHeader.Size
+                Next
                 For Each ctrl In Controls
                     If ctrl.Top >= Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size Then ' Correction to fields not in this section
                         ctrl.Top -= Report.PageBody.Size - new_height
                     End If
                 Next
 
-                ' The body cannot be shrunk above the bottom of its lowest group.
-                For Each group In Report.PageBody.Groups
-                    If Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + new_height < group.Top + group.Size Then new_height = group.Top + group.Size - Report.TopMargin - Report.ReportHeader.Size - Report.PageHeader.Size
-                Next
-
                 Report.PageBody.Size = new_height
+                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin ' should at least be minimum height
                 Invalidate()
                 Changes = True
             Case [Enum].DesignMode.SizeReportFooter
@@ -549,13 +559,13 @@ Public Class Design
                 For Each fld As DesignField In Controls
                     If fld.Top < Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.ReportFooter.Size AndAlso dy < fld.Top + fld.Height - (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size) Then dy = fld.Top + fld.Height - (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size)
                 Next
-                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + +Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin
                 For Each ctrl In Controls
                     If ctrl.Top >= Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.ReportFooter.Size Then
                         ctrl.Top -= Report.ReportFooter.Size - dy
                     End If
                 Next
                 Report.ReportFooter.Size = dy
+                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + +Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin
                 Invalidate()
                 Changes = True
             Case [Enum].DesignMode.SizeFooter
@@ -566,8 +576,8 @@ Public Class Design
                     ' footer open.
                     If dy < fld.Top + fld.Height - (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.ReportFooter.Size) Then dy = fld.Top + fld.Height - (Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.ReportFooter.Size)
                 Next
-                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin
                 Report.PageFooter.Size = dy
+                Height = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size + Report.PageFooter.Size + Report.ReportFooter.Size + Report.BottomMargin
                 Invalidate()
                 Changes = True
             Case [Enum].DesignMode.GroupSizeMode
@@ -595,7 +605,7 @@ Public Class Design
                         If CurrentGroup.Top + CurrentGroup.Header.Size + CurrentGroup(CurrentGroup.DetailIndex) + dy + CurrentGroup.Footer.Size > Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size Then dy = Report.TopMargin + Report.ReportHeader.Size + Report.PageHeader.Size + Report.PageBody.Size - CurrentGroup.Top - CurrentGroup.Header.Size - CurrentGroup(CurrentGroup.DetailIndex) - CurrentGroup.Footer.Size
                         For Each ctrl In Controls
                             If ctrl.Top >= CurrentGroup.Top + CurrentGroup.Header.Size + CurrentGroup.DetailSize And ctrl.Top < CurrentGroup.Top + CurrentGroup.Size Then ' Is part of current group and section.
-                                ctrl.Top -= CurrentGroup.DetailSize - dy
+                                ctrl.Top -= CurrentGroup.Details(CurrentGroup.DetailIndex).Size - dy
                             End If
                         Next
                         CurrentGroup.Details(CurrentGroup.DetailIndex).Size = dy
@@ -673,7 +683,7 @@ Public Class Design
                         Dim i As Integer = 0
                         ' DetailIndex falls back to 0 unless the pointer is near the bottom edge
                         ' of a detail section.
-                        If CurrentGroup IsNot Nothing Then CurrentGroup.DetailIndex = 0
+                        group.DetailIndex = 0
                         For Each group_detail In group.Details
                             If e.Location.X > DisplayedWidth And Math.Abs(e.Location.Y - group.Top - group.Header.Size - group(i) - group_detail.Size) < 7 Then
                                 Cursor = Cursors.SizeNS
@@ -720,6 +730,7 @@ Public Class Design
                     End If
                     Controls.Remove(SelectedFields(i))
                 Next
+                If CurrentField IsNot Nothing AndAlso Not Controls.Contains(CurrentField) Then CurrentField = Nothing
         End Select
     End Sub
 #End Region
@@ -845,6 +856,9 @@ Public Class Design
             Case [Enum].DesignMode.Selection
                 e.Graphics.DrawRectangle(Pens.LightGray, mSelectionRectangle)
         End Select
+        dashline.Dispose()
+        citaFont.Dispose()
+        drawFormat.Dispose()
     End Sub
 
 #End Region
