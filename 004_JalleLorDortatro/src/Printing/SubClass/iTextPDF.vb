@@ -578,6 +578,7 @@ Namespace Printing.SubClass
                     ' made by Image.FromStream to stay open for as long as the image is used.
                     Dim stream As New MemoryStream(bytes, 0, bytes.Length)
                     stream.Write(bytes, 0, bytes.Length)
+                    stream.Position = 0
                     'Then you can get an Image or Bitmap object from it
                     Dim img As Image = System.Drawing.Image.FromStream(stream, True)
                     Me.ImageObject = img
@@ -599,6 +600,7 @@ Namespace Printing.SubClass
                     End Using
                 Else
                     Me.EncodedImage = Nothing
+                    Me.ImageObject = Nothing
                 End If
             End Set
         End Property
