@@ -215,9 +215,9 @@ Imports System.Reflection
             ' left as is.
             If XMLSerializer.CanDeserialize(reader) Then
                 Dim defaultsettings As Settings = CType(XMLSerializer.Deserialize(reader), Settings)
-                ' Whatever CurrentEnvironment the file held is replaced here, and this value
-                ' carries into a newer resource copy below.
-                defaultsettings.CurrentEnvironment = "Okarche"
+                ' An empty CurrentEnvironment from the file falls back to Okarche here, and this
+                ' value carries into a newer resource copy below.
+                If defaultsettings.CurrentEnvironment = "" Then defaultsettings.CurrentEnvironment = "Okarche"
                 ' If the embedded resource cannot be parsed this is Nothing, the Version check
                 ' throws, and the catch returns Nothing.
                 ResourceSettings = Settings.GetResourceSettings()
