@@ -126,7 +126,7 @@ Public Class Tray
 				' Log errors, including an unset LogFile, are swallowed, so the balloon still
 				' shows. The append-mode writer creates the file if it is absent.
 				If Log = True Then
-					Dim LogWriter As New System.IO.StreamWriter(mLogFile, True)
+					Using LogWriter As New System.IO.StreamWriter(mLogFile, True)
 
 					Select Case Type
 						Case MessageType.Error
@@ -144,6 +144,7 @@ Public Class Tray
 					' WriteLine(vbCrLf) ends each entry with two empty lines.
 					LogWriter.WriteLine(vbCrLf)
 					LogWriter.Close()
+					End Using
 				End If
 			Catch : End Try
 		End If
@@ -159,6 +160,7 @@ Public Class Tray
 	Public Shared Sub CleanUp()
 		Try
 			mTrayIcon.Visible = False
+			mTrayIcon.Dispose()
 			mTrayIcon = Nothing
 		Catch : End Try
 	End Sub
