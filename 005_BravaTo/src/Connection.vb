@@ -145,6 +145,7 @@ Module Connection
                 colConnListDelP.Add(dblMaxConnDelP, strKey)
             End If
         Catch ex As Exception
+            Throw
         End Try
 
         ConnSize = blnSatFound
