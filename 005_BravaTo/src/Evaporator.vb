@@ -1014,8 +1014,8 @@ Retry:
                       EffIt2 = 1.0 / CrWet * (1.0 - 2.718281828 ^ (-ArgY) / (Math.Cosh(ArgY) + 2.718281828 ^ (-NTUit2 / 2.0) * Math.Sinh(ArgY)))
                     Else
                       If FlowArr <> 4 Then Exit Do
-                      ArgY = CrWet * (1.0 - 2.718281828 ^ (-NTUit2 / 2.0))
-                      EffIt2 = 1.0 / CrWet * (1.0 - 2.718281828 ^ (-ArgY) / (Math.Cosh(ArgY) + 2.718281828 ^ (-NTUit2 / 2.0) * Math.Sinh(ArgY)))
+                      ArgY = 1.0 - 2.718281828 ^ (-NTUit2 / 2.0)
+                      EffIt2 = 1.0 / CrWet * (1.0 - ArgY / 2.0) * (1.0 - 2.718281828 ^ (-2.0 * ArgY * CrWet))
                     End If
                     If nStep < 2 Then
                       NTUprevIt2 = NTUit2
@@ -1066,7 +1066,7 @@ Retry:
               EnthSatRef2 = Globals_Calcs.SatEnthalpy(Math.Min(TsatTP, TrefIn), Altitude)
               Qmax = Qsh + 60.0 * AirDensity * (CFMsa / (1.0 + HumRatIn)) * (EnthSH - EnthSatRef2) - CondHt
               If TsurfOut <> 0 And Math.Min(TsatTP, TrefIn) >= TsurfOut Then
-                Qmax = Qmax * (Math.Max(TsatTP, TrefIn) - (Math.Min(TsatTP, TrefIn) - TsurfOut) / 4.0 - Math.Min(TsatTP, TrefIn) / Math.Abs(TrefIn - TsatTP))
+                Qmax = Qmax * (Math.Max(TsatTP, TrefIn) - (Math.Min(TsatTP, TrefIn) - TsurfOut) / 4.0 - Math.Min(TsatTP, TrefIn)) / Math.Abs(TrefIn - TsatTP)
               End If
             End If
           End If
@@ -1226,7 +1226,7 @@ Retry:
         Loop
 
         'check the header temperature loss
-        HdrTempLoss = TsatTP - TrssIn
+        HdrTempLoss = TsatOut - TrssIn
         ' An excess loss steps the connection up once and reruns from the first estimate; in
         ' selection mode with a given connection size it returns status 25 instead.
         If HdrTempLoss > MaxHdrTempLoss AndAlso ((HdrConnSize <> ConnSize Or ExecutionMode = "S") And HdrConnSize <> ConnSize & "+") Then
@@ -1430,6 +1430,7 @@ CleanUp:
               PressDropPsi = 0.0
             End If
           Else
+            If Not bConnTubeIsValid Then Exit While
             bConnTubeIsValid = False
           End If
 
@@ -1560,6 +1561,7 @@ CleanUp:
             End If
           End If
         Else
+          If Not bConnTubeIsValid Then Exit While
           bConnTubeIsValid = False
         End If
 
