@@ -1498,7 +1498,7 @@ Module FinTubeCalcs
         On Error GoTo ERR_handler
         '** Coil Type is really Coil Number
         tmpC = 0
-        For i = 0 To gNumFinTubes
+        For i = 0 To gNumFinTubes - 1
             With gFinsTubesHeaders(i)
                 If (.CoilTypes And lngCoilType) Then
                     If (Trim(.RecordType) = "H" And Trim(.Material) = Trim(UCase(strMatl))) Then
