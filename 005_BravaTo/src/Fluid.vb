@@ -490,7 +490,7 @@ Module Fluid
                     ' 4.5 equals 60 × 0.075, which turns cfm of dry air into lb/h.
                     NtuDry = UoArea * Rows / (4.5 * (FaceVel / (1 + WInLb)) * CpAirIn)
                 Else
-                    UoArea = Ao / (CpAirIn * FinRes / 0.8) + 1 * AoAi / 300
+                    UoArea = Ao / (CpAirIn * FinRes / 0.8 + 1 * AoAi / 300)
                     NtuDry = UoArea * Rows / (4.5 * (FaceVel / (1 + WInLb)))
                     NtuDry *= 0.8
                 End If
@@ -1439,7 +1439,7 @@ ErrorExit:
             ' Only surface "C" is scaled. Every other surface, and any factor type other than 1 or
             ' 2, returns 1.
             If tubeSurface = "C" Then
-                Dim DitTable() As Double = {0.45, 0.457, 0.471, 0.488, 0.499, 0.051, 0.547, 0.579, 0.599, 0.611, 0.635}
+                Dim DitTable() As Double = {0.45, 0.457, 0.471, 0.488, 0.499, 0.51, 0.547, 0.579, 0.599, 0.611, 0.635}
                 Dim PDFactor() As Double = {0.91, 0.94, 1.0, 1.15, 1.25, 0.82, 0.88, 0.93, 1.0, 1.15, 1.45}
                 Dim HTFactor() As Double = {0.955, 0.97, 1.0, 1.06, 1.1, 0.905, 0.94, 0.97, 1.0, 1.06, 1.18}
                 Dim idx As Integer
