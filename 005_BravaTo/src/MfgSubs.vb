@@ -199,7 +199,7 @@ Module MfgSubs
         ValidCircuitOptionsCalsatra = 0
         Try
             Ncirc = 0
-            Array.Clear(NcircArray, 0, NcircArray.GetUpperBound(0))
+            Array.Clear(NcircArray, 0, NcircArray.Length)
             NumPasses = 2
             If sameEnd = 2 Then ' sameend=2 indicates a 4 pass coil with connections on both ends, must calc circuit using 2 passes
                 NumPasses = 1
