@@ -89,7 +89,7 @@ Module Reclaim
 
         ' Rows are added only while the pass at 14 fpi still fell short. The inner loop then
         ' strips fins while capacity exceeds the requirement, stopping at 6 fpi.
-        While Qcalc < Qreq And fpi >= 14 And Rows < 6
+        While (Qcalc < Qreq And fpi >= 14 And Rows < 6) Or fValid_Cir
             Rows += 1
             ' Example: FH 24 and Sf 1.5 give 16 tubes per row, so 3 rows give 48 tubes.
             Nct = FH / Sf
