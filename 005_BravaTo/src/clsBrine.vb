@@ -490,6 +490,8 @@ L0:
             Case 2
                 ' Example: 0% gives about 32.01°F and 30% about 8.4°F.
                 CalcFreezingPoint = -0.0000000015 * XValue ^ 6 + 0.0000002149 * XValue ^ 5 - 0.0000107776 * XValue ^ 4 - 0.0000965226 * XValue ^ 3 + 0.00246234 * XValue ^ 2 - 0.6194212882 * XValue + 32.0069968692
+            Case Else
+                CalcFreezingPoint = dTemp
         End Select
         Exit Function
 ' Any runtime error yields 32.0, the same as an out-of-range percent.
