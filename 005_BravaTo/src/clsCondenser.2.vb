@@ -377,7 +377,7 @@ Partial Public Class clsCondenser
                 For Each strMsg In mcolALLErrors
                     ' Str puts a leading space before positive numbers, so Trim is needed. Without
                     ' it, coil 2 would compare " 2:" against the two-character prefix "2:".
-                    If Left(strMsg, 2) = Trim(Str(CoilIndex)) & ":" Or InStr(strMsg, ":") = 0 Then iCtr = iCtr + 1
+                    If Left(strMsg, Len(Trim(Str(CoilIndex)) & ":")) = Trim(Str(CoilIndex)) & ":" Or InStr(strMsg, ":") = 0 Then iCtr = iCtr + 1
                 Next
                 OutErrors_Count = iCtr
             End If
@@ -398,7 +398,7 @@ Partial Public Class clsCondenser
             ' after the first colon is returned.
             iCtr = 0
             For Each strMsg In mcolALLErrors
-                If Left(strMsg, 2) = Trim(Str(CoilIndex)) & ":" Or InStr(strMsg, ":") = 0 Then iCtr = iCtr + 1
+                If Left(strMsg, Len(Trim(Str(CoilIndex)) & ":")) = Trim(Str(CoilIndex)) & ":" Or InStr(strMsg, ":") = 0 Then iCtr = iCtr + 1
                 If iCtr = index Then
                     ' For a message without a colon, InStr returns 0, so Mid starts at 1 and the
                     ' whole message is returned unchanged.
