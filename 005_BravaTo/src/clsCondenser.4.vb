@@ -141,7 +141,7 @@ Partial Public Class clsCondenser
                     If mlngRows * mlngFPI * mlngCircuits <> 0 Then bolThrowaway = True
                 End If
                 If bolThrowaway Then
-                    If mlngFPI < dblMINFPI Or mlngFPI > dblMAXFPI Then
+                    If mstrExecutionMode = "C" AndAlso (mlngFPI < dblMINFPI Or mlngFPI > dblMAXFPI) Then
                         iErr = 18124
                         strError = " Fins per inch ({0} FPI) is outside of the range of  {1} thru {2}."
                         Call AddError(iErr, strError, RFormat(mlngFPI, 1, 0), Str(dblMINFPI), Str(dblMAXFPI), "", "", "")
