@@ -288,7 +288,7 @@ Partial Public Class clsCondenser
                                 ' success lowers FPI by one.
                                 If iLastCircType Then
                                     ncirc = iLastCircType
-                                    If iCalcs = 0 Then lngFPI = lngFPI - 1
+                                    lngFPI = lngFPI - 1
                                 End If
                             End If
 
@@ -455,7 +455,7 @@ Partial Public Class clsCondenser
                     End If
                 Loop
 
-                System.Console.WriteLine("RateCondenser - FlowType;Rows;fpi;ncirc,ldb;qcoil            = " & iFlowType & " " & CStr(lngRows) & " " & CStr(lngFPI) & " " & CStr(ncirc), GlobalSubs.RFormat(dblLDB, 8, 2) & GlobalSubs.RFormat(dblQcoil, 8, 0) & GlobalSubs.RFormat(dblDelPrCoil, 10, 3))
+                System.Console.WriteLine("RateCondenser - FlowType;Rows;fpi;ncirc,ldb;qcoil            = " & iFlowType & " " & CStr(lngRows) & " " & CStr(lngFPI) & " " & CStr(ncirc) & GlobalSubs.RFormat(dblLDB, 8, 2) & GlobalSubs.RFormat(dblQcoil, 8, 0) & GlobalSubs.RFormat(dblDelPrCoil, 10, 3))
             Loop
             'If trq10 between 0.0 and target trq run out of rows especially
             'if it iCalcs returned a 0 earlier because it came out OK!
