@@ -101,6 +101,9 @@ Partial Public Class clsCondenser
                         ' label.
                         AddToList(desc.Trim, marrValidCoilOptions, True)
                     End If
+                    ' A header takes its own size above, so a positive limit is set back here
+                    ' for the records that follow.
+                    If limitTubeOD >= 0 Then TubeOD = limitTubeOD
                 End If
             End With
         Next
