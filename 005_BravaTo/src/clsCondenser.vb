@@ -329,6 +329,8 @@ Partial Public Class clsCondenser
                     End If
                 End If
             Catch ex As Exception
+                mstrDataPathName = ""
+                Throw
             End Try
         End Set
     End Property
