@@ -317,8 +317,8 @@ Partial Public Class clsFluid
     Public ReadOnly Property NumberTubes() As Integer
         Get
             ' The tube count is only set by GetValidCircuits, so it is rebuilt here when the
-            ' circuit list is marked stale. The returned list is discarded.
-            If bNeedCircuits Then GetValidCircuits()
+            ' circuit list is marked stale. The returned list is stored.
+            If bNeedCircuits Then marrValidCircuits = GetValidCircuits()
             NumberTubes = mlngNt
         End Get
     End Property
@@ -586,7 +586,7 @@ Partial Public Class clsFluid
             If CoilIndex Then
                 iCount = 0
                 For Each Item_Renamed In mcolALLErrors
-                    If Left(Item_Renamed, 2) = Trim(Str(CoilIndex)) + ":" Or VB.InStr(Item_Renamed, ":") = 0 Then iCount = iCount + 1
+                    If Left(Item_Renamed, Len(Trim(Str(CoilIndex))) + 1) = Trim(Str(CoilIndex)) + ":" Or VB.InStr(Item_Renamed, ":") = 0 Then iCount = iCount + 1
                 Next
             End If
             Return iCount
@@ -603,7 +603,7 @@ Partial Public Class clsFluid
             If CoilIndex Then
                 Dim iCount As Integer = 0
                 For Each Item_Renamed In mcolALLErrors
-                    If Left(Item_Renamed, 2) = Trim(Str(CoilIndex)) + ":" Or VB.InStr(Item_Renamed, ":") = 0 Then iCount = iCount + 1
+                    If Left(Item_Renamed, Len(Trim(Str(CoilIndex))) + 1) = Trim(Str(CoilIndex)) + ":" Or VB.InStr(Item_Renamed, ":") = 0 Then iCount = iCount + 1
                     ' The text after the first colon is returned. For an error with no colon,
                     ' InStr gives 0, so Mid starts at 1 and the whole text comes back.
                     If iCount = index Then OutErrors = Mid(Item_Renamed, InStr(Item_Renamed, ":") + 1) : Exit Property
@@ -696,6 +696,7 @@ Partial Public Class clsFluid
             ' The list is searched as text. Str adds a leading space before non-negative numbers,
             ' and Trim removes it so that 4 matches "4".
             sCircuits = Str(theCircuits).Trim
+            If bNeedCircuits Then marrValidCircuits = GetValidCircuits()
             ValidCircuit = marrValidCircuits.Contains(sCircuits)
 
         End Get
