@@ -104,10 +104,12 @@ Partial Public Class clsFluid
                 mdblJfzMultiplier = 1
             End If
 
-            ' The fluid object's freezing point replaces the stored special-fluid value for
-            ' every fluid type, and the freeze check in VerifyARIOutputs compares against it.
-            ' A later run with type 3 would pass this value back unless it is set again.
-            mdblSpecFreezingPoint = mobjFluid.FreezingPoint
+            ' The fluid object's freezing point replaces the stored special-fluid value only
+            ' for the special fluid, so other fluids leave the stored value as it was. The
+            ' freeze check in VerifyARIOutputs compares against the fluid object's value.
+            If mlngFluidType = 3 Then
+                mdblSpecFreezingPoint = mobjFluid.FreezingPoint
+            End If
 
             mobjFluid.temperature = mdblEFT
 
@@ -291,13 +293,12 @@ Partial Public Class clsFluid
                             mdblTwallfreeze = dblTwallfreeze    'Average Tube Wall Temp
                             mdblTCollar = dblTCollar
 
-                            ' iRet is passed by reference, so a failure code of 28 is logged
-                            ' as the unstable note and reset to 0 here. Execute then returns 0
-                            ' even though the results below are zeroed. The return value is
-                            ' ignored. With bDoARIMesgs False the certification flags are
+                            ' A copy of iRet is passed, so a failure code of 28 is logged as
+                            ' the unstable note and still reported by Execute. The return value
+                            ' is ignored. With bDoARIMesgs False the certification flags are
                             ' still updated, but the certification note and general notes are
                             ' not written.
-                            VerifyARIOutputs(iRet, False)
+                            VerifyARIOutputs((iRet), False)
 
                             mdblLDB = 0
                             mdblLWB = 0
@@ -447,6 +448,8 @@ Err_Handler:
         End If
 
         lMesgCtr = 15100
+        mbIsAHRICertified = False
+        mbIsAHRI410Certified = False
         ' The unstable code is logged as a -9999 note and cleared through the ByRef argument,
         ' so the checks continue as for a good result.
         If iRet = 28 Then
@@ -463,7 +466,7 @@ Err_Handler:
             If mdblRe > 0 And mdblRe < dblFV_Min Then
                 lMesgCtr = 15126
                 ' Low Reynolds number and low velocity both return 15126. This exit writes no
-                ' certification note and leaves the certification flags unchanged.
+                ' certification note and leaves the certification flags False.
                 sComment = " {0} velocity - Reynolds Number ({1}) is less than {2}."
                 AddError(lMesgCtr, sComment, sFluid, RFormat(mdblRe, 1, 0), dblFV_Min)
                 VerifyARIOutputs = lMesgCtr
@@ -493,13 +496,13 @@ Err_Handler:
             AddError(lMesgCtr, sComment, sFluid, RFormat(mdblFluidPD, 1, 2), RFormat(MaxFluidPD, 1, 2))
             VerifyARIOutputs = lMesgCtr
             GoTo Err_Exit
-        ElseIf mdblTwallfreeze <= mdblSpecFreezingPoint Then
+        ElseIf mdblTwallfreeze <= mobjFluid.FreezingPoint Then
             ' Unlike the two checks above, this one sets no return value, so the function
             ' returns 0 and the caller still saves outputs. Like every early exit, it leaves
-            ' mbIsAHRICertified and mbIsAHRI410Certified as the last completed check set them.
+            ' mbIsAHRICertified and mbIsAHRI410Certified False.
             lMesgCtr = 15129
             sComment = " Possible {0} Freezing Condition - Approx. tube wall temp of {1}F [{2}C] is below the freezing point of {3}F [{4}C]."
-            AddError(lMesgCtr, sComment, sFluid, Str(Int(mdblTwallfreeze)), Str(FtoC(mdblTwallfreeze, 0)), RFormat(mdblSpecFreezingPoint, 1, 2), Str(FtoC(mdblSpecFreezingPoint, 2)))
+            AddError(lMesgCtr, sComment, sFluid, Str(Int(mdblTwallfreeze)), Str(FtoC(mdblTwallfreeze, 0)), RFormat(mobjFluid.FreezingPoint, 1, 2), Str(FtoC(mobjFluid.FreezingPoint, 2)))
             GoTo Err_Exit
         End If
 
