@@ -470,7 +470,7 @@ Partial Public Class clsFluid
                                 ' catch record stops
                                 '
                                 If (errorNumber > 20000) Then
-                                    DoSelection = errorNumber
+                                    Return errorNumber
                                 End If
 
                                 ' Errors 21 and 17 both abort the whole selection. One error
