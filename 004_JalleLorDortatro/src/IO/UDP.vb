@@ -9,8 +9,8 @@ Namespace IO
         Private Shared mPort As Integer
         Public Shared Event MessageRecived(ByVal Message As String)
         Public Shared Sub Send(ByVal Message As String, ByVal ToIP As String, ByVal ToPort As Integer)
-            Dim UDPSock As New System.Net.Sockets.Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
             Dim IP As IPAddress = IPAddress.Parse(ToIP)
+            Dim UDPSock As New System.Net.Sockets.Socket(IP.AddressFamily, SocketType.Dgram, ProtocolType.Udp)
             ' ASCII encoding turns any non-ASCII character into "?" before sending.
             Dim SendBuf() As Byte = Encoding.ASCII.GetBytes(Message)
             Dim ep As IPEndPoint = New IPEndPoint(IP, ToPort)
