@@ -130,6 +130,7 @@ Module Coil_Condenser
             strMsgTitle = "Calculation Error"
             strError = "Calculation Error - your coil physical conditions or entering conditions will not allow a solution to be determined." & Chr(13) & "Please modify the coil configuration or entering conditions."
             MsgBox(strError, vbQuestion, strMsgTitle)
+            intGoodCircuits = 0
 
         End Try
 

@@ -113,6 +113,7 @@ Module Coil_DXCoil
             strError = "Error" & errorDescription & "++++Calculation Error - your coil physical conditions or entering conditions will not allow a solution to be determined." _
                           & vbCr & "Please modify the coil configuration or entering conditions."
             MsgBox(strError, vbQuestion, strMsgTitle)
+            intGoodCircuits = 0
         End Try
     End Sub
     Private Sub AssignToDXClass()
