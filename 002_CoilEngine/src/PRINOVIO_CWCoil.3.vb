@@ -151,7 +151,6 @@ Partial Public Class PRINOVIO_CWCoil
                     Next
                     If bolQsMatch Then
                         ' Return this EWB as maximum EWB that still yields All Sensible Circuits
-                        sngEWB -= 1
                         Exit Do
                     Else
                         ' Reduce EWB by 1 and iterate back through the loop

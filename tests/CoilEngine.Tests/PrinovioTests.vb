@@ -69,8 +69,8 @@ Public Class PrinovioTests
         c.Rating("", True)
         Assert.Equal(0, Len(c.ValidCircuitNotice))
         Assert.True(c.GoodCircuits > 0)
-        ' one below the highest entering wet bulb at which every circuit row, from row 0, is all sensible
-        Assert.Equal(61.0F, c.EWB)
+        ' the highest entering wet bulb at which every circuit row, from row 0, is all sensible
+        Assert.Equal(62.0F, c.EWB)
         Assert.Equal(Int(c.GetQT), Int(c.GetQs))
     End Sub
 
