@@ -286,8 +286,8 @@ Partial Public Class PRINOVIO_DXCoilBuzz
             ' row.
             sngCircuitRatio = dblTempSerp(n1, 1)
             intNumberOfCircuits = CShort(dblTempSerp(n1, 3))
-            ' Load in tons per circuit, e.g. 120000 / 12000 / 10 circuits = 1.0.
-            sngCIRLoad = qt / 12000.0! / intNumberOfCircuits
+            ' Load in tons per circuit of one bank, e.g. 120000 / 1 bank / 12000 / 10 circuits = 1.0.
+            sngCIRLoad = qt / intNumberOfBanks / 12000.0! / intNumberOfCircuits
 
             sngMaxpdtp = 15.0!
 
