@@ -330,6 +330,7 @@ Public Class CWCoil
   dblRaD = clsRadRaw.RaD
   dblRaW = clsRadRaw.RaW
   ' On a configuration error, mass flow is not set, and GetCapacity stops right after this.
+  bolConfigurationError = clsRadRaw.ConfigurationError
   If clsRadRaw.ConfigurationError Then
    strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
    bolConfigurationError = clsRadRaw.ConfigurationError
@@ -1278,6 +1279,7 @@ nofix:
 
   'Part 1: Determine Good circuits
   Dim i As Short, k As Short, bolFoundGoodCoil As Boolean, bolGoodThings() As Boolean
+  bolSelectionError = False
   'Determine ewb
   If sngEWB <= 0 Then 'This tests for the existence of an entering wet bulb in rating mode.  If not present, we determine the EWB that provides best results.
    sngEWB = 75
@@ -1444,6 +1446,7 @@ nofix:
   End Select
   sngDesiredCircuitRatio = 0
   strSelectionNotice = ""
+  bolSelectionError = False
   If sngEWB <= 0 Then
    If (sngDesiredQs <= 0) And (sngDesiredLDB <= 0) Then strSelectionNotice = "You must enter Total Sensible Heat (TSH) or Leaving Dry Bulb (LDB) to Select an all Sensible Coil."
   Else

@@ -608,6 +608,7 @@ Public Class HWCoil
 
             ' A configuration error from RaDRaW ends the whole calculation at once. Callers must
             ' check bolConfigurationError before trusting LWT, capacity or pressure drops.
+            bolConfigurationError = clsRadRaw.ConfigurationError
             If clsRadRaw.ConfigurationError Then
                 strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
                 bolConfigurationError = clsRadRaw.ConfigurationError
@@ -1208,6 +1209,7 @@ setout:
     Public Sub Rating(Optional ByVal prinovioDataPath As String = "", Optional ByVal isDataPathRelative As Boolean = False, Optional ByVal isDebug As Boolean = False, Optional ByVal doExcludeRefprop As Boolean = False)
         Dim bolTest As Boolean
         Dim intMIGC As Short
+        bolSelectionError = False
 
         AssignToPhyClass()
 
@@ -1384,6 +1386,7 @@ setout:
         End If
         sngDesiredCircuitRatio = 0!
         strSelectionNotice = ""
+        bolSelectionError = False
 
         If sngDesiredQs <= 0 And sngDesiredLDB <= 0! Then
             strSelectionNotice = "You must enter Total Sensible Heat (TSH) or Leaving Dry Bulb (LDB) to Select a Heating Coil."
