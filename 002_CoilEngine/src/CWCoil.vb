@@ -603,6 +603,10 @@ Public Class CWCoil
     perfaQT += 1
     holdArea = GetTotalExternalArea(qtValue)
    Loop Until holdArea >= sngTotalExternalArea Or bolCapTooHigh = True
+   If bolCapTooHigh = True Then
+    qtValue = qtValue - 1
+    holdArea = GetTotalExternalArea(qtValue)
+   End If
   End If
   Do While holdArea >= sngTotalExternalArea
    perfaQT += 1

@@ -1158,16 +1158,24 @@ Public Class DXCoilBuzz
         Do
             qtValue = qtValue + 10
             someCount = someCount + 1
+            bolTooMuchRPD = False
             myoValue = GetTotalExternalArea(qtValue)
-        Loop Until myoValue >= sngTotalExternalArea Or bolCapTooHigh = True
-        If bolCapTooHigh = True Then
+        Loop Until myoValue >= sngTotalExternalArea Or bolCapTooHigh = True Or bolTooMuchRPD = True
+        If bolCapTooHigh = True Or bolTooMuchRPD = True Then
             qtValue = qtValue - 10
             someCount = 0
             Do
                 qtValue = qtValue + 1
                 someCount = someCount + 1
+                bolTooMuchRPD = False
                 myoValue = GetTotalExternalArea(qtValue)
-            Loop Until myoValue >= sngTotalExternalArea Or bolCapTooHigh = True
+            Loop Until myoValue >= sngTotalExternalArea Or bolCapTooHigh = True Or bolTooMuchRPD = True
+
+            If bolCapTooHigh = True Or bolTooMuchRPD = True Then
+                qtValue = qtValue - 1
+                bolTooMuchRPD = False
+                myoValue = GetTotalExternalArea(qtValue)
+            End If
         End If
         Do Until myoValue < sngTotalExternalArea
             someCount = someCount + 1

@@ -45,6 +45,10 @@ Partial Public Class PRINOVIO_CWCoil
 				i += 1
 				tempResult = GetTotalExternalArea(qtValue)
 			Loop Until tempResult >= sngTotalExternalArea Or bolCapTooHigh
+			If bolCapTooHigh Then
+				qtValue = qtValue - 1
+				tempResult = GetTotalExternalArea(qtValue)
+			End If
 		End If
 		Do While tempResult >= sngTotalExternalArea
 			i += 1
