@@ -23,13 +23,13 @@ Partial Public Class PRINOVIO_CWCoil
 
         '''' VARIABLES ----------------------------------------------------------------------------------------------
 
-        If String.IsNullOrEmpty(prinovioDataPath) = False Then
+        If String.IsNullOrEmpty(prinovioDataPath) = False AndAlso Not isDataPathRelative Then
             ' coilPRINOVIO is late bound, so each property name is resolved only at run time, and a
             ' misspelled name fails when the line runs.
             coilPRINOVIO.DataFilePath = prinovioDataPath
         Else
-            ' This branch runs only when prinovioDataPath is empty, so the path is the application base
-            ' directory alone.
+            ' This branch runs when prinovioDataPath is empty or relative, so the path is taken from the
+            ' application base directory.
             coilPRINOVIO.DataFilePath = AppDomain.CurrentDomain.BaseDirectory & prinovioDataPath
         End If
         WriteToDebugLog("DataFilePath = " & coilPRINOVIO.DataFilePath, False)

@@ -17,10 +17,10 @@ Partial Public Class PRINOVIO_HWCoil
 
         'this sets all the properties in the bravaTo class prior to calling the execute command
         Dim g As String
-        If Not String.IsNullOrEmpty(prinovioDataPath) Then
+        If Not String.IsNullOrEmpty(prinovioDataPath) AndAlso Not isDataPathRelative Then
             coilPRINOVIO.DataFilePath = prinovioDataPath
         Else
-            ' With no path given, the data folder is the application's base directory.
+            ' With no path given, or a relative one, the path is taken from the application's base directory.
             coilPRINOVIO.DataFilePath = System.AppDomain.CurrentDomain.BaseDirectory & prinovioDataPath     'This assumed the folder was a sibling of the .exe
         End If
 
