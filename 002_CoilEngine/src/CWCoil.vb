@@ -1914,7 +1914,7 @@ nofix:
     Case 50 To 59
      Mints = CSng(GlycolProp.LI(intGlycolPercentage, -36, -70))
     Case 60
-     Mints = -55
+     Mints = -70
     Case Else
    End Select
   Else
