@@ -436,14 +436,15 @@ Partial Public Class clsEvap
         End Get
         Set(value As String)
             Try
-                ' The path is stored before the reload. If the reload throws, the exception is
-                ' discarded and the new path stays.
+                ' The path is stored before the reload. If the reload throws, the path is cleared
+                ' so that the next set reloads, and the exception goes to the caller.
                 If mstrDataPathName <> value Then
                     mstrDataPathName = value
                     ReadDataFiles()
                 End If
             Catch ex As Exception
-
+                mstrDataPathName = ""
+                Throw
             End Try
         End Set
     End Property
@@ -1767,7 +1768,7 @@ Partial Public Class clsEvap
                 ihold = 0
                 For Each msg As String In mcolALLErrors
                     'Returns the total errors for the specified coil
-                    If Left(msg, 2) = Trim(Str(CoilIndex)) & ":" Or InStr(msg, ":") = 0 Then ihold += 1
+                    If Left(msg, Len(Trim(Str(CoilIndex)) & ":")) = Trim(Str(CoilIndex)) & ":" Or InStr(msg, ":") = 0 Then ihold += 1
                 Next
                 OutErrors_Count = ihold
             End If
@@ -1785,7 +1786,7 @@ Partial Public Class clsEvap
                 ihold = 0
                 For Each msg As String In mcolALLErrors
                     'Returns the total errors for the specified coil
-                    If Left(msg, 2) = CStr(Trim(Str(CoilIndex))) & ":" Or InStr(msg, ":") = 0 Then ihold += 1
+                    If Left(msg, Len(Trim(Str(CoilIndex)) & ":")) = CStr(Trim(Str(CoilIndex))) & ":" Or InStr(msg, ":") = 0 Then ihold += 1
                     If ihold = index Then
                         ' Returns the text after the first colon, which drops the "N:" tag.
                         Return (Mid(msg, InStr(msg, ":") + 1))
@@ -3392,8 +3393,8 @@ RateError:
                             mdblVtq90slip = 0
                             mdblVtq90 = 0
                             mdblMflux = 0
-                            ' A code above 20000 becomes the result, but the search continues.
-                            If intErr > 20000 Then DoSelection = intErr
+                            ' A code above 20000 stops the search and becomes the result.
+                            If intErr > 20000 Then Return intErr
                             If ntCheck <> intSpRows Then    'start over
                                 Exit For
                             End If

@@ -381,14 +381,15 @@ Partial Public Class clsFluid
         End Get
         Set(ByVal vData As String)
             Try
-                ' Files are reread only when the path really changes. Exceptions are dropped, and
-                ' the new path is kept even if the read fails.
+                ' Files are reread only when the path really changes. If the read fails, the path is
+                ' cleared so that the next set rereads, and the exception goes to the caller.
                 If mstrDataPathName <> vData Then
                     mstrDataPathName = vData
                     ReadDataFiles()
                 End If
             Catch ex As Exception
-                'do nothing
+                mstrDataPathName = ""
+                Throw
             End Try
 
         End Set
@@ -602,7 +603,7 @@ Partial Public Class clsFluid
         Get
 
             If (bNeedCircuits) Then
-                GetValidCircuits() 'If bNeedCircuits is true this also calculates the number of tubes
+                marrValidCircuits = GetValidCircuits() 'If bNeedCircuits is true this also calculates the number of tubes
             End If
 
             ' With no circuits there is nothing to split, so the drop count is forced to 0 and the
