@@ -65,6 +65,14 @@ Public Class RefrigerantCoilTests
     End Sub
 
     <Fact>
+    Public Sub DXRatingWithNoAllSensibleCircuit()
+        Dim c As DXCoilBuzz = NewDX(1)
+        c.FinH = 12 : c.EWB = 0
+        Assert.True(Threading.Tasks.Task.Run(Sub() c.Rating()).Wait(60000))
+        Assert.Equal("No ALL Sensible Circuits were found for this coil.", c.ValidCircuitNotice)
+    End Sub
+
+    <Fact>
     Public Sub CXRatingAndCircuitSplit()
         Dim c As CXCoilBuzz = NewCX()
         c.Rating()
@@ -90,5 +98,16 @@ Public Class RefrigerantCoilTests
         Assert.True(c.CoilDoesDuty)
         Assert.Equal(3S, c.NumRows)
         Assert.True(c.GetQT >= 150000)
+    End Sub
+
+    <Fact>
+    Public Sub CXSelectionKeepsRows()
+        Dim c As CXCoilBuzz = NewCX()
+        c.FinH = 24 : c.NumRows = 2 : c.FPI = 14 : c.DesiredQt = 104000
+        c.Selection()
+        Assert.True(c.CoilDoesDuty)
+        Assert.Equal(2S, c.NumRows)
+        Assert.True(c.FPI < 14)
+        Assert.True(c.GetQT >= 104000)
     End Sub
 End Class

@@ -53,6 +53,16 @@ Public Class WaterCoilTests
     End Sub
 
     <Fact>
+    Public Sub CWOneRowCircuiting()
+        Dim c As CWCoil = NewCW()
+        c.NumRows = 1
+        c.Rating()
+        ' one tube wide: one circuit per tube of the 16-tube face
+        Assert.Equal(1.0F, c.CircuitingInfo(1, 2))
+        Assert.Equal(16.0F, c.CircuitingInfo(1, 3))
+    End Sub
+
+    <Fact>
     Public Sub HWRating()
         Dim c As HWCoil = NewWaterCoil(Of HWCoil)("HW", 2, 60, 180, 10)
         c.Rating()
@@ -90,6 +100,18 @@ Public Class WaterCoilTests
     End Sub
 
     <Fact>
+    Public Sub BCRatingTwoBanks()
+        Dim one As BCCoil = NewBC()
+        one.Rating()
+        Dim two As BCCoil = NewBC()
+        two.CoilQty = 2 : two.CFM = 2000 : two.GPM = 6
+        two.Rating()
+        ' each bank takes half the air and water, so it heats the air as the single bank does
+        Assert.InRange(two.GetQT, 1.98F * one.GetQT, 2.02F * one.GetQT)
+        Assert.Equal(one.GetLDB, two.GetLDB, 1)
+    End Sub
+
+    <Fact>
     Public Sub BCSelection()
         Dim c As BCCoil = NewBC()
         c.FPI = 14 : c.RatingMode = False : c.DesiredLDB = 75 : c.DesiredMaxPD = 5
@@ -97,6 +119,27 @@ Public Class WaterCoilTests
         Assert.Equal(0, Len(c.SelectionNotice))
         Assert.True(c.CoilDoesDuty)
         Assert.True(c.GetLDB >= 75)
+    End Sub
+
+    <Fact>
+    Public Sub SelectionsWithDefaultPDLimit()
+        ' a desired maximum pressure drop of 0 means the engine's own limit
+        Dim cw As CWCoil = NewCW()
+        cw.NumRows = 2 : cw.FPI = 14 : cw.RatingMode = False : cw.DesiredQt = 100000 : cw.DesiredMaxPD = 0
+        cw.Selection()
+        Assert.Equal(0, Len(cw.SelectionNotice))
+        Assert.Equal(2S, cw.NumRows)
+        Assert.True(cw.GetQT >= 100000)
+        Dim hw As HWCoil = NewWaterCoil(Of HWCoil)("HW", 1, 60, 180, 10)
+        hw.FPI = 14 : hw.RatingMode = False : hw.DesiredLDB = 100 : hw.DesiredMaxPD = 0
+        hw.Selection()
+        Assert.Equal(0, Len(hw.SelectionNotice))
+        Assert.Equal(2S, hw.NumRows)
+        Dim bc As BCCoil = NewBC()
+        bc.FPI = 14 : bc.RatingMode = False : bc.DesiredLDB = 75 : bc.DesiredMaxPD = 0
+        bc.Selection()
+        Assert.Equal(0, Len(bc.SelectionNotice))
+        Assert.True(bc.CoilDoesDuty)
     End Sub
 
     Private Shared Function NewST() As STCoil
@@ -128,5 +171,13 @@ Public Class WaterCoilTests
         Assert.True(c.CoilDoesDuty)
         Assert.True(c.FPI < 14)
         Assert.True(c.GetLDB >= 50)
+    End Sub
+
+    <Fact>
+    Public Sub STSelectionPastRowLimit()
+        Dim c As STCoil = NewST()
+        c.NumRows = 3 : c.DesiredLDB = 300
+        c.Selection()
+        Assert.True(c.SelectionError)
     End Sub
 End Class
