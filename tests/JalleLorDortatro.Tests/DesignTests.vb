@@ -46,6 +46,23 @@ Public Class DesignTests
     End Sub
 
     <Fact>
+    Public Sub DraggingTheTopMarginMovesTheFieldsBelowIt()
+        Using form As New Form With {.Width = 1000, .Height = 1200}
+            Dim design As New Design With {.Report = ReportSample.Load(ReportSample.MainScript)}
+            form.Controls.Add(design)
+            design.DisplayedWidth = 850
+            design.DisplayedHeight = 1100
+            form.Show()
+            design.ResetDesignFields()
+            GetType(Design).GetField("mMode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(design, [Enum].DesignMode.MoveTopMargin)
+            Raise(design, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 400, 70, 0))
+            Assert.Equal(70, design.Report.TopMargin)
+            Assert.Equal(110, design.Fields.Single(Function(f) f.Text = "Inventory list").Top)
+            Assert.Equal(150, design.Report.PageBody.Groups(0).Top)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ValidationTextBoxKeepsOnlyNumbers()
         Using box As New JalleLor.Dortatro.Control.ValidationTextBox With {.NumericalOnly = True}
             box.Text = "12"

@@ -75,6 +75,8 @@ Public Class IniTests
             Assert.Equal(2000, Unit.CFM)
             Assert.Equal("12", Unit.RoofCurbSize)
             Assert.Equal("NONE", Unit.VFD)
+            Assert.Equal(0.0, Unit.Elevation)
+            Assert.Equal(0, Unit.NoOfPieces)
             Unit.FV = 450
             Assert.Equal(450, Unit.FV)
         Finally

@@ -17,7 +17,8 @@ My.Path = ""{0}/unit.ini""</Script>
     </DataSources>
     <Outputs>
       <Comment>Plan</Comment>
-      <Script>VAR.Width = Unit.Size.Width ' from the unit file
+      <Script>' note
+VAR.Width = Unit.Size.Width ' from the unit file
 My.File = ""{0}/plan.dxf""</Script>
       <DXFs>
         <Comment>Panels</Comment>
@@ -45,6 +46,21 @@ My.X = VAR.Count * 100</Script>
         <Script>My.X = VAR.Width / 2
 My.Value = ""Door "" &amp; Unit.Size.Type
 My.Alignment = MiddleCenter</Script>
+      </Texts>
+    </Outputs>
+    <Outputs>
+      <Comment>Rows</Comment>
+      <Script>My.File = ""{0}/rows.dxf""</Script>
+      <Inserts>
+        <Comment>Triangle</Comment>
+        <Condition>For I = 1 To 2
+For J = I To 2</Condition>
+        <Script>VAR.Count = 1
+My.X = VAR.Count * 100</Script>
+      </Inserts>
+      <Texts>
+        <Comment>Cut</Comment>
+        <Script>My.Value = Unit.Size.Type.SubString[1]</Script>
       </Texts>
     </Outputs>
   </Components>
@@ -86,6 +102,25 @@ My.Alignment = MiddleCenter</Script>
             Assert.EndsWith("EOF" & vbCrLf & "999" & vbCrLf & "extended" & vbCrLf, Drawing)
 
             Assert.Null(JalleLor.Dortatro.IO.SynthEngine.Instance.Run("Door.Elevation"))
+        Finally
+            File.Delete(LibraryFile)
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RunStartsInnerLoopsAtTheirNewFromAndCutsSubStrings()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "jalle-synth-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Dim LibraryFile As String = JalleLor.Dortatro.Utility.AppPath & "SynthEngine.xml"
+        File.WriteAllText(LibraryFile, String.Format(Library, Folder))
+        File.WriteAllText(Path.Combine(Folder, "unit.ini"), "[Size]" & vbCrLf & "Type=Wide" & vbCrLf)
+        Try
+            JalleLor.Dortatro.IO.SynthEngine.Instance.Reload()
+            Dim Output As JalleLor.Dortatro.IO.SynthEngine.Component.Output = JalleLor.Dortatro.IO.SynthEngine.Instance.Run("Door.Rows")
+            ' (1,1), (1,2) and (2,2): three passes.
+            Assert.Equal(300.0, Output.Inserts.Single().X)
+            Assert.Equal("ide", Output.Texts.Single().Value)
         Finally
             File.Delete(LibraryFile)
             Directory.Delete(Folder, True)
