@@ -16,6 +16,7 @@ Public Class InputChecks
         ' Airflow past the program's limit, then past 1600 fpm on the 24 x 48 face (8 sq ft).
         Typing("txInputCFM", "2000000", "txEDB", "CFM WARNING", "FACE VELOCITY WARNING")
         Run(Sub() Assert.Equal(8 * 1600 - 1, Number(Main.txInputCFM)))
+        Run(Sub() Assert.Equal("12,799", Main.txInputCFM.Text))
         Typing("txInputCFM", "4000", "txEDB")
         Run(Sub() Assert.Equal({"4,000", "500"}, {Main.txInputCFM.Text, Main.txFaceVel.Text}))
 
@@ -61,6 +62,15 @@ Public Class InputChecks
         PressRun("OUTSIDE SCOPE OF AHRI")
         Run(Sub()
                 Assert.InRange(Number(Main.txLDB), 45, 50)
+                Main.cbMode.SelectedIndex = 1
+            End Sub)
+
+        ' In Selection an emptied leaving wet bulb, or a lone point, reads 0.
+        Typing("txLWB", "", "txFluidPD")
+        Run(Sub() Assert.Equal("0", Main.txLWB.Text))
+        Typing("txLWB", ".", "txFluidPD")
+        Run(Sub()
+                Assert.Equal("0", Main.txLWB.Text)
                 Main.Close()
             End Sub)
     End Sub
@@ -89,6 +99,12 @@ Public Class InputChecks
                 Next
                 Assert.True(Takes(Main.cbFpi, "9"c))
                 Assert.False(Takes(Main.cbFpi, "x"c))
+                ' A second point is refused, unless it replaces the first.
+                Main.txEDB.Text = "75.5"
+                Main.txEDB.Select(0, 0)
+                Assert.False(Takes(Main.txEDB, "."c))
+                Main.txEDB.SelectAll()
+                Assert.True(Takes(Main.txEDB, "."c))
                 For Each box As Control In {Main.cbRows, Main.cbTubeDia, Main.cbCasing, Main.cbCircuting, Main.cbTubeSurface}
                     Assert.False(Takes(box, "4"c))
                 Next
