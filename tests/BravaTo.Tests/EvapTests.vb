@@ -50,6 +50,28 @@ Public Class EvapTests
     End Sub
 
     <Fact>
+    Public Sub HeaderTemperatureLoss_IsTheSaturationDropAcrossTheHeader()
+        Dim c = NewEvap("R")
+        Assert.Equal(0, c.Execute())
+        Dim f As New BravaTo.clsNISTFluid
+        f.FluidName = "R410A.MIX"
+        Dim Expected As Double = f.VaporSatTemperature(f.VaporSatPressure(45) + c.OutHdrPressLoss(0)) - 45
+        Assert.Equal(Expected, c.OutHdrTempLoss(0), 2)
+    End Sub
+
+    <Fact>
+    Public Sub HeaderSize_UnknownConnectionEndsAndALargeCoilFallsBackToTheLargest()
+        Dim c = NewEvap("R")
+        c.ConnectionSize = "NONE"
+        Dim Rated = Threading.Tasks.Task.Run(Function() c.Execute())
+        Assert.True(Rated.Wait(60000))
+        Assert.Equal(17019, Rated.Result)
+        c = NewEvap("R")
+        c.FinHeight = 72 : c.FinLength = 180 : c.Rows = 6 : c.Circuits = 48 : c.CFM = 45000
+        Assert.Equal(0, c.Execute())
+    End Sub
+
+    <Fact>
     Public Sub SplitCircuits_RatesEachSplitAndSumsThem()
         Dim c = NewEvap("C")
         c.CircuitSplit(1) = "U04"

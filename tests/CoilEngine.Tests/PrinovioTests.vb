@@ -131,6 +131,24 @@ Public Class PrinovioTests
     End Sub
 
     <Fact>
+    Public Sub DXRatingWithNoAllSensibleCircuit()
+        Dim c As PRINOVIO_DXCoilBuzz = NewDX(3)
+        c.FinH = 12 : c.EWB = 0 : c.DesiredQs = 50000
+        Assert.True(Threading.Tasks.Task.Run(Sub() c.Rating("", True)).Wait(60000))
+        Assert.Equal("No ALL Sensible Circuits were found for this coil.", c.ValidCircuitNotice)
+        Assert.Equal(45.0F, c.EWB)
+    End Sub
+
+    <Fact>
+    Public Sub DXRatingAtAChosenCircuitRatio()
+        Dim c As PRINOVIO_DXCoilBuzz = NewDX(3)
+        c.ReturnAllGoodCircuits = True : c.DesiredCircuitRatio = 0.1234
+        c.Rating("", True)
+        Assert.InRange(c.GetQT, 105000.0F, 125000.0F)
+        Assert.Equal(4.0F, c.NumberOfCircuits)
+    End Sub
+
+    <Fact>
     Public Sub DXSelection()
         Dim c As PRINOVIO_DXCoilBuzz = NewDX(2)
         c.FPI = 14 : c.DesiredQt = 100000
@@ -139,6 +157,15 @@ Public Class PrinovioTests
         Assert.False(c.ConfigurationError)
         Assert.True(c.NumRows >= 3)
         Assert.True(c.GetQT >= 100000)
+    End Sub
+
+    <Fact>
+    Public Sub DXSelectionPastTheRowLimit()
+        Dim c As PRINOVIO_DXCoilBuzz = NewDX(2)
+        c.FPI = 14 : c.DesiredQt = 3000000
+        Assert.True(Threading.Tasks.Task.Run(Sub() c.Selection("", True)).Wait(60000))
+        Assert.True(c.ConfigurationError)
+        Assert.True(c.SelectionError)
     End Sub
 
     <Fact>
