@@ -13,6 +13,11 @@ Public Class InputChecks
         Typing("txEDB", "78", "txElevation")
         Run(Sub() Assert.Equal("78", Main.txEDB.Text))
 
+        ' Quantity is held to 1 to 20 coils, however large the number typed.
+        Typing("txQuantity", "40000", "txEDB")
+        Run(Sub() Assert.Equal("20", Main.txQuantity.Text))
+        Typing("txQuantity", "1", "txEDB")
+
         ' Airflow past the program's limit, then past 1600 fpm on the 24 x 48 face (8 sq ft).
         Typing("txInputCFM", "2000000", "txEDB", "CFM WARNING", "FACE VELOCITY WARNING")
         Run(Sub() Assert.Equal(8 * 1600 - 1, Number(Main.txInputCFM)))

@@ -155,7 +155,8 @@ Public Class JobFileJobs
 
     ''' <summary>
     ''' The default job is kept, and so is the last saved coil of all: here the only one left once
-    ''' the default row is gone (as in a database brought in from elsewhere).
+    ''' the default row is gone (as in a database brought in from elsewhere), and the last job
+    ''' however many coils it holds.
     ''' </summary>
     <Fact>
     Public Sub RefusesToDeleteTheDefaultJobOrTheLastSavedCoil()
@@ -179,8 +180,20 @@ Public Class JobFileJobs
                Reply("Remove Entire Job?", DialogResult.Yes), Refusal("The default coil or job cannot be deleted!"),
                Reply("Remove Individual Coil?", DialogResult.Yes), Refusal("The last coil or job cannot be deleted!"),
                Reply("Remove Entire Job?", DialogResult.Yes), Refusal("The last coil or job cannot be deleted!"))
+        Run(Sub() Assert.Equal({"AHU-10"}, Saved("Last job").Keys))
+
+        ' With a second coil the job still holds every row, and is kept whole.
+        SaveCoil("Last job", "AHU-11")
+        Answer(Sub() Main.DeleteJobsToolStripMenuItem.PerformClick(),
+               Sub(form As Form)
+                   Dim files As JobTagDelete = Assert.IsType(Of JobTagDelete)(form)
+                   Pick(files.JobList, "Last job")
+                   Release(files.Delete)
+                   Release(files.Return_Renamed)
+               End Sub,
+               Reply("Remove Entire Job?", DialogResult.Yes), Refusal("The last coil or job cannot be deleted!"))
         Run(Sub()
-                Assert.Equal({"AHU-10"}, Saved("Last job").Keys)
+                Assert.Equal(2, Saved("Last job").Count)
                 Main.Close()
             End Sub)
     End Sub

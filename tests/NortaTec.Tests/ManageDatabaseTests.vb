@@ -98,6 +98,30 @@ Public Class ManageDatabaseJobs
     End Sub
 
     <Fact>
+    Public Sub AnImportThatCannotCopyIsReportedAndKeepsTheDatabase()
+        Dim other As String = StartFresh()
+        SaveCoil("Import job", "AHU-24")
+        Run(Sub() Main.Close())
+        Dim source As String = Path.Combine(Path.GetTempPath(), "nortatec-import-" & Guid.NewGuid.ToString("N") & ".mdb")
+        File.Copy(Path.Combine(other, "NortaTec.mdb"), source)
+        Dim data As String = StartFresh()
+        ' The chosen file is gone by the time the copy is made.
+        Manage(Function(manage) manage.ButtonImportDatabase,
+               FileNamed(source),
+               Sub(box As Form)
+                   Assert.Equal("Overwrite Jobs Database", box.Text)
+                   File.Delete(source)
+                   box.DialogResult = DialogResult.OK
+               End Sub,
+               Sub(box As Form)
+                   Assert.Equal("Database Import Error", box.Text)
+                   Assert.Equal({"default"}, Jobs(Path.Combine(data, "NortaTec.mdb")))
+                   box.DialogResult = DialogResult.OK
+               End Sub)
+        Run(Sub() Main.Close())
+    End Sub
+
+    <Fact>
     Public Sub RecreatesAnEmptyDatabase()
         Dim data As String = StartFresh()
         SaveCoil("Recreate job", "AHU-22")
