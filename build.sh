@@ -7,15 +7,15 @@ cd "$(dirname "$0")"
 
 # Parts in build order (a part joins as soon as it compiles).
 PARTS=(
-  003_MelneNia/src/MelneNia.csproj
+  MelneNia/src/MelneNia.csproj
   stubs/Outlook/Outlook.vbproj
   stubs/IWshRuntimeLibrary/IWshRuntimeLibrary.vbproj
   stubs/Synthesis/Synthesis.vbproj
   stubs/DAO/DAO.vbproj
-  005_BravaTo/src/BravaTo.vbproj
-  002_CoilEngine/src/CoilEngine.vbproj
-  004_JalleLorDortatro/src/JalleLorDortatro.vbproj
-  001_NortaTec/src/NortaTec.vbproj
+  BravaTo/src/BravaTo.vbproj
+  CoilEngine/src/CoilEngine.vbproj
+  JalleLorDortatro/src/JalleLorDortatro.vbproj
+  NortaTec/src/NortaTec.vbproj
 )
 TESTS=(
   tests/MelneNia.Tests/MelneNia.Tests.csproj

@@ -1,7 +1,7 @@
 ' Stand-in for clsNISTFluid, BravaTo's wrapper of NIST REFPROP (refprop.dll, native Windows, not
 ' available here). Refrigerants answer from the managed property core in RefProps.vb (the same
 ' core as CoilEngine's Nist7); water (FluidNumber -1) answers from clsBrine's water polynomials.
-' Linked into 005_BravaTo/src/BravaTo.vbproj together with RefProps.vb.
+' Linked into BravaTo/src/BravaTo.vbproj together with RefProps.vb.
 ' Units: °F, psia, Btu/lb, Btu/(lb °F), lb/ft³, lb/(ft h), Btu/(h ft °F).
 
 ''' <summary>
