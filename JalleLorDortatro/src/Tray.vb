@@ -128,22 +128,22 @@ Public Class Tray
 				If Log = True Then
 					Using LogWriter As New System.IO.StreamWriter(mLogFile, True)
 
-					Select Case Type
-						Case MessageType.Error
-							LogWriter.WriteLine(("====== Error ====== " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
-						Case MessageType.Information
-							LogWriter.WriteLine(("=== Information === " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
-						Case MessageType.Warning
-							LogWriter.WriteLine(("===== Warning ===== " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
-						Case Else
-							LogWriter.WriteLine(("===== Message ===== " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
-					End Select
+						Select Case Type
+							Case MessageType.Error
+								LogWriter.WriteLine(("====== Error ====== " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
+							Case MessageType.Information
+								LogWriter.WriteLine(("=== Information === " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
+							Case MessageType.Warning
+								LogWriter.WriteLine(("===== Warning ===== " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
+							Case Else
+								LogWriter.WriteLine(("===== Message ===== " & Now.Month & " " & Now.Day & " " & Now.Year & " " & Now.ToLongTimeString).Replace(vbLf, vbCrLf))
+						End Select
 
-					LogWriter.WriteLine(Title.Replace(vbLf, vbCrLf))
-					LogWriter.WriteLine(Text.Replace(vbLf, vbCrLf))
-					' WriteLine(vbCrLf) ends each entry with two empty lines.
-					LogWriter.WriteLine(vbCrLf)
-					LogWriter.Close()
+						LogWriter.WriteLine(Title.Replace(vbLf, vbCrLf))
+						LogWriter.WriteLine(Text.Replace(vbLf, vbCrLf))
+						' WriteLine(vbCrLf) ends each entry with two empty lines.
+						LogWriter.WriteLine(vbCrLf)
+						LogWriter.Close()
 					End Using
 				End If
 			Catch : End Try
