@@ -198,24 +198,8 @@ Partial Module Coil_General
                 ACD.Cir = rsTemp.Fields("Cir").Value
                 ACD.CIRLoad = rsTemp.Fields("CIRLoad").Value
                 ACD.Note(1) = rsTemp.Fields("Note1").Value
-                ' Note2 may hold a short marker, and only the first matching test runs. The AHRI
-                ' marker must match exactly after trimming. The other three only need to appear
-                ' somewhere in the text. Replace swaps the marker for the full sentence and keeps
-                ' any surrounding text.
-                If rsTemp.Fields("Note2").Value.ToString.Trim = "Certified in accordance with the AHRI Forced-Circulation" Then
-                    ACD.Note(2) = "Certified in accordance with the AHRI Forced-Circulation Air-Cooling and Air-Heating Coils Certification Program which is based on AHRI Standard 410 within the Range of Standard Rating Conditions listed in Table 1 of the Standard.  Certified units may be found in the AHRI Directory at www.ahridirectory.org."
-                ElseIf rsTemp.Fields("Note2").Value.ToString.Trim.Contains("Dehumidifying coils with f") Then
-                    ACD.Note(2) = Replace(rsTemp.Fields("Note2").Value.ToString.Trim, "Dehumidifying coils with f", "Dehumidifying coils with fins taller than 60"" may experience moisture carryover.")
-                ElseIf rsTemp.Fields("Note2").Value.ToString.Trim.Contains("Refrigerant Pressure Drop") Then
-                    ' DP is assigned above, so this step must stay after it. The stored marker
-                    ' grows into a message that carries the current value: DP 9.5 gives
-                    ' "Refrigerant Pressure Drop of 9.5 psi is outside the range of 2-8 psi...".
-                    ACD.Note(2) = Replace(rsTemp.Fields("Note2").Value.ToString.Trim, "Refrigerant Pressure Drop", "Refrigerant Pressure Drop of " & CStr(ACD.DP) & " psi is outside the range of 2-8 psi recommended for application.  Consult Factory to change selection to meet criteria.")
-                ElseIf rsTemp.Fields("Note2").Value.ToString.Trim.Contains("Coils marked for use with") Then
-                    ACD.Note(2) = Replace(rsTemp.Fields("Note2").Value.ToString.Trim, "Coils marked for use with", "Coils marked for use with A2L refrigerants are provided only as like for like replacement parts in equipment designed for use with A2L refrigerants. See coil IOM for additional details.")
-                Else
-                    ACD.Note(2) = rsTemp.Fields("Note2").Value
-                End If
+                ' DP is assigned above, so this step must stay after it.
+                ACD.Note(2) = ExpandNote2(rsTemp.Fields("Note2").Value)
                 ACD.Note(3) = rsTemp.Fields("Note3").Value
                 ACD.Note(4) = rsTemp.Fields("Note4").Value
                 ACD.Note(5) = rsTemp.Fields("Note5").Value
@@ -387,22 +371,7 @@ Partial Module Coil_General
                 ACD.Cir = PrintBatchTb.Fields("Cir").Value
                 ACD.CIRLoad = PrintBatchTb.Fields("CIRLoad").Value
                 ACD.Note(1) = PrintBatchTb.Fields("Note1").Value
-                ACD.Note(2) = PrintBatchTb.Fields("Note2").Value
-                ' ACD.Note(2) already holds the raw text. Only an exact match after trimming is
-                ' replaced by the full certification text.
-                If ACD.Note(2).Trim = "Certified in accordance with the AHRI Forced-Circulation" Then
-                    ACD.Note(2) = "Certified in accordance with the AHRI Forced-Circulation Air-Cooling and Air-Heating Coils Certification Program which is based on AHRI Standard 410 within the Range of Standard Rating Conditions listed in Table 1 of the Standard.  Certified units may be found in the AHRI Directory at www.ahridirectory.org."
-                End If
-                ' This is a separate If, not an ElseIf, so it is tested after the AHRI check. It
-                ' rebuilds the text from the raw field, not from ACD.Note(2). The pressure drop
-                ' and A2L markers are expanded the same way as in the edit branch.
-                If ACD.Note(2).Trim.Contains("Dehumidifying coils with f") Then
-                    ACD.Note(2) = Replace(PrintBatchTb.Fields("Note2").Value.ToString.Trim, "Dehumidifying coils with f", "Dehumidifying coils with fins taller than 60"" may experience moisture carryover.")
-                ElseIf ACD.Note(2).Trim.Contains("Refrigerant Pressure Drop") Then
-                    ACD.Note(2) = Replace(PrintBatchTb.Fields("Note2").Value.ToString.Trim, "Refrigerant Pressure Drop", "Refrigerant Pressure Drop of " & CStr(ACD.DP) & " psi is outside the range of 2-8 psi recommended for application.  Consult Factory to change selection to meet criteria.")
-                ElseIf ACD.Note(2).Trim.Contains("Coils marked for use with") Then
-                    ACD.Note(2) = Replace(PrintBatchTb.Fields("Note2").Value.ToString.Trim, "Coils marked for use with", "Coils marked for use with A2L refrigerants are provided only as like for like replacement parts in equipment designed for use with A2L refrigerants. See coil IOM for additional details.")
-                End If
+                ACD.Note(2) = ExpandNote2(PrintBatchTb.Fields("Note2").Value)
                 ACD.Note(3) = PrintBatchTb.Fields("Note3").Value
                 ACD.Note(4) = PrintBatchTb.Fields("Note4").Value
                 ACD.Note(5) = PrintBatchTb.Fields("Note5").Value
@@ -459,5 +428,25 @@ Partial Module Coil_General
         End Try
 
     End Sub
-    
+
+    ''' <summary>
+    ''' Note2 may hold a short marker, and only the first matching test runs. The AHRI marker must
+    ''' match exactly after trimming. The other three only need to appear somewhere in the text.
+    ''' Replace swaps the marker for the full sentence and keeps any surrounding text. The pressure
+    ''' drop message carries the current ACD.DP: DP 9.5 gives "Refrigerant Pressure Drop of 9.5 psi
+    ''' is outside the range of 2-8 psi...". Any other text is returned as stored.
+    ''' </summary>
+    Private Function ExpandNote2(ByVal Stored As String) As String
+        If Stored.Trim = "Certified in accordance with the AHRI Forced-Circulation" Then
+            Return "Certified in accordance with the AHRI Forced-Circulation Air-Cooling and Air-Heating Coils Certification Program which is based on AHRI Standard 410 within the Range of Standard Rating Conditions listed in Table 1 of the Standard.  Certified units may be found in the AHRI Directory at www.ahridirectory.org."
+        ElseIf Stored.Trim.Contains("Dehumidifying coils with f") Then
+            Return Replace(Stored.Trim, "Dehumidifying coils with f", "Dehumidifying coils with fins taller than 60"" may experience moisture carryover.")
+        ElseIf Stored.Trim.Contains("Refrigerant Pressure Drop") Then
+            Return Replace(Stored.Trim, "Refrigerant Pressure Drop", "Refrigerant Pressure Drop of " & CStr(ACD.DP) & " psi is outside the range of 2-8 psi recommended for application.  Consult Factory to change selection to meet criteria.")
+        ElseIf Stored.Trim.Contains("Coils marked for use with") Then
+            Return Replace(Stored.Trim, "Coils marked for use with", "Coils marked for use with A2L refrigerants are provided only as like for like replacement parts in equipment designed for use with A2L refrigerants. See coil IOM for additional details.")
+        End If
+        Return Stored
+    End Function
+
 End Module
