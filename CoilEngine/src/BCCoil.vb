@@ -407,7 +407,7 @@ Public Class BCCoil
 
 
         dblRaD = clsRadRaw.RaD
-        bolConfigurationError = clsRadRaw.ConfigurationError
+        bolConfigurationError = False
         If clsRadRaw.ConfigurationError Then
             strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
             bolConfigurationError = clsRadRaw.ConfigurationError

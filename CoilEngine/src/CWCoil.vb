@@ -330,7 +330,7 @@ Public Class CWCoil
   dblRaD = clsRadRaw.RaD
   dblRaW = clsRadRaw.RaW
   ' On a configuration error, mass flow is not set, and GetCapacity stops right after this.
-  bolConfigurationError = clsRadRaw.ConfigurationError
+  bolConfigurationError = False
   If clsRadRaw.ConfigurationError Then
    strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
    bolConfigurationError = clsRadRaw.ConfigurationError

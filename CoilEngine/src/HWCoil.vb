@@ -608,7 +608,7 @@ Public Class HWCoil
 
             ' A configuration error from RaDRaW ends the whole calculation at once. Callers must
             ' check bolConfigurationError before trusting LWT, capacity or pressure drops.
-            bolConfigurationError = clsRadRaw.ConfigurationError
+            bolConfigurationError = False
             If clsRadRaw.ConfigurationError Then
                 strConfigurationErrorDescription = clsRadRaw.ConfigurationErrorDescription
                 bolConfigurationError = clsRadRaw.ConfigurationError
