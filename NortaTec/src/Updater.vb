@@ -4,14 +4,14 @@ Imports System.Net
 Imports System.Environment
 
 Public Class Updater
-    Public ReadOnly appInstallerPath As String = "http://updates.example/apps/coilselection/dortatro/CoilSelectionMSIX.appinstaller"
-    Public ReadOnly appDownloadLink As String = "http://updates.example/apps/coilselection/dortatro/index.html" 'The Link to go the the download page
-    Public ReadOnly appDalnoViaInstallerPath As String = "http://updates.example/apps/coilselection/dalnovia/DalnoViaMSIX.appinstaller"
+    Public ReadOnly appInstallerPath As String = "https://updates.example/apps/coilselection/dortatro/CoilSelectionMSIX.appinstaller"
+    Public ReadOnly appDownloadLink As String = "https://updates.example/apps/coilselection/dortatro/index.html" 'The Link to go the the download page
+    Public ReadOnly appDalnoViaInstallerPath As String = "https://updates.example/apps/coilselection/dalnovia/DalnoViaMSIX.appinstaller"
     Public ReadOnly appDalnoViaDownloadLink As String = "https://www.partner.example/rating-selection-program" 'The Link to go the the download page
-    Public ReadOnly appTestInstallerPath As String = "http://updates.example/apps/coilselection/test/TestCoilSelectionMSIX.appinstaller" 'This is the file the coil selection software uses to download and update the program
-    Public ReadOnly appTestDownloadLink As String = "http://updates.example/apps/coilselection/test/index.html" 'The Link to go the the download page
-    Public ReadOnly appTELVINIAInstallerPath As String = "http://updates.example/apps/coilselection/telvinia/TELVINIACoilSelectionMSIX.appinstaller" 'This is the file the coil selection software uses to download and update the program
-    Public ReadOnly appTELVINIADownloadLink As String = "http://updates.example/apps/coilselection/telvinia/index.html" 'The Link to go the the download page
+    Public ReadOnly appTestInstallerPath As String = "https://updates.example/apps/coilselection/test/TestCoilSelectionMSIX.appinstaller" 'This is the file the coil selection software uses to download and update the program
+    Public ReadOnly appTestDownloadLink As String = "https://updates.example/apps/coilselection/test/index.html" 'The Link to go the the download page
+    Public ReadOnly appTELVINIAInstallerPath As String = "https://updates.example/apps/coilselection/telvinia/TELVINIACoilSelectionMSIX.appinstaller" 'This is the file the coil selection software uses to download and update the program
+    Public ReadOnly appTELVINIADownloadLink As String = "https://updates.example/apps/coilselection/telvinia/index.html" 'The Link to go the the download page
     Public ReadOnly programDataPath As String = "\Dortatro\CoilSelection\".Replace("\"c, Path.DirectorySeparatorChar) 'The path that the installers are to be copied to
 
     'The code is made to be modular, so new companies can be added as identified, simply add the text, the path, a new entry in UpdateCompany enum, and update all IF statements as needed

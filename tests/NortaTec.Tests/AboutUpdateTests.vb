@@ -118,8 +118,8 @@ Public Class HelpMenuJobs
     End Sub
 
     ''' <summary>
-    ''' The update host is this machine (tests/setup.sh maps it to 127.0.0.1), served here from a
-    ''' folder that holds the build's .appinstaller.
+    ''' The update host is this machine (tests/setup.sh maps it to 127.0.0.1 and makes its
+    ''' certificate), served here over HTTPS from a folder that holds the build's .appinstaller.
     ''' </summary>
     <Fact>
     Public Sub CheckForUpdateReportsANewerAndAnEqualVersion()
@@ -127,12 +127,14 @@ Public Class HelpMenuJobs
         Dim folder As String = Path.Combine(site, "apps", "coilselection", "dortatro")
         Directory.CreateDirectory(folder)
         Dim installer As String = Path.Combine(folder, "CoilSelectionMSIX.appinstaller")
-        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server 80 --bind 127.0.0.1 --directory " & site) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim script As String = "import http.server, ssl, functools; c = ssl.SSLContext(ssl.PROTOCOL_TLS_SERVER); c.load_cert_chain('/usr/local/share/ca-certificates/updates-example.crt', '/etc/ssl/private/updates-example.key'); " &
+                               "s = http.server.HTTPServer(('127.0.0.1', 443), functools.partial(http.server.SimpleHTTPRequestHandler, directory='" & site & "')); s.socket = c.wrap_socket(s.socket, server_side=True); s.serve_forever()"
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-c """ & script & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Try
             Dim ready As Boolean = False
             For tries As Integer = 1 To 50
                 Try
-                    Using client As New Net.Sockets.TcpClient("127.0.0.1", 80)
+                    Using client As New Net.Sockets.TcpClient("127.0.0.1", 443)
                         ready = True
                     End Using
                     Exit For
@@ -140,7 +142,7 @@ Public Class HelpMenuJobs
                     Threading.Thread.Sleep(100)
                 End Try
             Next
-            Assert.True(ready, "No HTTP server on 127.0.0.1:80")
+            Assert.True(ready, "No HTTPS server on 127.0.0.1:443")
 
             StartFresh()
             Dim v As Version = ProgramVersion
@@ -157,8 +159,8 @@ Public Class HelpMenuJobs
 
     Private Shared Function AppInstaller(version As Version) As String
         Return "<?xml version=""1.0"" encoding=""utf-8""?>" & vbLf &
-               "<AppInstaller xmlns=""http://schemas.microsoft.com/appx/appinstaller/2018"" Version=""" & version.ToString & """ Uri=""http://updates.example/apps/coilselection/dortatro/CoilSelectionMSIX.appinstaller"">" & vbLf &
-               "  <MainBundle Name=""CoilSelection"" Version=""" & version.ToString & """ Uri=""http://updates.example/apps/coilselection/dortatro/CoilSelection.msixbundle"" />" & vbLf &
+               "<AppInstaller xmlns=""http://schemas.microsoft.com/appx/appinstaller/2018"" Version=""" & version.ToString & """ Uri=""https://updates.example/apps/coilselection/dortatro/CoilSelectionMSIX.appinstaller"">" & vbLf &
+               "  <MainBundle Name=""CoilSelection"" Version=""" & version.ToString & """ Uri=""https://updates.example/apps/coilselection/dortatro/CoilSelection.msixbundle"" />" & vbLf &
                "</AppInstaller>"
     End Function
 
