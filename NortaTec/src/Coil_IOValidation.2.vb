@@ -485,8 +485,9 @@ Partial Module Coil_IOValidation
 
         Catch ex As Exception
 
-            ' The exception is not rethrown. Once the dialog closes, SaveData returns as if the
-            ' save had worked, so a caller cannot detect the failure from the call. Assigning with
+            ' Once the dialog closes, a TempCoils save returns, as that record is committed here
+            ' or not at all. For the other recordsets the exception goes on to the caller, whose
+            ' Update would otherwise commit the partly filled record. Assigning with
             ' = clears any report left from an earlier failure before the lines below append to
             ' it. Errors raised while this report is being built are not handled in SaveData and
             ' go to its caller.
@@ -702,6 +703,7 @@ Partial Module Coil_IOValidation
             FormError.TextBoxErrorMessage.Text &= Environment.NewLine + "Database Note7: " & rs.Fields("Note7").Value
             FormError.TextBoxErrorMessage.Text += Environment.NewLine + "System Note7: " & Trim(ACD.Note(7))
             FormError.ShowDialog()
+            If InStr(rs.Name, "TempCoils") = 0 Then Throw
         End Try
 
 

@@ -204,6 +204,11 @@ Public Class HelpMenuJobs
     <Fact>
     Public Sub AFailedSaveShowsTheErrorReport()
         StartFresh()
+        Run(Sub()
+                Main.txJobName.Text = "FAILED SAVE"
+                Main.cbCoilTag.Text = "AHU-1"
+                SaveData(rsTemp, Main)
+            End Sub)
         ' The coil tag column holds 20 characters.
         Dim tag As New String("T"c, 25)
         Run(Sub() Main.cbCoilTag.Text = tag)
@@ -215,7 +220,10 @@ Public Class HelpMenuJobs
                    Assert.Contains("System CoilTag: " & tag, report)
                    form.Close()
                End Sub)
+        ' Saved to the job, the failure is reported again and no part of the coil is stored.
+        Answer(Sub() SaveDataToCoilJobs(Main), Sub(form As Form) Assert.IsType(Of FormError)(form).Close(), Reply("Database Error", DialogResult.OK))
         Run(Sub()
+                Assert.Equal(0, Coildb.OpenRecordset("SELECT * FROM CoilJobs WHERE JobName = 'FAILED SAVE'").RecordCount)
                 Main.cbCoilTag.Text = "-"
                 Main.Close()
             End Sub)
