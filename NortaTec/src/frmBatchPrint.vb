@@ -260,6 +260,12 @@ Friend Class frmBatchPrint
                 .Save()
             End With
 
+        Else
+            ' A cancelled print keeps the list but, as PrintingDone does, clears the sort numbers
+            ' and restores the batch flag.
+            PrintBatchTb.Close()
+            Coildb.Execute("UPDATE PrintBatch SET SortIndex = 0")
+            bolBatchPrinting = bolTemp
         End If
 
     End Sub

@@ -164,7 +164,8 @@ Public Class PrintJobs
 
     ''' <summary>
     ''' File > Print Batch prints, of the queued coils, the print list's, in its order: here the
-    ''' third, then the first; the order numbers are cleared for the next batch.
+    ''' third, then the first; the order numbers are cleared for the next batch, as they are when
+    ''' the print dialog is cancelled.
     ''' </summary>
     <Fact>
     Public Sub QueuesCoilsAndPrintsTheBatchInTheListsOrder()
@@ -175,6 +176,12 @@ Public Class PrintJobs
                Sub(form As Form)
                    Dim batch As frmBatchPrint = Assert.IsType(Of frmBatchPrint)(form)
                    Assert.Equal("Batch Printing", batch.Text)
+                   Pick(batch.TagList, "AHU-12")
+                   Release(batch.InsertTag)
+                   Release(batch.PrintAllCoils)
+                   Assert.Equal(0, Coildb.OpenRecordset("SELECT * FROM PrintBatch WHERE SortIndex > 0").RecordCount)
+                   Assert.False(bolBatchPrinting)
+                   Release(batch.RemoveAllTags)
                    Pick(batch.TagList, "AHU-13")
                    Release(batch.InsertTag)
                    Pick(batch.TagList, "AHU-11")
@@ -184,6 +191,7 @@ Public Class PrintJobs
                    Assert.Equal(0, Coildb.OpenRecordset("SELECT * FROM PrintBatch WHERE SortIndex > 0").RecordCount)
                    Release(batch.Return_Renamed)
                End Sub,
+               Sub(dialog As Form) dialog.Close(),
                PrintOK)
         AssertPrinted(job, "AHU-13", "AHU-11")
         Run(Sub()
