@@ -162,7 +162,7 @@ Partial Class MainFrm
     ''' Marshal.GetLastWin32Error gives the Windows error code. The call changes the default printer
     ''' for the current Windows user, which other programs see as well.
     ''' </summary>
-    Public Declare Ansi Function SetDefaultPrinter Lib "winspool.drv" Alias "SetDefaultPrinterA" (ByRef pszPrinter As String) As Boolean
+    Public Declare Ansi Function SetDefaultPrinter Lib "winspool.drv" Alias "SetDefaultPrinterA" (ByVal pszPrinter As String) As Boolean
 
 #End Region
 
