@@ -53,12 +53,15 @@ Public Class NetworkTests
             Dim Ftp As New JalleLor.Dortatro.IO.FTP("127.0.0.1", ".", "coil", "secret", Port)
             Dim LoggedIn As New ManualResetEvent(False), Listed As New ManualResetEvent(False), Done As New AutoResetEvent(False)
             Dim Names() As String = Nothing
+            Dim Watch = Sub(Client As JalleLor.Dortatro.IO.FTP)
+                            AddHandler Client.File_List, Sub(Message() As String)
+                                                             Names = Message
+                                                             Listed.Set()
+                                                         End Sub
+                            AddHandler Client.Transfer_Complete, Sub(Message As String) Done.Set()
+                        End Sub
             AddHandler Ftp.LoggedIn, Sub() LoggedIn.Set()
-            AddHandler Ftp.File_List, Sub(Message() As String)
-                                          Names = Message
-                                          Listed.Set()
-                                      End Sub
-            AddHandler Ftp.Transfer_Complete, Sub(Message As String) Done.Set()
+            Watch(Ftp)
 
             Ftp.Connect()
             Assert.True(LoggedIn.WaitOne(10000), "no login")
@@ -78,6 +81,25 @@ Public Class NetworkTests
             Next
             Assert.Equal("sent by ftp", File.ReadAllText(Path.Combine(Root, "upload.txt")))
             Ftp.CloseConnection()
+
+            ' A new client's first call, made before its login, runs after it and the change to its
+            ' folder; a listing queued behind a download before the download has started runs after it.
+            Directory.CreateDirectory(Path.Combine(Root, "sub"))
+            File.WriteAllBytes(Path.Combine(Root, "sub", "inner.bin"), Remote)
+            Dim First As New JalleLor.Dortatro.IO.FTP("127.0.0.1", "sub", "coil", "secret", Port)
+            Watch(First)
+            Listed.Reset()
+            First.GetFileList()
+            Assert.True(Listed.WaitOne(10000), "no file list before login")
+            Assert.Contains(Names, Function(N) N.Trim().EndsWith(" inner.bin"))
+            Listed.Reset()
+            First.DownloadFile("inner.bin", Path.Combine(Local, "first.bin"))
+            First.GetFileList()
+            Assert.True(Done.WaitOne(10000), "no download")
+            Assert.Equal(Remote, File.ReadAllBytes(Path.Combine(Local, "first.bin")))
+            Assert.True(Listed.WaitOne(10000), "no file list after the download")
+            Assert.Contains(Names, Function(N) N.Trim().EndsWith(" inner.bin"))
+            First.CloseConnection()
         Finally
             Server.Kill()
             Directory.Delete(Root, True)

@@ -322,11 +322,11 @@ Public Class FTP
         If mLoggedIn = False Then Me.Connect()
         SendCommand("RMD " & sDirName) 'Remove Directory
     End Sub
-    Public Sub ChangeDirectory(ByVal sDirName As String)
+    Public Sub ChangeDirectory(ByVal sDirName As String, Optional ByVal bFirst As Boolean = False)
         'This Sub is asking to change the directory
         If sDirName.Equals(".") Then Exit Sub
         If mLoggedIn = False Then Me.Connect()
-        SendCommand("CWD " & sDirName) 'Change My Working Directory
+        SendCommand("CWD " & sDirName, bFirst) 'Change My Working Directory
         ' The path is recorded as soon as CWD is queued, not after the server confirms it.
         mRemotePath = sDirName
     End Sub
@@ -340,18 +340,20 @@ Public Class FTP
         If mLoggedIn = False Then Me.Connect()
         SendCommand(sMessage)
     End Sub
-    Private Sub SendCommand(Optional ByVal sMessage As String = Nothing)
+    Private Sub SendCommand(Optional ByVal sMessage As String = Nothing, Optional ByVal bFirst As Boolean = False)
         'This is an internal used Command
         'This Command takes the queue and send the commands in order
 
         'Check to see if we are forcing a command to be put last in order
         If sMessage IsNot Nothing Then 'The user has given us the order to send a message
 
-            ' mLastCommand is updated when a command is queued, not when it is sent. The 125/150
-            ' and data-port handlers branch on the most recently queued command.
-            mLastCommand = sMessage 'Save the command to check the returned error on it
             sMessage = sMessage & vbNewLine 'Add the new line
-            mCommand.Add(sMessage) 'Add the message to the command queue
+            ' The login, and the CWD that follows it, go ahead of the commands queued before it.
+            If bFirst AndAlso mCommand.Count > 0 Then
+                mCommand.Add(sMessage, , 1)
+            Else
+                mCommand.Add(sMessage) 'Add the message to the command queue
+            End If
 
         End If
 
@@ -366,6 +368,9 @@ Public Class FTP
             ' before it is sent: its reply, read on the socket's thread, sends the next one.
             Dim sCommand As String = mCommand.Item(1)
             mCommand.Remove(1)
+            ' mLastCommand is the command in flight, which the 125/150 and data-port handlers
+            ' branch on.
+            mLastCommand = sCommand 'Save the command to check the returned error on it
             mCommunicationSocket.Send(sCommand)
 
             'RaiseEvent
@@ -448,13 +453,13 @@ Public Class FTP
                 mSize += mOffset
                 'Response Recieve Context is not implimented, so we can send anything after this reply is recived
             Case 220 'Service Ready
-                SendCommand("USER " & mRemoteUser)
+                SendCommand("USER " & mRemoteUser, True)
             Case 230 'Logged in
                 ' The guard stops a repeated 230 reply from running CWD again and raising LoggedIn
                 ' twice.
                 If mLoggedIn = False Then
                     mLoggedIn = True
-                    ChangeDirectory(mRemotePath)
+                    ChangeDirectory(mRemotePath, True)
                     RaiseEvent LoggedIn()
                 End If
             Case 227 'Moving to Passive mode
@@ -480,7 +485,7 @@ Public Class FTP
                 mFileTransferSocket = New Socket(mRemoteHost, remotePort, False)
                 mFileTransferSocket.Connect()
             Case 331 'Gime some PASS text
-                SendCommand("PASS " & mRemotePassword)
+                SendCommand("PASS " & mRemotePassword, True)
             Case 350 'Continue
             ' Select Case takes the first match, so 5xx must be tested before 4xx. A 5xx reply
             ' closes the command socket; a 4xx reply only clears the resume offset.
@@ -492,8 +497,9 @@ Public Class FTP
         End Select
 
         'Send the next command if we have one waiting to be sent
-        mCommandReady = True
-        ' Every reply, whatever its code, releases the queue and sends the next waiting command.
+        ' Every reply but a preliminary 1xx, whose command is still running, releases the queue
+        ' and sends the next waiting command.
+        If iNumber < 100 Or iNumber >= 200 Then mCommandReady = True
         SendCommand()
 
         'Start Reading Again also
