@@ -72,7 +72,11 @@ Public Class ReportTests
     <Fact>
     Public Sub PrintPreviewBuildsItsPages()
         Dim rpt = ReportSample.Load(ReportSample.MainScript)
-        rpt.DataSet = ReportSample.Data()
+        ' A report without a DataSet loads one from its connection.
+        Dim xml = Path.Combine(Path.GetTempPath(), "jalle_data_" & Guid.NewGuid.ToString("N") & ".xml")
+        ReportSample.Data().WriteXml(xml, XmlWriteMode.WriteSchema)
+        rpt.Connections.Add(New SubClass.ConnectionSettings With {.DataSourceType = [Enum].DataSourceType.XML, .ConnectionString = xml})
+        rpt.DataSet = Nothing
         rpt.Printer = "PDF"
         Dim dialog = rpt.PrintPreview()
         Assert.NotNull(dialog)
@@ -89,6 +93,7 @@ Public Class ReportTests
             Assert.Equal(2, rpt.PrintPages(0).PageBody.Groups.Count)
         Finally
             dialog.Close()
+            File.Delete(xml)
         End Try
     End Sub
 

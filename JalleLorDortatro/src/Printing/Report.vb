@@ -508,8 +508,9 @@ Public Class Report
             End Select
         Next
         ' With no connections the DataSet is left untouched, so data saved inside the report file
-        ' is used as is.
+        ' is used as is. A report without a DataSet gets a new one to load into.
         If (Me.Connections.Count > 0) Then
+            If (Me.DataSet Is Nothing) Then Me.DataSet = New DataSet
             Me.DataSet.Clear()
             Me.DataSet.Tables.Clear()
             For Each setting2 As ConnectionSettings In Me.Connections
