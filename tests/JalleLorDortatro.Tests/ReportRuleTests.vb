@@ -75,6 +75,16 @@ Public Class ReportRuleTests
     End Sub
 
     <Fact>
+    Public Sub NormalImageSmallerThanItsFieldTakesTheFieldsAlignment()
+        Dim rpt = ReportSample.Load(ReportSample.MainScript)
+        Dim f As New Field With {.Type = [Enum].FieldType.StaticImage, .Image = New Bitmap(20, 10), .X = 100, .Y = 50, .Width = 60, .Height = 30,
+                                 .Justification = [Enum].Justification.Right, .VerticalAlignment = [Enum].VerticalAlignment.Bottom}
+        Assert.Equal(New Rectangle(140, 70, 20, 10), New PrintField(f, rpt).DrawArea(0, 0))
+        f.Justification = [Enum].Justification.Center : f.VerticalAlignment = [Enum].VerticalAlignment.Middle
+        Assert.Equal(New Rectangle(120, 60, 40, 20), New PrintField(f, rpt).DrawArea(0, 0))
+    End Sub
+
+    <Fact>
     Public Sub ScriptWithoutVersionOrBrokenXmlIsAnInvalidReportFormat()
         Dim e1 = Assert.Throws(Of Exception)(Function() ReportSample.Load(ReportSample.Script({"PAGE", "TOPMARGIN~50"})))
         Assert.Equal("Invalid Report Format", e1.Message)

@@ -369,8 +369,10 @@ Public Class PrintField
                                 End Select
                             End If
 
-                            mDrawArea = New Rectangle(X, Y, Width, Height)
-                            ImageSourceArea = New Rectangle(CInt(DrawX), CInt(DrawY), Width, Height)
+                            ' A smaller image is moved by WidthDiff and HeightDiff, and the area
+                            ' ends at the field's right and bottom edges.
+                            mDrawArea = New Rectangle(CInt(X + WidthDiff), CInt(Y + HeightDiff), Width - CInt(WidthDiff), Height - CInt(HeightDiff))
+                            ImageSourceArea = New Rectangle(CInt(DrawX), CInt(DrawY), Width - CInt(WidthDiff), Height - CInt(HeightDiff))
                         Case [Enum].ImageLayout.Stretch
                             mDrawArea = New Rectangle(X, Y, Width, Height)
                             ImageSourceArea = New Rectangle(0, 0, Image.Width, Image.Height)
