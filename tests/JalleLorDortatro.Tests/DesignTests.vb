@@ -42,6 +42,15 @@ Public Class DesignTests
                 TypeDescriptor.GetProperties(field)("CanGrow").SetValue(field, True)
                 Assert.True(added.CanGrow)
             End Using
+
+            ' Ctrl+C and Ctrl+V paste a copy of the current field, of its type.
+            field.Type = [Enum].FieldType.HLine
+            design.CurrentField = field
+            Dim Lines As Integer = design.Fields.Where(Function(f) f.Type = [Enum].FieldType.HLine).Count()
+            Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.C))
+            Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.V))
+            Assert.Equal(11, design.Fields.Count)
+            Assert.Equal(Lines + 1, design.Fields.Where(Function(f) f.Type = [Enum].FieldType.HLine).Count())
         End Using
     End Sub
 

@@ -1008,10 +1008,11 @@ Namespace Printing
             f.Justification = Me.Justification
             f.Size = Me.Size
 			f.VerticalAlignment = Me.VerticalAlignment
-			f.Type = Me.Type
 			' The Image object is assigned, not copied, so both fields share it, and disposing it
-			' on delete affects every field that holds it.
+			' on delete affects every field that holds it. It goes before Type, as clearing it
+			' forces String.
 			f.Image = Me.Image
+			f.Type = Me.Type
             f.ImageLayout = Me.ImageLayout
             Return f
 		End Function
