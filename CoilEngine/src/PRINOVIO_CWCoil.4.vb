@@ -89,7 +89,7 @@ Partial Public Class PRINOVIO_CWCoil
         Else
             coilPRINOVIO.ExecutionMode = "S"
             WriteToDebugLog("ExecutionMode = " & coilPRINOVIO.ExecutionMode, False)
-            coilPRINOVIO.TargetCapacity = sngDesiredQs * intNumberOfBanks
+            coilPRINOVIO.TargetCapacity = sngDesiredQs / intNumberOfBanks
             WriteToDebugLog("TargetCapacity = " & coilPRINOVIO.TargetCapacity, False)
             coilPRINOVIO.TargetLDB = sngDesiredLDB
             WriteToDebugLog("TargetLDB = " & coilPRINOVIO.TargetLDB, False)

@@ -86,6 +86,13 @@ Public Class PrinovioTests
         Assert.True(c.FPI < 14)
         Assert.True(c.GetQT >= 90000)
         Assert.True(c.GetFluidPD <= 10)
+        ' Two banks split the air, water and capacity alike, so each is the same coil.
+        Dim two As PRINOVIO_CWCoil = NewCW(2)
+        two.FPI = 14 : two.RatingMode = False : two.CoilQty = 2 : two.CFM = 8000 : two.GPM = 40
+        two.DesiredQs = 180000 : two.DesiredMaxPD = 10
+        two.Selection("", True)
+        Assert.Equal(c.NumRows, two.NumRows)
+        Assert.Equal(c.FPI, two.FPI)
     End Sub
 
     <Fact>
