@@ -275,7 +275,7 @@ Public Class STCoil
             dblRaDX_CF = 1.086522E-03
             Cn = -5.189086E-06
             Cq = 9.196103E-09
-        ElseIf strTubeDia = "1-1/8" Then
+        Else
             CDe0 = 45.51122
             Cb = 8.585796
             Ca = -0.154599

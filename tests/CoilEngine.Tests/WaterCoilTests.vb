@@ -160,6 +160,10 @@ Public Class WaterCoilTests
         Assert.InRange(c.GetQT, 270000.0F, 320000.0F)
         ' condensate = heat / latent heat (about 960 Btu/lb)
         Assert.InRange(c.GetSteamCondRate, c.GetQT / 1000, c.GetQT / 900)
+        ' Any other tube size rates with the 1-1/8 coefficients, as it takes that geometry.
+        c.TubeDiam = "1/2"
+        c.Rating()
+        Assert.InRange(c.GetQT, 100000.0F, 400000.0F)
     End Sub
 
     <Fact>
