@@ -228,7 +228,8 @@ Module Reclaim
         End While
 
         ' 18200 means the surface temperature has reached the inlet gas temperature. 18210 and
-        ' 18220 mean even the smallest coil searched still exceeds the requirement.
+        ' 18220 mean even the smallest coil searched still exceeds the requirement. With no
+        ' circuit option above RL for any row count nothing was rated: 18200 in mode D, 18220 in H.
         If fDamp_Small = False Then
             If Tsurf >= Trv40 Then
                 iErr = 18200
@@ -243,6 +244,7 @@ Module Reclaim
                 End If
             End If
         End If
+        If Qcalc = 0.0# Then iErr = If(fDamp_Small, 18220, 18200)
 
         '************ Connection Sizing Calcs
         If Trim(ConnTube) <> "" Then
