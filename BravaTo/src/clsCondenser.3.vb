@@ -534,14 +534,15 @@ Partial Public Class clsCondenser
                         TrqDV = Trq10
                         dblNominalRefCharge = dblTotalRefCharge
                         ' With no subcooling tubes the leaving temperature is already below
-                        ' target, so adding tubes cannot help. Error 18130 is recorded and the
-                        ' loop ends after this pass.
+                        ' target, so adding tubes cannot help. Error 18130 is recorded and
+                        ' returned, and the loop ends after this pass.
                         If TrqDV < mdblTargetLRT Then
 
                            ErrorString = String.Format("ERROR finding Leaving Refrigerant Temp.  Trq10 = {0}, TargetLRT = {1}", RFormat(Trq10, 1, -1), RFormat(mdblTargetLRT, 1, -1))
 
                            lngtmp = 18130
                            AddError(lngtmp, ErrorString, "", "", "", "", "", "")
+                           returnvalue = lngtmp
 
                            bError = True
                         End If
