@@ -73,6 +73,10 @@ Public Class CondenserTests
         Assert.InRange(c.FloodedTubes, 1, 36)
         Assert.InRange(c.Qsub, 2000, 15000)
         Assert.InRange(c.OutQcoil(1), 40000, 70000)
+        ' Liquid leaving colder than the target without subcooling tubes can't be brought up to it.
+        c = NewCondenser("L")
+        c.TargetLRT = 125
+        Assert.Equal(18130, c.Execute())
     End Sub
 
     <Fact>
@@ -118,6 +122,9 @@ Public Class CondenserTests
         Assert.InRange((c.OutLDB(1) - 95) * 1.0935 * 1600 / c.OutQcoil(1), 0.99, 1.01)
         Assert.InRange(c.OutRows(1), 1, 6)
         Assert.True(c.ValidConnections.Contains(c.OutConnHG(1)), c.OutConnHG(1))
+        ' Gas too much for any circuiting of up to 6 rows: no coil is rated.
+        c.Wr = 30000
+        Assert.Equal(18200, c.Execute())
     End Sub
 
     <Fact>
@@ -128,6 +135,8 @@ Public Class CondenserTests
         Assert.InRange(c.OutQcoil(1), 30000, 150000)
         Assert.InRange(c.OutLDB(1), 100, 180)
         Assert.InRange(c.OutRows(1), 1, 6)
+        c.Wr = 30000
+        Assert.Equal(18220, c.Execute())
     End Sub
 
     <Fact>
