@@ -2407,10 +2407,10 @@ ErrHandler:
         End If
 
         ' Performance mode rates at sea level with a fixed 500 fpm face velocity, so a 6 sq ft
-        ' face gives 3000 SCFM here. The caller's altitude is not restored afterwards.
+        ' face gives 3000 SCFM here. The caller's altitude and airflow are not restored afterwards.
         If mstrExecutionMode = "P" Then  'Reset the Altitude Settings for proper standard flow 
             mdblALTD = 0.0#
-            mdblSCFM = mdblFA * 500#
+            SCFM = mdblFA * 500#
             ' The 80 °F / 67 °F entering conditions apply only when both entering temperatures are
             ' zero. Setting either one keeps the caller's values.
             If (mdblEDB = 0.0# And mdblEWB = 0.0#) Then

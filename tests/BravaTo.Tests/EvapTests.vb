@@ -88,7 +88,7 @@ Public Class EvapTests
     <Fact>
     Public Sub AhriPoint_RatesAtStandardAirAndGivenCapacity()
         Dim c = NewEvap("P")
-        c.EDB = 0 : c.EWB = 0 : c.ALTD = 2000
+        c.EDB = 0 : c.EWB = 0 : c.ALTD = 2000 : c.CFM = 4000
         c.TargetCapacity = 100000
         Assert.Equal(0, c.Execute())
         ' 500 fpm over 10 ft2 at sea level, 80/67 F entering air.
