@@ -730,10 +730,9 @@ Module Coil_CXAdvanced
         rs.Fields("VAPT").Value = CDbl(Val(MainFrm.adv_txVaporTemp.Text))      ' 40
         rs.Fields("BubbleT").Value = CDbl(Val(MainFrm.adv_txLeavingLWTGPM.Text))      ' 48
 
-        ' Only the first character of the connection type is stored, and the combo text must not
-        ' be empty or Substring throws. On load that single character is put back as the combo
-        ' text.
-        rs.Fields("Conn_Tube").Value = MainFrm.adv_cbConnType.Text.Substring(0, 1)                           ' 41 (String) 
+        ' The connection type is stored as the combo text, which may be empty. On load it is put
+        ' back as the combo text.
+        rs.Fields("Conn_Tube").Value = MainFrm.adv_cbConnType.Text                           ' 41 (String) 
         rs.Fields("DrainHeaderLength").Value = CDbl(Val(MainFrm.adv_txDrainHeaderLen.Text))   ' 42
         ' The flow type is stored as the combo index, or -1 when nothing is selected. It is
         ' restored by index on load, so the order of the combo items must not change.

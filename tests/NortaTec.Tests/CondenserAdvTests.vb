@@ -86,7 +86,7 @@ Public Class CondenserAdvJobs
                 Main.adv_cbFluid.Text, Main.adv_txCondTemp.Text, Main.adv_txVaporTemp.Text, Main.adv_txEDB.Text,
                 Main.adv_txElevation.Text, CStr(Main.adv_optACFM.Checked), ConvertString(Main.adv_txInputCFM.Text),
                 ConvertString(Main.adv_txTotalBTU.Text), Main.adv_txHotGasHeaderLen.Text, CStr(Main.adv_cbFlowType.SelectedIndex),
-                CStr(Main.adv_chkSameEnd.Checked)}
+                CStr(Main.adv_chkSameEnd.Checked), Main.adv_cbConnType.Text}
     End Function
 
     <Fact>
@@ -112,6 +112,7 @@ Public Class CondenserAdvJobs
                 Main.adv_txTotalBTU.Text = "150,000"
                 Main.adv_txHotGasHeaderLen.Text = "30"
                 Main.adv_cbFlowType.SelectedIndex = 1 : Main.adv_chkSameEnd.Checked = False
+                Main.adv_cbConnType.Text = ""
                 Dim typed As String() = Inputs()
                 Main.cboCoilType.SelectedIndex = 0
                 Main.cboCoilType.SelectedIndex = 6
