@@ -101,6 +101,10 @@ Public Class FTP
     Public Sub Connect()
         'This Sub Starts to connect to a server, connect events will fire afterwards including the logging in
 
+        ' A connection that is still logging in is kept, so calls made meanwhile queue behind
+        ' its login instead of replacing it.
+        If mLoggedIn = False AndAlso mCommunicationSocket IsNot Nothing AndAlso mCommunicationSocket.Connected Then Exit Sub
+
         'Housecleaning, get rid of the old socket
         If mCommunicationSocket IsNot Nothing Then mCommunicationSocket.Close()
 
