@@ -107,6 +107,11 @@ Public Class FTP
 
         'Housecleaning, get rid of the old socket
         If mCommunicationSocket IsNot Nothing Then mCommunicationSocket.Close()
+        ' The new session logs in again, and its queue waits for the greeting; commands left over
+        ' from the old session are dropped.
+        mLoggedIn = False
+        mCommandReady = False
+        mCommand.Clear()
 
         'Create the command socket that we will use to transfer file information	 
 
@@ -338,6 +343,7 @@ Public Class FTP
         If mCommunicationSocket Is Nothing = False Then
             SendCommand("QUIT")
             mCommunicationSocket.Close()
+            mLoggedIn = False
         End If
     End Sub
     Public Sub Raw(ByVal sMessage As String)
@@ -387,6 +393,7 @@ Public Class FTP
     End Sub
     Private Sub mCommunicationSocket_Closed(ByVal sReason As String) Handles mCommunicationSocket.Closed
         'This Events Stops the socket reading
+        mLoggedIn = False
         RaiseEvent Closed()
     End Sub
     Private Sub mCommunicationSocket_Connection_Established() Handles mCommunicationSocket.Connection_Established
@@ -495,6 +502,7 @@ Public Class FTP
             ' closes the command socket; a 4xx reply only clears the resume offset.
             Case Is >= 500 'ERROR CATCH ALL
                 oSocket.Close()
+                mLoggedIn = False
             Case Is >= 400 'ERROR CATCH ALL
                 mOffset = 0
 
