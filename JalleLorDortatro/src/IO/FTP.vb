@@ -215,6 +215,7 @@ Public Class FTP
         End If
 
         'Open the file to write to
+        If mFileStream IsNot Nothing Then mFileStream.Close()
         mFileStream = New System.IO.FileStream(sLocalFileName, System.IO.FileMode.Open)
 
         'Passive data port 
@@ -287,6 +288,7 @@ Public Class FTP
         If System.IO.File.Exists(sFileName) Then
 
             'Open the file to follow along
+            If mFileStream IsNot Nothing Then mFileStream.Close()
             mFileStream = New System.IO.FileStream(sFileName, System.IO.FileMode.Open)
 
             If mOffset <> 0 Then mFileStream.Seek(mOffset, 0)
@@ -394,6 +396,7 @@ Public Class FTP
     Private Sub mCommunicationSocket_Closed(ByVal sReason As String) Handles mCommunicationSocket.Closed
         'This Events Stops the socket reading
         mLoggedIn = False
+        If mFileStream IsNot Nothing Then mFileStream.Close()
         RaiseEvent Closed()
     End Sub
     Private Sub mCommunicationSocket_Connection_Established() Handles mCommunicationSocket.Connection_Established
@@ -499,10 +502,12 @@ Public Class FTP
                 SendCommand("PASS " & mRemotePassword, True)
             Case 350 'Continue
             ' Select Case takes the first match, so 5xx must be tested before 4xx. A 5xx reply
-            ' closes the command socket; a 4xx reply only clears the resume offset.
+            ' closes the command socket and the local file; a 4xx reply only clears the resume
+            ' offset.
             Case Is >= 500 'ERROR CATCH ALL
                 oSocket.Close()
                 mLoggedIn = False
+                If mFileStream IsNot Nothing Then mFileStream.Close()
             Case Is >= 400 'ERROR CATCH ALL
                 mOffset = 0
 
