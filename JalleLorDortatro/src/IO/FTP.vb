@@ -214,9 +214,9 @@ Public Class FTP
             System.IO.File.Create(sLocalFileName).Close()
         End If
 
-        'Open the file to write to
+        'Open the file to write to; a download that does not resume replaces what it held
         If mFileStream IsNot Nothing Then mFileStream.Close()
-        mFileStream = New System.IO.FileStream(sLocalFileName, System.IO.FileMode.Open)
+        mFileStream = New System.IO.FileStream(sLocalFileName, If(bResume, System.IO.FileMode.Open, System.IO.FileMode.Create))
 
         'Passive data port 
         SendCommand("PASV")
