@@ -267,9 +267,9 @@ Public Class FTP
         mOffset = 0
         If bResume Then
             Try
-                'Check for the file
+                'Check for the file, under the name STOR gives it
                 SetBinaryMode(True)
-                GetFileSize(sFileName)
+                GetFileSize(System.IO.Path.GetFileName(sFileName))
 
             Catch ex As Exception
                 mOffset = 0
@@ -465,6 +465,12 @@ Public Class FTP
                 'At this time the only thing we need information from is the file size but more options can be added
                 mOffset = Val(sNumber.Substring(4)) 'No space
                 mSize += mOffset
+                ' An upload that resumes learns here how much the server holds: REST goes just
+                ' ahead of its STOR, and the local file is read from that point.
+                If mCommand.Count > 0 AndAlso CStr(mCommand.Item(1)).StartsWith("STOR") Then
+                    mFileStream.Seek(mOffset, 0)
+                    SendCommand("REST " & mOffset, True)
+                End If
                 'Response Recieve Context is not implimented, so we can send anything after this reply is recived
             Case 220 'Service Ready
                 SendCommand("USER " & mRemoteUser, True)
