@@ -80,6 +80,36 @@ Public Class NetworkTests
                 Thread.Sleep(100)
             Next
             Assert.Equal("sent by ftp", File.ReadAllText(Path.Combine(Root, "upload.txt")))
+
+            ' A download replaces a longer local file; an upload that resumes sends what the server
+            ' lacks.
+            File.WriteAllBytes(Path.Combine(Root, "short.bin"), {1, 2, 3})
+            Ftp.DownloadFile("short.bin", Path.Combine(Local, "copy.bin"))
+            Assert.True(Done.WaitOne(10000), "no download over a longer file")
+            Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Path.Combine(Local, "copy.bin")))
+            File.WriteAllText(Path.Combine(Root, "upload.txt"), "SENT BY FTP")
+            File.WriteAllText(Path.Combine(Local, "upload.txt"), "sent by ftp, resumed")
+            Ftp.UploadFile(Path.Combine(Local, "upload.txt"), True)
+            Assert.True(Done.WaitOne(10000), "no resumed upload")
+            For I As Integer = 1 To 50
+                If New FileInfo(Path.Combine(Root, "upload.txt")).Length = 20 Then Exit For
+                Thread.Sleep(100)
+            Next
+            Assert.Equal("SENT BY FTP, resumed", File.ReadAllText(Path.Combine(Root, "upload.txt")))
+
+            ' A refused download closes the session and its local file; the next call, like one
+            ' after CloseConnection, logs in again.
+            Dim Closed As New ManualResetEvent(False)
+            AddHandler Ftp.Closed, Sub() Closed.Set()
+            Ftp.DownloadFile("missing.bin", Path.Combine(Local, "again.bin"))
+            Assert.True(Closed.WaitOne(10000), "no close after a refused download")
+            Ftp.DownloadFile("remote.bin", Path.Combine(Local, "again.bin"))
+            Assert.True(Done.WaitOne(10000), "no download after a refused one")
+            Assert.Equal(Remote, File.ReadAllBytes(Path.Combine(Local, "again.bin")))
+            Ftp.CloseConnection()
+            Listed.Reset()
+            Ftp.GetFileList()
+            Assert.True(Listed.WaitOne(10000), "no file list after CloseConnection")
             Ftp.CloseConnection()
 
             ' A new client's first call, made before its login, runs after it and the change to its
@@ -100,6 +130,17 @@ Public Class NetworkTests
             Assert.True(Listed.WaitOne(10000), "no file list after the download")
             Assert.Contains(Names, Function(N) N.Trim().EndsWith(" inner.bin"))
             First.CloseConnection()
+
+            ' A download as a new client's first call keeps the one connection it opens.
+            Dim Second As New JalleLor.Dortatro.IO.FTP("127.0.0.1", "sub", "coil", "secret", Port)
+            Dim Greetings As Integer = 0
+            Watch(Second)
+            AddHandler Second.Reply_Recived, Sub(Message As String) If Message.StartsWith("220") Then Interlocked.Increment(Greetings)
+            Second.DownloadFile("inner.bin", Path.Combine(Local, "second.bin"))
+            Assert.True(Done.WaitOne(10000), "no download before login")
+            Assert.Equal(Remote, File.ReadAllBytes(Path.Combine(Local, "second.bin")))
+            Assert.Equal(1, Greetings)
+            Second.CloseConnection()
         Finally
             Server.Kill()
             Directory.Delete(Root, True)
