@@ -24,6 +24,16 @@ Public Class IniTests
 
             Ini.Key("Unit_Info", "UnitFV") = "450" & vbCrLf
             Ini("New", "A") = 1.5
+            ' Where a comma separates decimals, a fraction still comes back whole.
+            Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Ini("New", "D") = 2.25
+                Assert.Equal(2.25, Ini("New", "D"))
+                Assert.Equal(0.5, Ini("Nowhere", "Missing", 0.5))
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = Culture
+            End Try
             Ini.Key("General", "Width") = Nothing
             Assert.Equal({"General", "Unit_Info", "New"}, Ini.SectionNames)
             Assert.Equal("Name=Coil A" & vbNullChar & "Empty=" & vbNullChar, Ini.Section("General"))

@@ -28,14 +28,15 @@ Public Class INIFile
 
     ''' <summary>
     ''' Val reads only the leading number and gives 0 when there is none. For example, "12.5mm"
-    ''' gives 12.5 and "abc" gives 0.
+    ''' gives 12.5 and "abc" gives 0. Val always reads a point as the decimal separator, so the
+    ''' values are written with the invariant culture.
     ''' </summary>
     Default Public Property [KeyAsDouble](ByVal Section As String, ByVal Name As String, Optional ByVal [Default] As Double = 0.0) As Double
         Get
-            Return CDbl(Val(Me.Key(Section, Name, CStr([Default]))))
+            Return CDbl(Val(Me.Key(Section, Name, [Default].ToString(System.Globalization.CultureInfo.InvariantCulture))))
         End Get
         Set(ByVal Value As Double)
-            Me.Key(Section, Name) = CStr(Value)
+            Me.Key(Section, Name) = Value.ToString(System.Globalization.CultureInfo.InvariantCulture)
         End Set
     End Property
 
