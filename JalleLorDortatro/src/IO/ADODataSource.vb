@@ -194,7 +194,8 @@ Namespace IO
 
                 For Each listQuery As String In ConnectionString.Split(";"c)
 
-                    Dim TableA As New DataTable(Tables(iCount))
+                    ' A query past the last given name gets the DataSet's default table name.
+                    Dim TableA As New DataTable(If(iCount < Tables.Length, Tables(iCount), ""))
                     mAdapter = New OleDbDataAdapter(listQuery, CType(mConnection, OleDbConnection))
                     mBuilder = New OleDbCommandBuilder(mAdapter)
                     mAdapter.Fill(TableA)
