@@ -417,7 +417,7 @@ Public Class Utility
         Dim ExportedType As Type
         Dim O As Object
 
-        Reader = New FileStream(AppPath & AssemblyName & ".dll", FileMode.Open)
+        Reader = New FileStream(AppPath & AssemblyName & ".dll", FileMode.Open, FileAccess.Read)
 
         Dim Bytecount As Integer
         Dim Buffer(1024) As Byte

@@ -49,6 +49,10 @@ Public Class UtilityTests
         Assert.NotSame(GetType(JalleLor.Dortatro.Utility), Loaded.GetType())
         Assert.Equal(180.0, CDbl(Loaded.Degree(Math.PI)))
         Assert.Null(JalleLor.Dortatro.Utility.LoadObject("JalleLor.Dortatro", "NoSuchType"))
+        ' A library already open for reading is read as well.
+        Using Open As New FileStream(JalleLor.Dortatro.Utility.AppPath & "JalleLor.Dortatro.dll", FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.NotNull(JalleLor.Dortatro.Utility.LoadObject("JalleLor.Dortatro", "Utility"))
+        End Using
     End Sub
 
     <Fact>
