@@ -12,7 +12,7 @@ Public Class Utility
 
     Shared ReadOnly Property Is64Bit() As Boolean
         Get
-            If My.Computer.Info.OSFullName.Contains("x64") Then Return True
+            If Environment.Is64BitOperatingSystem Then Return True
             Return False
         End Get
     End Property

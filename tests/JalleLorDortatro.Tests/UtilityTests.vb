@@ -49,6 +49,8 @@ Public Class UtilityTests
         Assert.NotSame(GetType(JalleLor.Dortatro.Utility), Loaded.GetType())
         Assert.Equal(180.0, CDbl(Loaded.Degree(Math.PI)))
         Assert.Null(JalleLor.Dortatro.Utility.LoadObject("JalleLor.Dortatro", "NoSuchType"))
+        ' A 64-bit process runs on a 64-bit system.
+        If IntPtr.Size = 8 Then Assert.True(JalleLor.Dortatro.Utility.Is64Bit)
         ' A library already open for reading is read as well.
         Using Open As New FileStream(JalleLor.Dortatro.Utility.AppPath & "JalleLor.Dortatro.dll", FileMode.Open, FileAccess.Read, FileShare.Read)
             Assert.NotNull(JalleLor.Dortatro.Utility.LoadObject("JalleLor.Dortatro", "Utility"))
