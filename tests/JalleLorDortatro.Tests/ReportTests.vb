@@ -30,6 +30,14 @@ Public Class ReportTests
         Assert.Equal("{Data!Name.#} x {Data!Qty.#}", back.PageBody.Groups(0).Details(0).Fields(0).Text)
         Assert.Equal(Drawing.FontStyle.Bold, back.ReportHeader.Fields(0).Font.Style)
         Assert.Equal([Enum].FieldType.HLine, back.PageBody.Groups(0).Footer.Fields(0).Type)
+
+        ' Data saved in a script keeps its accented letters.
+        Dim saved = ReportSample.Data()
+        saved.Tables("Data").Rows(0)("Name") = "Sechskant Größe 8"
+        Dim schema = saved.GetXmlSchema()
+        schema = schema.Substring(schema.IndexOf("?>") + 2)
+        Dim withData = ReportSample.Load(ReportSample.Script({"REPORT", "VERSION~1.0", "SCHEMA~" & schema, "SAVEDATA~True", "DATA~" & saved.GetXml()}))
+        Assert.Equal("Sechskant Größe 8", withData.DataSet.Tables("Data").Rows(0)("Name"))
     End Sub
 
     <Fact>

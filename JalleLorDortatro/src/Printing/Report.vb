@@ -143,7 +143,7 @@ Public Class Report
                                 ' load throws at the end.
                                 flag2 = True
                             Case "SCHEMA"
-                                Dim stream As New MemoryStream(Encoding.ASCII.GetBytes(str2))
+                                Dim stream As New StringReader(str2)
                                 If (Me.DataSet Is Nothing) Then
                                     Me.DataSet = New DataSet
                                 End If
@@ -155,7 +155,7 @@ Public Class Report
                                 flag = CBool(str2)
                             Case "DATA"
                                 If flag Then
-                                    Dim stream2 As New MemoryStream(Encoding.ASCII.GetBytes(str2))
+                                    Dim stream2 As New StringReader(str2)
                                     Me.DataSet.ReadXml(stream2)
                                     stream2.Close()
                                 End If
