@@ -1934,7 +1934,8 @@ Public Class CXCoilBuzz
         'GET QT BTU/HR AND CALL OTHER LOWER LEVEL PROGRAMS
         If bolChangedFlag = True Then SetSCFM() : GetCapacity()
 
-        GetQs = sngCalcTotalQs
+        ' A condenser only heats the air, so all of its capacity is sensible.
+        GetQs = sngCalcTotalQt
 
         If bolEnableDebug Then FileClose(intDebugFileNum)
     End Function

@@ -79,6 +79,8 @@ Public Class RefrigerantCoilTests
         Assert.Equal(0, Len(c.ValidCircuitNotice))
         Assert.True(c.GoodCircuits > 0)
         Assert.InRange(c.GetQT, 150000.0F, 185000.0F)
+        ' all of it sensible: 8000 cfm of 95 °F air is 8000 * 530 / 555 scfm, warmed at 1.0845 Btu/h per scfm and degree
+        Assert.InRange(c.GetQs / (1.0845 * 8000 * 530 / 555 * (c.GetLDB - 95)), 0.98, 1.02)
         ' bubble point below condensing by the tube pressure drop and the blend's glide
         Assert.InRange(c.BubbleTemp, 118.0F, 125.0F)
         c.CXCircuitSplits()
