@@ -49,7 +49,7 @@ Namespace Printing
 			mTextBox.Left = 3
             mTextBox.ScrollBars = RichTextBoxScrollBars.None
             mTextBox.BorderStyle = BorderStyle.None
-            mTextBox.WordWrap = False
+            mTextBox.WordWrap = Field.WordWrap
             mTextBox.AcceptsTab = True
 
             mField = Field
