@@ -373,12 +373,12 @@ Namespace Printing
                             With f
                                 .Top -= 1
                                 .CheckAllPositions()
+                                .PlaceFieldInSection()
                                 .Invalidate()
                             End With
                         Next
                     End If
-                    ' Only this field is refiled. Other selected fields keep their current
-                    ' section.
+                    ' Each moved field is refiled above; this refiles this field after a resize.
                     PlaceFieldInSection()
                     Exit Sub
                 Case Keys.Down
@@ -395,6 +395,7 @@ Namespace Printing
                             With f
                                 .Top += 1
                                 .CheckAllPositions()
+                                .PlaceFieldInSection()
                                 .Invalidate()
                             End With
                         Next
