@@ -663,6 +663,10 @@ Namespace Printing
             mGrip.Y = e.Y
             mMode = [Enum].FieldMode.None
             CheckAllPositions()
+            ' Every selected field moves with a drag, so each one is refiled.
+            For Each f As DesignField In mParent.SelectedFields
+                f.PlaceFieldInSection()
+            Next
             PlaceFieldInSection()
             Me.Invalidate()
         End Sub
