@@ -1045,9 +1045,11 @@ Namespace Printing
                     ' of 5 puts the next at 125.
                     SortOrder = [Enum].SortOrder.Vertically
                     l.Sort(Me)
-                    ' InputBox returns a String. Cancel gives an empty string, and that or any
-                    ' non-numeric text throws InvalidCastException on conversion to Integer.
-                    Dim Spacing As Integer = InputBox("How many Pixels?", "Pixel Spacing", 5)
+                    ' InputBox returns a String. Cancel gives an empty string; that or any
+                    ' non-numeric text leaves the fields where they are.
+                    Dim Answer As String = InputBox("How many Pixels?", "Pixel Spacing", 5)
+                    If Not IsNumeric(Answer) Then Exit Sub
+                    Dim Spacing As Integer = Answer
                     Dim LastField As DesignField = Nothing
                     For Each d As DesignField In l
                         If LastField IsNot Nothing Then
@@ -1059,7 +1061,9 @@ Namespace Printing
                 Case "HORIZONTALLY"
                     SortOrder = [Enum].SortOrder.Horizontally
                     l.Sort(Me)
-                    Dim Spacing As Integer = InputBox("How many Pixels?", "Pixel Spacing", 5)
+                    Dim Answer As String = InputBox("How many Pixels?", "Pixel Spacing", 5)
+                    If Not IsNumeric(Answer) Then Exit Sub
+                    Dim Spacing As Integer = Answer
                     Dim LastField As DesignField = Nothing
                     For Each d As DesignField In l
                         If LastField IsNot Nothing Then
