@@ -1013,10 +1013,9 @@ Namespace Printing
             f.Justification = Me.Justification
             f.Size = Me.Size
 			f.VerticalAlignment = Me.VerticalAlignment
-			' The Image object is assigned, not copied, so both fields share it, and disposing it
-			' on delete affects every field that holds it. It goes before Type, as clearing it
-			' forces String.
-			f.Image = Me.Image
+			' The image is cloned too, so deleting either field disposes only its own image. It
+			' goes before Type, as clearing it forces String.
+			f.Image = If(Me.Image Is Nothing, Nothing, CType(Me.Image.Clone(), System.Drawing.Image))
 			f.Type = Me.Type
             f.ImageLayout = Me.ImageLayout
             Return f
