@@ -51,6 +51,73 @@ Public Class DesignTests
             Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.V))
             Assert.Equal(11, design.Fields.Count)
             Assert.Equal(Lines + 1, design.Fields.Where(Function(f) f.Type = [Enum].FieldType.HLine).Count())
+
+            ' A pasted image is the paste's own: deleting the paste leaves the original whole.
+            field.Image = New Bitmap(20, 10)
+            Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.C))
+            Raise(field, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.V))
+            Dim pasted = design.Fields.Single(Function(f) f IsNot field AndAlso f.Type = [Enum].FieldType.StaticImage)
+            For Each f In design.Fields
+                f.Selected = f Is pasted
+            Next
+            design.CurrentField = pasted
+            Raise(pasted, "OnKeyUp", New KeyEventArgs(Keys.Delete))
+            Assert.Equal(20, field.Image.Width)
+
+            ' A field loaded with word wrap on is drawn wrapped.
+            Dim title = design.Report.PageHeader.Fields.Single(Function(f) f.Text = "Inventory list")
+            title.Text = "Inventory list of every depot" : title.WordWrap = True : title.Width = 60 : title.Height = 60
+            design.ResetDesignFields()
+            Dim wrapped = design.Fields.Single(Function(f) f.Text = title.Text)
+            Using picture As New Bitmap(60, 60), canvas = Graphics.FromImage(picture)
+                canvas.Clear(Color.White)
+                Raise(wrapped, "OnPaint", New PaintEventArgs(canvas, New Rectangle(0, 0, 60, 60)))
+                Assert.Contains(Enumerable.Range(20, 36), Function(y) Enumerable.Range(3, 54).Any(Function(x) picture.GetPixel(x, y).R < 128))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MovingSeveralFieldsRefilesEachOne()
+        Using form As New Form With {.Width = 1000, .Height = 1200}
+            Dim design As New Design With {.Report = ReportSample.Load(ReportSample.MainScript)}
+            form.Controls.Add(design)
+            design.DisplayedWidth = 850
+            design.DisplayedHeight = 1100
+            form.Show()
+            design.ResetDesignFields()
+            Dim a = design.AddField("A"), b = design.AddField("B")
+            a.Top = 95 : a.Left = 400 : a.PlaceFieldInSection()
+            b.Top = 95 : b.Left = 550 : b.PlaceFieldInSection()
+            Dim other = design.Report.PageHeader.Fields.Single(Function(f) f.Text = "B")
+            For Each f In design.Fields
+                f.Selected = f Is a OrElse f Is b
+            Next
+
+            ' Dragging A 60 down takes B with it into the group's first detail.
+            Raise(a, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Raise(a, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 5, 65, 0))
+            Raise(a, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 65, 0))
+            Assert.Equal(155, b.Top)
+            Assert.Contains(other, design.Report.PageBody.Groups(0).Details(0).Fields)
+            Assert.DoesNotContain(other, design.Report.PageHeader.Fields)
+
+            ' The down arrow on A moves B a pixel within that detail too.
+            Raise(a, "OnKeyDown", New KeyEventArgs(Keys.Down))
+            Assert.Equal(1, other.Y)
+
+            ' Spacing them asks for the pixels; a cancel leaves them where they are.
+            Dim Vertically = CType(GetType(DesignField).GetProperty("VerticallyToolStripMenuItem", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(a), ToolStripMenuItem)
+            Dim Cancel As New Timer With {.Interval = 200}
+            AddHandler Cancel.Tick, Sub()
+                                        For Each Open As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                            If Open.Text = "Pixel Spacing" Then Open.Close()
+                                        Next
+                                    End Sub
+            Cancel.Start()
+            Vertically.PerformClick()
+            Cancel.Stop()
+            Assert.Equal({156, 156}, {a.Top, b.Top})
         End Using
     End Sub
 
