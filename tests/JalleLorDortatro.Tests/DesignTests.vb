@@ -8,12 +8,7 @@ Public Class DesignTests
     <Fact>
     Public Sub DesignShowsReportAddsAndMovesAField()
         Using form As New Form With {.Width = 1000, .Height = 1200}
-            Dim design As New Design With {.Report = ReportSample.Load(ReportSample.MainScript)}
-            form.Controls.Add(design)
-            design.DisplayedWidth = 850
-            design.DisplayedHeight = 1100
-            form.Show()
-            design.ResetDesignFields()
+            Dim design As Design = ShowDesign(form)
             Assert.Equal(9, design.Fields.Count)
             ' The page header title sits at its absolute page y again.
             Assert.Contains(design.Fields, Function(f) f.Text = "Inventory list" AndAlso f.Top = 90)
@@ -80,12 +75,7 @@ Public Class DesignTests
     <Fact>
     Public Sub MovingSeveralFieldsRefilesEachOne()
         Using form As New Form With {.Width = 1000, .Height = 1200}
-            Dim design As New Design With {.Report = ReportSample.Load(ReportSample.MainScript)}
-            form.Controls.Add(design)
-            design.DisplayedWidth = 850
-            design.DisplayedHeight = 1100
-            form.Show()
-            design.ResetDesignFields()
+            Dim design As Design = ShowDesign(form)
             Dim a = design.AddField("A"), b = design.AddField("B")
             a.Top = 95 : a.Left = 400 : a.PlaceFieldInSection()
             b.Top = 95 : b.Left = 550 : b.PlaceFieldInSection()
@@ -124,12 +114,7 @@ Public Class DesignTests
     <Fact>
     Public Sub DraggingTheTopMarginMovesTheFieldsBelowIt()
         Using form As New Form With {.Width = 1000, .Height = 1200}
-            Dim design As New Design With {.Report = ReportSample.Load(ReportSample.MainScript)}
-            form.Controls.Add(design)
-            design.DisplayedWidth = 850
-            design.DisplayedHeight = 1100
-            form.Show()
-            design.ResetDesignFields()
+            Dim design As Design = ShowDesign(form)
             GetType(Design).GetField("mMode", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(design, [Enum].DesignMode.MoveTopMargin)
             Raise(design, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 400, 70, 0))
             Assert.Equal(70, design.Report.TopMargin)
@@ -155,6 +140,17 @@ Public Class DesignTests
             Assert.Equal("abc", box.Text)
         End Using
     End Sub
+
+    ''' <summary>The sample report in a designer of 850 x 1100, shown on the form.</summary>
+    Private Shared Function ShowDesign(form As Form) As Design
+        Dim design As New Design With {.Report = ReportSample.Load(ReportSample.MainScript)}
+        form.Controls.Add(design)
+        design.DisplayedWidth = 850
+        design.DisplayedHeight = 1100
+        form.Show()
+        design.ResetDesignFields()
+        Return design
+    End Function
 
     Private Shared Sub Raise(target As Object, name As String, e As EventArgs)
         target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {e})
