@@ -311,10 +311,10 @@ Public Class PrintPage
                                 Limited = True
                             End If
 
-                            ' The group's offset inside the body, plus the page footer, plus the
-                            ' group size must fit the body. E.g. body start 180, group at 400,
-                            ' footer 50, group 300: 220 + 50 + 300 = 570 fits a body of 780.
-                            If Me.PageBody.Size < (PrintGroup.CursorLocation - Me.PageBody.CursorLocation) + Me.PageFooter.Size + PrintGroup.Size Then
+                            ' The group's offset inside the body plus the group size must fit the
+                            ' body, which already ends above the page footer. E.g. body start 180,
+                            ' group at 400, group 300: 220 + 300 = 520 fits a body of 780.
+                            If Me.PageBody.Size < (PrintGroup.CursorLocation - Me.PageBody.CursorLocation) + PrintGroup.Size Then
                                 ''  If the Detail Line item causes the page to be full, end drawing
                                 DisplayHeaderFlag = True
                             End If
