@@ -362,9 +362,10 @@ Public Class PrintPage
                         AddHandler PrintField.FieldGrew, AddressOf PrintGroup.Footer.FieldGrew
                         PrintField.SetDrawArea(MeasureGraphics)
                     Next
-                ElseIf Not GroupLevel.KeepTogether And Me.PageBody.Size <= (PrintGroup.CursorLocation - Me.PageBody.CursorLocation) + PrintGroup.Size + GroupLevel.Footer.Size Then
+                ElseIf Not GroupLevel.KeepTogether And PrintGroup.Details.Count > 0 And Me.PageBody.Size <= (PrintGroup.CursorLocation - Me.PageBody.CursorLocation) + PrintGroup.Size + GroupLevel.Footer.Size Then
                     ''  If the group is not flagged to be kept together, and there is no room for the Header/Detail/Footer it can be assumed 
                     ''  that not all group details fit on the page and the last detail should be removed from the page and drawn on the next page.
+                    ''  A block with no details has none to remove, and is dropped below.
                     PrintGroup.Details.RemoveAt(PrintGroup.Details.Count - 1)
                     GroupLevel.DetailIndex -= 1
                     DisplayHeaderFlag = True
