@@ -52,6 +52,35 @@ Public Class ReportRuleTests
     End Sub
 
     <Fact>
+    Public Sub GroupLinesFillTheBodyAndAnEmptyBlockIsDropped()
+        ' Lines of 20 fill the body, which already ends above the 100 high page footer, to within
+        ' two lines (one for the group footer that would not fit).
+        Dim rpt = ReportSample.Load(ReportSample.Script(
+            {"REPORT", "VERSION~1.0"},
+            {"PAGE", "TOPMARGIN~50", "BOTTOMMARGIN~50", "HEADER~30", "BODY~800", "FOOTER~100"},
+            {"GROUP", "TOP~80", "HEADER~20", "DETAIL~20", "FOOTER~20", "TABLE~Data", "FIELD~Kind"},
+            {"STRING", "TEXT~{Data!Name.#}", "LEFT~50", "TOP~100", "WIDTH~300", "HEIGHT~20"}))
+        rpt.DataSet = ReportSample.Data()
+        rpt.DataSet.Tables("Data").Rows.Clear()
+        For I As Integer = 1 To 60
+            rpt.DataSet.Tables("Data").Rows.Add("Bolt", "Bolt " & I, I, Today)
+        Next
+        Dim page = SetUp(rpt)
+        Dim Used As Single = page.PageBody.Groups.Sum(Function(g) g.Size)
+        Assert.InRange(Used, page.PageBody.Size - 40, page.PageBody.Size)
+
+        ' A block that is not kept together and whose lines are all suppressed is dropped, though
+        ' its header and footer would not fit the body.
+        rpt = ReportSample.Load(ReportSample.Script(
+            {"REPORT", "VERSION~1.0"},
+            {"PAGE", "TOPMARGIN~50", "BOTTOMMARGIN~50", "HEADER~30", "BODY~800", "FOOTER~960"},
+            {"GROUP", "TOP~80", "HEADER~20", "DETAIL~20", "CONDITION~Data!Qty>0", "FOOTER~20", "KEEPTOGETHER~False", "TABLE~Data", "FIELD~Kind"},
+            {"STRING", "TEXT~{Data!Name.#}", "LEFT~50", "TOP~100", "WIDTH~300", "HEIGHT~20"}))
+        rpt.DataSet = ReportSample.Data()
+        Assert.Empty(SetUp(rpt).PageBody.Groups)
+    End Sub
+
+    <Fact>
     Public Sub CanGrowWidensItsSectionAndHideIfEmptyDropsBlankFields()
         Dim rpt = ReportSample.Load(ReportSample.Script(
             {"REPORT", "VERSION~1.0"},
