@@ -475,11 +475,12 @@ Namespace Printing
                 Case Keys.Delete
                     ' Runs backwards so the loop stays valid if removing controls shrinks
                     ' SelectedFields. Each field is taken out of its section before its image is
-                    ' disposed and its control removed.
+                    ' disposed and its control disposed, which also removes it, so it never
+                    ' paints the disposed image.
                     For i As Integer = mParent.SelectedFields.Count - 1 To 0 Step -1
                         mParent.SelectedFields(i).RemoveFieldFromSection()
                         If mParent.SelectedFields(i).Image IsNot Nothing Then mParent.SelectedFields(i).Image.Dispose()
-                        mParent.Controls.Remove(mParent.SelectedFields(i))
+                        mParent.SelectedFields(i).Dispose()
                     Next
             End Select
 
