@@ -56,8 +56,20 @@ Public Class DesignTests
                 f.Selected = f Is pasted
             Next
             design.CurrentField = pasted
+            Dim Count As Integer = design.Fields.Count
             Raise(pasted, "OnKeyUp", New KeyEventArgs(Keys.Delete))
+            Assert.Equal(Count - 1, design.Fields.Count)
             Assert.Equal(20, field.Image.Width)
+            ' Nor does the deleted field paint its disposed image.
+            Dim Caught As Exception = Nothing
+            Dim OnError As New Threading.ThreadExceptionEventHandler(Sub(s, ev) Caught = ev.Exception)
+            AddHandler Application.ThreadException, OnError
+            For I As Integer = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Next
+            RemoveHandler Application.ThreadException, OnError
+            Assert.Null(Caught)
 
             ' A field loaded with word wrap on is drawn wrapped.
             Dim title = design.Report.PageHeader.Fields.Single(Function(f) f.Text = "Inventory list")
